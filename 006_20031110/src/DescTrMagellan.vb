@@ -1,0 +1,330 @@
+''' <summary>
+''' Downloads the active track through the form's AxMSComm3 port into a new track named with the
+''' current time, inside the "Zallalia" folder. Each point line is acknowledged until END or timeout.
+''' </summary>
+Public Class DescTrMagellan
+    Private WithEvents taskbarNotifier1 As New NotificacionMsn
+    Dim fr As Form1
+    Dim nombreTrackActivo As String
+
+    Sub New(ByVal f As Form1)
+        MyBase.New()
+        fr = f
+    End Sub
+
+
+    ' Esta funcion realiza el comando de descarga de Tracks
+    Public Sub DescarTracks()
+        'Se comprueba que el puerto esta libre para transmitir y no colgar el programa
+        'De no ser asi no hacemos nada
+        If fr.AxMSComm3.PortOpen = True Then
+            ' The waypoint download uses the same AxMSComm3 port, so an open port means a transfer
+            ' is already running and nothing new is started.
+            MsgBox("Puerto no disponible en estos momentos. ", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, Application.ProductName())
+            Exit Sub
+        End If
+        'Instanciamo el thread y lo configuramos
+        Dim thr As New Threading.Thread(AddressOf Me.DescargTr)
+        'Utilizamos esta cultura para evitar problemas con los decimales.
+        Dim cultureUs As New System.Globalization.CultureInfo("es-ES", True)
+        ' The worker parses numbers with a comma decimal separator. The parser turns the
+        ' receiver's dots into commas before CDbl, so these settings and those Replace calls must
+        ' change together.
+        cultureUs.NumberFormat.CurrencyDecimalSeparator = ","
+        cultureUs.NumberFormat.CurrencyGroupSeparator = "."
+        cultureUs.NumberFormat.NumberDecimalSeparator = ","
+        cultureUs.NumberFormat.NumberGroupSeparator = "."
+        cultureUs.NumberFormat.PercentDecimalSeparator = ","
+        cultureUs.NumberFormat.PercentGroupSeparator = "."
+        thr.CurrentCulture = cultureUs
+        'Le damos la menor prioridad para que no se congele el programa
+        thr.Priority = System.Threading.ThreadPriority.Lowest
+        ' DescargTr blocks in a polling loop until END or timeout, so it runs on its own thread
+        ' and this method returns at once.
+        thr.Start()
+    End Sub
+
+    Private Sub DescargTr()
+        'Inicializamos las variables que van a ser usadas en la descarga del track por linea
+        Dim Respuesta As String
+        Dim confSing As ConfTotalSingleton = ConfTotalSingleton.GetInstance
+        ' Abre el puerto usando la configuracion guardada en ConfSing
+        'Aqui seleccionamos el puerto el configurado y la velocida
+        Dim config As String
+        fr.AxMSComm3.CommPort = confSing.puerto
+        ' For example, a configured speed of 9600 gives "9600,n,8,1": no parity, 8 data bits, 1
+        ' stop bit.
+        config = CStr(confSing.Velocidad) & ",n,8,1"
+
+        fr.AxMSComm3.Settings = config
+        fr.AxMSComm3.PortOpen = True
+        fr.AxMSComm3.RTSEnable = True
+        fr.AxMSComm3.DTREnable = True
+        ' With InputLen 0 each Input read takes the whole receive buffer. A line can arrive split
+        ' across reads, so it is rebuilt in Respuesta.
+        fr.AxMSComm3.InputLen = 0
+
+        'Inicializa las variables
+        Respuesta = ""
+        'Mandamos el comando para activar la comunicación
+
+        fr.AxMSComm3.Output() = "$PMGNCMD,HANDON*70" & vbCrLf
+        ' Every line received after these two commands is answered below with a $PMGNCSM
+        ' acknowledgement.
+        fr.AxMSComm3.Output() = "$PMGNCMD,TRACK*3D" & vbCrLf
+        'Fijamos el nombre del track, para que sera la carpeta activa Zallalia
+        Dim n As String = "Track_Activo_" & DateTime.Now.ToString
+        'Aqui buscamos la carpeta Zallalia que vive desde el principio
+        Dim Nodos2 As Integer
+        Dim trackx As CarpetasTr
+        ' The time-stamped name is formatted with the worker thread's culture. The new track is
+        ' created empty here, before any point arrives, and only in a folder named exactly
+        ' "Zallalia".
+        For Nodos2 = 0 To Form1.TodasCarpTr.Count - 1
+            trackx = CType(Form1.TodasCarpTr.Item(Nodos2), CarpetasTr)
+            If trackx.Nombre.Equals("Zallalia") Then
+                trackx.lostr.Add(New LosTracks(n))
+                'Fijamos el nombre del track que tiene que ser incluido en el directorio
+                'Zallalia
+                nombreTrackActivo = n
+            End If
+        Next
+        Dim cosillas_decimales As String = vbCrLf
+        Dim arr As String()
+        Dim palabras_pl As String
+        Dim ultimos_campos As String()
+        Dim posx As Integer
+        Dim campos_extremos As String()
+        Dim campos_punto As String()
+        Dim gmt As GM
+        Dim Track As Track
+        Dim trx As CarpetasTr
+        Dim lotx As LosTracks
+        Dim fun As String
+
+        'Variable para controlar el exceso de tiempo en el que se queda enganchado el proceso
+        Dim Tiempo As New Integer
+        'inicializamos
+        Tiempo = 0
+        Dim m_Fin As Boolean
+        'Introducimos el codigo para saber cuando se ha gastado tiempo 
+
+        m_Fin = False
+        While (1 And Not m_Fin)
+            'Esperamos hasta tener todos los datos
+            Respuesta = Respuesta & fr.AxMSComm3.Input
+
+            Application.DoEvents()
+            'Esperamos un poco para liberar recursos
+            Threading.Thread.Sleep(70)
+
+            ' Each complete piece keeps its trailing CR. The last piece may be a line still
+            ' arriving.
+            arr = Respuesta.Split(CChar(vbLf))
+            Try
+                If arr.Length > 0 Then
+                    'Ahora leemos tantos puntos interesados tenga el track
+                    For posx = 0 To arr.Length - 1
+                        ' Index 0 is the "$". A length over 15 also guarantees that Substring(1,
+                        ' 11) below has enough characters.
+                        If arr(posx).Length > 15 Then
+                            'Nos volvemos a asegurar que no nos ha entrado por otro sitio
+                            'Convertimos en una cadena de caracteres que tenga sentido
+                            'Si Hemos entrado en ella la marcamos hasta el final
+                            'Esto comprobara que hemos llegado a al final de la busqueda
+                            If arr(posx).Substring(1, 11).Equals("PMGNCMD,END") Then
+                                ' The acknowledgement echoes the checksum received after "*",
+                                ' prefixed with "$PMGNCSM," and followed by its own checksum.
+                                campos_extremos = arr(posx).Split(CChar("*"))
+                                fun = "$PMGNCSM," & campos_extremos(1).Trim
+                                fun = fun & "*" & GetChecksum(fun)
+                                Respuesta = ""
+                                fr.AxMSComm3.Output() = fun & vbCr & vbLf
+                                'inicializamos
+                                Tiempo = 0
+                                ' The port is closed only after the END acknowledgement is
+                                ' written. That frees the check in DescarTracks for the next
+                                ' download.
+                                fr.AxMSComm3.PortOpen = False
+                                fr.StatusBarPanel1.Text = "Fin de la descarga de los Tracks"
+                                ' This runs on the worker thread, so the notifier is shown through
+                                ' Invoke on the thread that owns taskbarNotifier1.
+                                taskbarNotifier1.Invoke(New ChangeLabelDelegate(AddressOf Me.Saca_Notificador))
+                                Exit Sub
+                            ElseIf arr(posx).Substring(1, 7).Equals("PMGNTRK") Then
+                                'Si entra en un punto distinto al final es que es un punto track
+                                palabras_pl = arr(posx)
+                                ultimos_campos = palabras_pl.Split(CChar(","))
+                                ' A line with fewer than seven comma fields is not acknowledged.
+                                ' It stays in Respuesta and is parsed again once more data is
+                                ' appended.
+                                If ultimos_campos.Length >= 7 Then
+                                    Track = New Track
+                                    Track.Altura = CDbl(ultimos_campos(5).Replace(".", ","))
+                                    gmt = New GM
+                                    ' Convierto a grados sexagesimales
+                                    gmt.grados = Int(CDbl(ultimos_campos(1).Replace(".", ",")) / 100)
+                                    gmt.minutos = ((CDbl(ultimos_campos(1).Replace(".", ",")) / 100) - gmt.grados) * 100
+                                    Track.Latitud = gmt.devuelvoGrados
+                                    ' Southern latitudes are stored as negative values.
+                                    If ultimos_campos(2).Equals("S") Then
+                                        Track.Latitud = -Track.Latitud
+                                    End If
+                                    gmt = New GM
+                                    ' Convierto a grados sexagesimales
+                                    gmt.grados = Int(CDbl(ultimos_campos(3).Replace(".", ",")) / 100)
+                                    gmt.minutos = ((CDbl(ultimos_campos(3).Replace(".", ",")) / 100) - gmt.grados) * 100
+                                    Track.Longitud = gmt.devuelvoGrados
+                                    ' Para hallar si es negativo la longitud
+                                    If ultimos_campos(4).Equals("W") Then
+                                        Track.Longitud = -Track.Longitud
+                                    End If
+
+
+                                    ' Every downloaded track point is given the WGS 1984 datum.
+                                    Track.Datum = New vitacora.datum("WGS 1984(Global Definition)", 0, 0, 0, 21)
+                                    ' desgeoTRACKS returns the point that is stored, so its result
+                                    ' replaces Track.
+                                    Track = fr.desgeoTRACKS(Track, False)
+                                    'Aqui buscamos el track donde debe de ir incluido
+                                    Dim Nodos As Integer
+                                    ' A point is added only to the track whose name equals
+                                    ' nombreTrackActivo, inside a folder named "Zallalia". If no
+                                    ' such track exists, the point is acknowledged but not stored.
+                                    For Nodos = 0 To Form1.TodasCarpTr.Count - 1
+                                        trx = CType(Form1.TodasCarpTr.Item(Nodos), CarpetasTr)
+                                        If trx.Nombre.Equals("Zallalia") Then
+                                            'Buscamos el track que nos interese
+                                            Dim NodosTr As Integer
+                                            For NodosTr = 0 To trx.lostr.Count - 1
+                                                lotx = CType(trx.lostr.Item(NodosTr), LosTracks)
+                                                If lotx.Nombre.Equals(nombreTrackActivo) Then
+                                                    lotx.ListaTrack.Add(Track)
+                                                    fr.StatusBarPanel1.Text = "Descargando punto de track numero " & CStr(lotx.ListaTrack.Count) & " del track " & nombreTrackActivo
+
+                                                End If
+                                            Next
+                                        End If
+                                    Next
+                                    ' The checksum to echo is taken from field 8, after its "*".
+                                    palabras_pl = ultimos_campos(8)
+                                    campos_punto = palabras_pl.Split(CChar("*"))
+
+                                    fun = "$PMGNCSM," & campos_punto(1).Trim
+                                    fun = fun & "*" & GetChecksum(fun)
+                                    ' Emptying Respuesta means later passes parse only data read
+                                    ' after this acknowledgement. Resetting Tiempo restarts the
+                                    ' silence count.
+                                    Respuesta = ""
+                                    fr.AxMSComm3.Output() = fun & vbCr & vbLf
+                                    'inicializamos
+                                    Tiempo = 0
+                                End If
+                            End If
+                        End If
+                    Next
+                End If
+            Catch e As System.IndexOutOfRangeException
+                ' Tratamos el error que no se a os que entre en condiciones dificiles
+            End Try
+            ' A pass that ends in IndexOutOfRangeException, for example a line with no "*", still
+            ' counts toward the timeout.
+            Tiempo = Tiempo + 1
+            ' Tiempo resets on every acknowledged point. This fires after 11 passes in a row with
+            ' none, which at 70 ms each is at least 770 ms.
+            If Tiempo > 10 Then
+                MsgBox("Existen problemas entre la comunicación del GPS y su PC, compruebe que el receptor GPS está encendido y sus parámetros de conexión", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, Application.ProductName())
+                fr.AxMSComm3.PortOpen = False
+                Exit Sub
+            End If
+
+        End While
+    End Sub
+    Function calcChXum(ByVal l As String) As Integer
+        Dim res As Integer = 0
+        Dim i As Integer
+        For i = 0 To l.Length - 1
+            Dim sum As Object = Int(l.Chars(i))
+            Dim indice As Integer
+            indice = CInt(res ^ sum)
+            res = indice
+        Next
+        Return res
+    End Function
+
+    ' Calcula el checksum
+    Private Function GetChecksum(ByVal sInString As String) As String
+        ' si lleva el caracter inicial $ se lo quitamos para hacer el CRC
+        If Mid(sInString, 1, 1) = "$" Then
+            ' The checksum covers the characters after "$". Callers pass the text before "*", so
+            ' the separator is never included.
+            sInString = Mid(sInString, 2)
+        End If
+
+        ' Realiza el calculo
+        Dim bytXOR As Long = Asc(Mid(sInString, 1, 1))
+        Dim l As Long
+        ' This takes the XOR of every character code. Asc on the first character needs a non-empty
+        ' string, which both callers supply.
+        For l = 2 To Len(sInString)
+            bytXOR = bytXOR Xor Asc(Mid(sInString, l, 1))
+        Next l
+        Dim myChk As String
+        myChk = Hex$(bytXOR)
+        ' Hex$ drops leading zeros, so an XOR of 5 gives "5", which is padded to "05".
+        If myChk.Length = 1 Then
+            myChk = "0" & myChk
+        End If
+        GetChecksum = myChk
+    End Function
+    Private Sub Notifier_CloseButtonClick(ByVal sender As Object, ByVal e As EventArgs) Handles taskbarNotifier1.CloseButtonClick
+        Dim clickedNotifier As NotificacionMsn = CType(sender, NotificacionMsn)
+        ' Here, if you had more than one clickable NotificationTest object for this form, you could id the one that was clicked by testing equality
+        If clickedNotifier.Equals(taskbarNotifier1) Then
+        End If
+    End Sub
+    Delegate Sub ChangeLabelDelegate()
+
+    ' Mostramos el notificador de fin de descarga
+    Private Sub Saca_Notificador()
+        ' Inicializamos el componente para utilizar el Notifier
+        Me.taskbarNotifier1.SetBackgroundBitmap( _
+         New Bitmap(Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("_20031110.zallalia_msn.gif")), _
+        Color.FromArgb(255, 0, 255))
+        Me.taskbarNotifier1.SetCloseBitmap( _
+         New Bitmap(Me.GetType, "close.bmp"), _
+         Color.FromArgb(255, 0, 255), _
+         New Point(160, 8))
+        Me.taskbarNotifier1.TitleRectangle = New Rectangle(65, 20, 70, 25)
+        Me.taskbarNotifier1.TextRectangle = New Rectangle(25, 41, 133, 68)
+        With Me.taskbarNotifier1
+            .CloseButtonClickEnabled = True
+            .TitleClickEnabled = True
+            .TextClickEnabled = True
+            .DrawTextFocusRect = True
+            .KeepVisibleOnMouseOver = True
+            .ReShowOnMouseOver = False
+            .Show(Application.ProductName, "Fin de la descarga de los Tracks", 400, 800, 400)
+        End With
+    End Sub
+    Private Sub Notifier_TitleClick(ByVal sender As Object, ByVal e As EventArgs) Handles taskbarNotifier1.TitleClick
+        Dim clickedNotifier As NotificacionMsn = CType(sender, NotificacionMsn)
+        ' Here, if you had more than one clickable NotificationTest object for this form, you could id the one that was clicked by testing equality
+        If clickedNotifier.Equals(taskbarNotifier1) Then
+            ' Clicking the notifier title opens the website in the default browser.
+            System.Diagnostics.Process.Start("http://www.mapas-gps.example")
+        End If
+    End Sub
+
+    Private Sub Notifier_TextClick(ByVal sender As Object, ByVal e As EventArgs) Handles taskbarNotifier1.TextClick
+        Dim clickedNotifier As NotificacionMsn = CType(sender, NotificacionMsn)
+        ' Here, if you had more than one clickable NotificationTest object for this form, you could id the one that was clicked by testing equality
+        If clickedNotifier.Equals(taskbarNotifier1) Then
+            ' Clicking the notifier text opens the track viewer for the same form.
+            Dim vistaDatos As New VisorDatosTr(fr)
+            vistaDatos.Show()
+        End If
+    End Sub
+
+
+End Class

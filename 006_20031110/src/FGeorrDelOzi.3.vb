@@ -1,0 +1,3 @@
+Partial Public Class FGeorrDelOzi
+    Inherits System.Windows.Forms.Form
+End Class

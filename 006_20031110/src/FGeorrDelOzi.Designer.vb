@@ -1,0 +1,49 @@
+Partial Class FGeorrDelOzi
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CBLat6 As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox9 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label66 As System.Windows.Forms.Label
+    Friend WithEvents Label67 As System.Windows.Forms.Label
+    Friend WithEvents TBX6 As System.Windows.Forms.TextBox
+    Friend WithEvents TBY6 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
+    Public WithEvents TBLonMin1 As System.Windows.Forms.TextBox
+    Public WithEvents TBLatMin1 As System.Windows.Forms.TextBox
+    Public WithEvents TBLonGr1 As System.Windows.Forms.TextBox
+    Public WithEvents CBLon1 As System.Windows.Forms.ComboBox
+    Public WithEvents TBLatGr1 As System.Windows.Forms.TextBox
+    Public WithEvents CBLat1 As System.Windows.Forms.ComboBox
+    Public WithEvents TBX1 As System.Windows.Forms.TextBox
+    Public WithEvents TBY1 As System.Windows.Forms.TextBox
+    Public WithEvents TBLonMin2 As System.Windows.Forms.TextBox
+    Public WithEvents TBLatMin2 As System.Windows.Forms.TextBox
+    Public WithEvents TBLonGr2 As System.Windows.Forms.TextBox
+    Public WithEvents CBLon2 As System.Windows.Forms.ComboBox
+    Public WithEvents TBLatGr2 As System.Windows.Forms.TextBox
+    Public WithEvents CBLat2 As System.Windows.Forms.ComboBox
+    Public WithEvents TBX2 As System.Windows.Forms.TextBox
+    Public WithEvents TBY2 As System.Windows.Forms.TextBox
+    Public WithEvents TBLonMin3 As System.Windows.Forms.TextBox
+    Public WithEvents TBLatMin3 As System.Windows.Forms.TextBox
+    Public WithEvents TBLonGr3 As System.Windows.Forms.TextBox
+    Public WithEvents CBLon3 As System.Windows.Forms.ComboBox
+    Public WithEvents TBLatGr3 As System.Windows.Forms.TextBox
+    Public WithEvents CBLat3 As System.Windows.Forms.ComboBox
+    Public WithEvents TBX3 As System.Windows.Forms.TextBox
+    Public WithEvents TBY3 As System.Windows.Forms.TextBox
+    Public WithEvents TBLonMin4 As System.Windows.Forms.TextBox
+    Public WithEvents TBLatMin4 As System.Windows.Forms.TextBox
+    Public WithEvents TBLonGr4 As System.Windows.Forms.TextBox
+    Public WithEvents CBLon4 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Public WithEvents TBLatGr4 As System.Windows.Forms.TextBox
+    Public WithEvents CBLat4 As System.Windows.Forms.ComboBox
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Public WithEvents TBX4 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
+    Public WithEvents TBY4 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox6 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
+End Class

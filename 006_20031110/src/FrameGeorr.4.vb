@@ -1,0 +1,3 @@
+Partial Public Class FrameGeorr
+    Inherits System.Windows.Forms.Form
+End Class
