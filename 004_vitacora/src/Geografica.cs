@@ -264,10 +264,9 @@ namespace vitacora
 			return dame_osgb(-2,49,400000,-100000,.9996012717);
 		}
 		/// <summary>
-		/// The parameter order is Y0 and then X0; Y0 becomes the false northing and X0 the false
-		/// easting.
+		/// X0 is the false easting and Y0 the false northing, in the order the callers pass them.
 		/// </summary>
-		public virtual osgb dame_osgb(double Origin_lon_g,double Origin_lat_g,double Y0,double X0,double K0)
+		public virtual osgb dame_osgb(double Origin_lon_g,double Origin_lat_g,double X0,double Y0,double K0)
 		{
 			osgb o = new osgb();
 			double deg2rad=(Math.PI/180);

@@ -19,6 +19,7 @@ namespace vitacora
             g.longitud = 10;
             // The zone is forced to 35 instead of being taken from the longitude of 10 degrees.
             utm u = g.dame_utm(35);
+            Console.WriteLine("UTM x={0} y={1} zona={2}", u.x, u.y, u.zona);
         }
     }
 }

@@ -148,10 +148,6 @@ namespace vitacora
             return GEO.dame_osgb();
         }
 
-        /// <summary>
-        /// The argument order is Y0 before X0, and geografica.dame_osgb receives them in that same
-        /// order.
-        /// </summary>
         public virtual osgb dame_osgb(double Origin_lon_g, double Origin_lat_g, double Y0, double X0, double K0)
         {
             geografica GEO = new geografica();
