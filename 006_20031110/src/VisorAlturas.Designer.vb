@@ -17,12 +17,12 @@ Partial Class VisorAlturas
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
-    Friend WithEvents LineChart1 As EllaNex.SeabeckCharts.LineChart
+    Friend WithEvents LineChart1 As EllaNex.EvvinexCharts.LineChart
     Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(VisorAlturas))
-        Me.LineChart1 = New EllaNex.SeabeckCharts.LineChart
+        Me.LineChart1 = New EllaNex.EvvinexCharts.LineChart
         Me.ComboBox1 = New System.Windows.Forms.ComboBox
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.GroupBox1.SuspendLayout()
@@ -40,7 +40,7 @@ Partial Class VisorAlturas
         Me.LineChart1.LegendAlpha = CType(255, Byte)
         Me.LineChart1.LegendBG = System.Drawing.SystemColors.Control
         Me.LineChart1.LegendSizeX = 75
-        Me.LineChart1.LegPosition = EllaNex.SeabeckCharts.LegendPosition.None
+        Me.LineChart1.LegPosition = EllaNex.EvvinexCharts.LegendPosition.None
         Me.LineChart1.Location = New System.Drawing.Point(3, 16)
         Me.LineChart1.Name = "LineChart1"
         Me.LineChart1.Size = New System.Drawing.Size(442, 293)

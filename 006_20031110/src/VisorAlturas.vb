@@ -1,6 +1,6 @@
 Imports vitacora
 Imports System.Math
-Imports EllaNex.SeabeckCharts
+Imports EllaNex.EvvinexCharts
 
 
 Public Class VisorAlturas
@@ -161,7 +161,7 @@ Public Class VisorAlturas
                     Next
 
                     LineChart1.SetXValues(domX)
-                    LineChart1.AddSeries("Alturas", Color.Blue, 1.5, False, False, EllaNex.SeabeckCharts.TickMark.Circle, valY)
+                    LineChart1.AddSeries("Alturas", Color.Blue, 1.5, False, False, EllaNex.EvvinexCharts.TickMark.Circle, valY)
                     LineChart1.Refresh()
 
                 End If
