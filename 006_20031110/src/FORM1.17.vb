@@ -3,17 +3,7 @@ Imports VB = Microsoft.VisualBasic
 Imports System.Drawing.Drawing2D
 Partial Public Class Form1: Inherits System.Windows.Forms.Form
 
-    Friend WithEvents StatusBarPanel1 As System.Windows.Forms.StatusBarPanel
-    Friend WithEvents Panel2 As System.Windows.Forms.Panel
-    Friend WithEvents MapaGrande As _20031110.MapaGrande
-    Public FixGPS As FicheroGPS
-    Public longitud, latitud As Double
-    Dim zona As Double
-
-    Public Shared zonaArea As Integer
-    Private CalculArea As CalculoArea
     Public modonoxe As Boolean
-    '*****************************************************cálculo de áreas*********************************
     Public Shared PtosArea As ArrayList
 
 #Region " crear una nueva referencía entre tres puntos "

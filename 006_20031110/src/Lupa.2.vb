@@ -6,6 +6,11 @@
 Public Class LupaCuadrado
     Inherits System.Windows.Forms.PictureBox
     Private fpral As Form1
+
+    Public Sub New(ByVal f As Form1)
+        MyBase.New()
+        fpral = f
+    End Sub
     Private dimension As Double
     Private moviendoCuadr As Boolean
     Private x, y, alto, anxo As Int32
