@@ -3,8 +3,8 @@ Imports VB = Microsoft.VisualBasic
 Imports System.Drawing.Drawing2D
 Partial Public Class Form1: Inherits System.Windows.Forms.Form
 
-    Public modonoxe As Boolean
-    Public Shared PtosArea As ArrayList
+
+    '*****************************************************cálculo de áreas*********************************
 
 #Region " crear una nueva referencía entre tres puntos "
 
