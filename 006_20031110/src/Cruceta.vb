@@ -23,8 +23,8 @@ Public Class Cruceta
 
             p = New Pen(Color.Blue)
 
-            g.DrawLine(p, Me.Height / 2, 0, Me.Height / 2, Me.Width)
-            g.DrawLine(p, 0, Me.Width / 2, Me.Height, Me.Width / 2)
+            g.DrawLine(p, Me.Height \ 2, 0, Me.Height \ 2, Me.Width)
+            g.DrawLine(p, 0, Me.Width \ 2, Me.Height, Me.Width \ 2)
         Catch ex As Exception
         End Try
     End Sub

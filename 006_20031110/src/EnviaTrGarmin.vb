@@ -56,7 +56,7 @@ Public Class EnviaTrGarmin
         Dim i As Integer = 0
 
 
-        fr.AxMSComm3.CommPort = C.puerto()
+        fr.AxMSComm3.CommPort = C.puerto
 
         Dim sett As String
         sett = C.Velocidad & ",n,8,1"

@@ -677,7 +677,7 @@ Public Class FicheroGPS
                     CogeDatum.ShowDialog()
 
                     Dim frame As New vitacora.Lista_datum
-                    datum = frame.Lista.Item(datm).nombre_datum
+                    datum = frame.Lista(datm).nombre_datum
                 End If
 
             End If

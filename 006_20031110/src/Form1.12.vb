@@ -101,8 +101,8 @@ Partial Public Class Form1
                     End If
                     geog = utm.dame_geografica
                     geog.Datum = dato
-                    latmap1 = geog.latitud()
-                    lonmap1 = geog.longitud()
+                    latmap1 = geog.latitud
+                    lonmap1 = geog.longitud
                     utm = New utm
                     utm.x = lonmap2
                     utm.y = latmap2
@@ -116,8 +116,8 @@ Partial Public Class Form1
                     End If
                     geog = utm.dame_geografica
                     geog.Datum = dato
-                    latmap2 = geog.latitud()
-                    lonmap2 = geog.longitud()
+                    latmap2 = geog.latitud
+                    lonmap2 = geog.longitud
                 ElseIf FixGPS.proyc.Equals("Mercator") Then
                     Dim merca As New mercator
                     merca.x = lonmap1

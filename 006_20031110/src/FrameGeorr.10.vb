@@ -390,7 +390,7 @@ Partial Public Class FrameGeorr
             Else
                 u.norte = False
             End If
-            u.Datum = _20031110.lista.Lista(Me.Combo_Datum.SelectedIndex)
+            u.Datum = lista.Lista(Me.Combo_Datum.SelectedIndex)
             ' Double.Parse and Integer.Parse throw on empty or malformed text. The exception
             ' leaves earlier points already overwritten, and guardatodo in BtGuardar_Click is not
             ' reached.
@@ -427,7 +427,7 @@ Partial Public Class FrameGeorr
             Else
                 u.norte = False
             End If
-            u.Datum = _20031110.lista.Lista(Me.Combo_Datum.SelectedIndex)
+            u.Datum = lista.Lista(Me.Combo_Datum.SelectedIndex)
             u.x = Double.Parse(TBUTMX2.Text)
             u.y = Double.Parse(TBUTMY2.Text)
             u.zona = Integer.Parse(TBZona2.Text)
@@ -459,7 +459,7 @@ Partial Public Class FrameGeorr
                 Else
                     u.norte = False
                 End If
-                u.Datum = _20031110.lista.Lista(Me.Combo_Datum.SelectedIndex)
+                u.Datum = lista.Lista(Me.Combo_Datum.SelectedIndex)
                 u.x = Double.Parse(TBUTMX3.Text)
                 u.y = Double.Parse(TBUTMY3.Text)
                 u.zona = Integer.Parse(TBZona3.Text)
@@ -491,7 +491,7 @@ Partial Public Class FrameGeorr
                 Else
                     u.norte = False
                 End If
-                u.Datum = _20031110.lista.Lista(Me.Combo_Datum.SelectedIndex)
+                u.Datum = lista.Lista(Me.Combo_Datum.SelectedIndex)
                 u.x = Double.Parse(TBUTMX4.Text)
                 u.y = Double.Parse(TBUTMY4.Text)
                 u.zona = Integer.Parse(TBZona4.Text)

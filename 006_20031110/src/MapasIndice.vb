@@ -114,17 +114,17 @@ Public Class MapasIndice
         Next
         Me.MapaIndice1.Mapas.Clear()
         Dim p As PuntosCuadrado
-        For Each c As CarpetasIndices In mapas
+        For Each ci As CarpetasIndices In mapas
             p = New PuntosCuadrado
 
             Dim divisor, cx, cy As Double
             ' This is the determinant of [A B; D E]. When A*E equals B*D there is no inverse.
             divisor = A * E - B * D
 
-            cx = (c.Latitud4 - C) * E - B * (c.Longitu4 - F)
+            cx = (ci.Latitud4 - C) * E - B * (ci.Longitu4 - F)
             cx = cx / divisor
 
-            cy = A * (c.Longitu4 - F) - (c.Latitud4 - C) * D
+            cy = A * (ci.Longitu4 - F) - (ci.Latitud4 - C) * D
             cy = cy / divisor
 
             ' Int rounds down, also for negatives. With the built-in calibration, longitude 10 and
@@ -133,28 +133,28 @@ Public Class MapasIndice
             p.Punto4 = New Point(Int(cx), Int(cy))
 
 
-            cx = (c.Latitud3 - C) * E - B * (c.Longitu3 - F)
+            cx = (ci.Latitud3 - C) * E - B * (ci.Longitu3 - F)
             cx = cx / divisor
 
-            cy = A * (c.Longitu3 - F) - (c.Latitud3 - C) * D
+            cy = A * (ci.Longitu3 - F) - (ci.Latitud3 - C) * D
             cy = cy / divisor
 
             p.Punto3 = New Point(Int(cx), Int(cy))
 
 
-            cx = (c.Latitud2 - C) * E - B * (c.Longitu2 - F)
+            cx = (ci.Latitud2 - C) * E - B * (ci.Longitu2 - F)
             cx = cx / divisor
 
-            cy = A * (c.Longitu2 - F) - (c.Latitud2 - C) * D
+            cy = A * (ci.Longitu2 - F) - (ci.Latitud2 - C) * D
             cy = cy / divisor
 
             p.Punto2 = New Point(Int(cx), Int(cy))
 
 
-            cx = (c.Latitud1 - C) * E - B * (c.Longitu1 - F)
+            cx = (ci.Latitud1 - C) * E - B * (ci.Longitu1 - F)
             cx = cx / divisor
 
-            cy = A * (c.Longitu1 - F) - (c.Latitud1 - C) * D
+            cy = A * (ci.Longitu1 - F) - (ci.Latitud1 - C) * D
             cy = cy / divisor
 
             p.Punto1 = New Point(Int(cx), Int(cy))

@@ -9,7 +9,7 @@ Public Class MiPicture
         Dim p As Pen
 
         p = New Pen(Color.Blue)
-        g.DrawLine(p, Me.Height / 2, 0, Me.Height / 2, Me.Width)
-        g.DrawLine(p, Me.Width / 2, 0, Me.Width / 2, Me.Height)
+        g.DrawLine(p, Me.Height \ 2, 0, Me.Height \ 2, Me.Width)
+        g.DrawLine(p, Me.Width \ 2, 0, Me.Width \ 2, Me.Height)
     End Sub
 End Class

@@ -3,7 +3,7 @@ Imports System.IO, System.Web.Services, System.Net, System.Drawing
 
 Public Class PideMapas
     Public renderService As New MPNet.RenderServiceSoap
-    Shared latitud1, latitud2, longitud1, longitud2 As Double
+    Public Shared latitud1, latitud2, longitud1, longitud2 As Double
     Private fr As Form1
 
     Public Sub New(ByVal ff As Form1)

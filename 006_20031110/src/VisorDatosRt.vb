@@ -130,13 +130,13 @@ Public Class VisorDatosRt
                 dattab.Columns.Add("Enlace", Type.GetType("System.String"))
                 For j = 0 To lasrt.Count - 1
                     drr = dattab.NewRow
-                    drr.Item(0) = CType(lasrt.Item(j), vitacora.Waypoint).Nombre
-                    drr.Item(1) = CType(lasrt.Item(j), vitacora.Waypoint).Latitud
-                    drr.Item(2) = CType(lasrt.Item(j), vitacora.Waypoint).Longitud
-                    drr.Item(3) = CType(lasrt.Item(j), vitacora.Waypoint).Altura
-                    drr.Item(4) = CType(lasrt.Item(j), vitacora.Waypoint).Descripcion
-                    drr.Item(5) = CType(lasrt.Item(j), vitacora.Waypoint).Datum.nombre_datum
-                    drr.Item(6) = CType(lasrt.Item(j), vitacora.Waypoint).HyperVinculo
+                    drr.Item(0) = CType(lasrt.Item(j), Waypoint).Nombre
+                    drr.Item(1) = CType(lasrt.Item(j), Waypoint).Latitud
+                    drr.Item(2) = CType(lasrt.Item(j), Waypoint).Longitud
+                    drr.Item(3) = CType(lasrt.Item(j), Waypoint).Altura
+                    drr.Item(4) = CType(lasrt.Item(j), Waypoint).Descripcion
+                    drr.Item(5) = CType(lasrt.Item(j), Waypoint).Datum.nombre_datum
+                    drr.Item(6) = CType(lasrt.Item(j), Waypoint).HyperVinculo
                     dattab.Rows.Add(drr)
                 Next j
                 ' Table names are unique within a DataSet, so a second route with the same name in
@@ -1549,7 +1549,7 @@ Public Class VisorDatosRt
                 ' Every child of a Carpeta is read as a route. A missing nombre attribute throws
                 ' NullReferenceException.
                 Dim nombre_rt = xn.Attributes("nombre").InnerText
-                Dim lasr As New vitacora.LasRutas(nombre_rt)
+                Dim lasr As New LasRutas(nombre_rt)
                 Try
                     ' A missing or non-numeric color leaves the route's default color.
                     Dim colorrt As Object = xn.Attributes("color").InnerText
