@@ -26,15 +26,24 @@ Public Overrides Sub Install(ByVal stateSaver As System.Collections.IDictionary)
             Dim i As Integer = 0
             i = Assembly.GetExecutingAssembly().GetManifestResourceStream("CustomInstala.Propiedades.xml").Read(byteArray, 0, CInt(Assembly.GetExecutingAssembly().GetManifestResourceStream("CustomInstala.Propiedades.xml").Length))
 
-            Dim MiWriter As New StreamWriter(directorio)
-            MiWriter.WriteLine("jlasdfjladjlsjflasdji jioafsd ")
+            MiFichero = New FileStream(directorio & "propiedades.xml", FileMode.Create)
+            MiFichero.Write(byteArray, 0, i)
             MiFichero.Close()
         End If
         If Not System.IO.File.Exists(directorio & "Rutas.rut") Then
+            MiFichero = New FileStream(directorio & "Rutas.rut", FileMode.Create)
+            Assembly.GetExecutingAssembly().GetManifestResourceStream("CustomInstala.Rutas.rut").CopyTo(MiFichero)
+            MiFichero.Close()
         End If
         If Not System.IO.File.Exists(directorio & "Tracks.trk") Then
+            MiFichero = New FileStream(directorio & "Tracks.trk", FileMode.Create)
+            Assembly.GetExecutingAssembly().GetManifestResourceStream("CustomInstala.Tracks.trk").CopyTo(MiFichero)
+            MiFichero.Close()
         End If
         If Not System.IO.File.Exists(directorio & "Waypoints.wyp") Then
+            MiFichero = New FileStream(directorio & "Waypoints.wyp", FileMode.Create)
+            Assembly.GetExecutingAssembly().GetManifestResourceStream("CustomInstala.Waypoints.wyp").CopyTo(MiFichero)
+            MiFichero.Close()
         End If
         MsgBox("fin")
     Catch ex As Exception
