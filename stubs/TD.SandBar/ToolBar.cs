@@ -21,6 +21,7 @@ namespace TD.SandBar
         private static readonly Color FrameColor = Color.FromArgb(0, 0, 128);
 
         private readonly ToolTip tip = new ToolTip();
+        private readonly Timer tipTimer = new Timer { Interval = 500 };
         private ImageList imageList;
         private ToolbarItemBase hot, pressed, open;
         private ContextMenuStrip dropDown;
@@ -32,7 +33,8 @@ namespace TD.SandBar
             SetStyle(ControlStyles.Selectable, false);
             Buttons = new ToolbarItemCollection(this);
             AllowHorizontalDock = true;
-            Dock = DockStyle.Top;
+            Dock = DockStyle.Top; // where the designer sets no other; a container places its bars itself
+            tipTimer.Tick += delegate { tipTimer.Stop(); ShowTip(); };
         }
 
         public event ToolBarItemEventHandler ButtonClick;
@@ -180,7 +182,8 @@ namespace TD.SandBar
             ToolbarItemBase item = ItemAt(e.Location, out r);
             if (item == hot) return;
             hot = item;
-            tip.SetToolTip(this, item == null ? null : item.ToolTipText);
+            HideTip();
+            if (item != null) tipTimer.Start();
             Invalidate();
         }
 
@@ -188,12 +191,29 @@ namespace TD.SandBar
         {
             base.OnMouseLeave(e);
             hot = null;
+            HideTip();
             Invalidate();
+        }
+
+        /// <summary>The tooltip of the item under the mouse, shown below it.</summary>
+        private void ShowTip()
+        {
+            Rectangle r;
+            if (hot == null || open != null || string.IsNullOrEmpty(hot.ToolTipText)) return;
+            if (ItemAt(PointToClient(MousePosition), out r) != hot) return;
+            tip.Show(hot.ToolTipText, this, r.Left, r.Bottom + 2, 5000);
+        }
+
+        private void HideTip()
+        {
+            tipTimer.Stop();
+            tip.Hide(this);
         }
 
         protected override void OnMouseDown(MouseEventArgs e)
         {
             base.OnMouseDown(e);
+            HideTip();
             if (e.Button != MouseButtons.Left) return;
             Rectangle r;
             ToolbarItemBase item = ItemAt(e.Location, out r);
@@ -234,6 +254,7 @@ namespace TD.SandBar
         {
             if (disposing)
             {
+                tipTimer.Dispose();
                 tip.Dispose();
                 if (dropDown != null) dropDown.Dispose();
             }
