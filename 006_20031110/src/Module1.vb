@@ -16,8 +16,8 @@ Module Module1
 
     End Sub
     Public Sub salir(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
-        Dim toto As New actualizacion.bug
-        toto.v = SplashScreen.v
+        Dim toto As New actualizacion.ErrorReportForm
+        toto.AppVersion = SplashScreen.v
         toto.msg_excp = e.Exception.Message
         toto.msg_pila = e.Exception.ToString
         toto.ShowDialog()

@@ -1,0 +1,38 @@
+#!/usr/bin/env bash
+# Starts the stand-ins of stubs/ in the background (for now the HTTP stand-in, http_standin.py, on
+# a free port, or on $HTTP_STANDIN_PORT) and writes their ports and pids to
+# $STANDINS_DIR/standins.env (default stubs/run/standins.env) as export lines, with the
+# http_proxy that points the program at the HTTP stand-in:   . stubs/run/standins.env
+# What the stand-ins keep (bug_reports.txt) and their logs go to the same folder.
+# `stubs/start-standins.sh --stop` stops the stand-ins named in that file.
+set -euo pipefail
+here="$(cd "$(dirname "$0")" && pwd)"
+STANDINS_DIR="${STANDINS_DIR:-$here/run}"
+mkdir -p "$STANDINS_DIR"
+STANDINS_DIR="$(cd "$STANDINS_DIR" && pwd)"
+env_file="$STANDINS_DIR/standins.env"
+
+if [ -f "$env_file" ]; then  # stop the ones started before
+  pid=$(sed -n 's/^export HTTP_STANDIN_PID=//p' "$env_file")
+  [ -n "$pid" ] && kill "$pid" 2>/dev/null || true
+  rm -f "$env_file"
+fi
+[ "${1:-}" = "--stop" ] && exit 0
+
+rm -f "$STANDINS_DIR/http_standin.port"
+nohup /usr/bin/python3 "$here/http_standin.py" --dir "$STANDINS_DIR" \
+  >"$STANDINS_DIR/http_standin.log" 2>&1 </dev/null &
+pid=$!
+for _ in $(seq 100); do
+  [ -s "$STANDINS_DIR/http_standin.port" ] && break
+  kill -0 "$pid" 2>/dev/null || { cat "$STANDINS_DIR/http_standin.log" >&2; exit 1; }
+  sleep 0.1
+done
+port=$(cat "$STANDINS_DIR/http_standin.port")
+cat >"$env_file" <<END
+export HTTP_STANDIN_PORT=$port
+export HTTP_STANDIN_PID=$pid
+export http_proxy=http://127.0.0.1:$port
+export no_proxy=127.0.0.1,localhost
+END
+cat "$env_file"
