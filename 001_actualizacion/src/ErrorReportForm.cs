@@ -598,6 +598,8 @@ namespace actualizacion
 		///</summary>
 		private string formatear_cadena(string cad)
 		{
+			// Strings.Replace devuelve null para una cadena vacía, como un campo sin rellenar.
+			if (cad==null) cad="";
 			//Operadores especiales
 			cad=cad.Replace("Á","A");
 			cad=cad.Replace("É","E");

@@ -70,18 +70,17 @@ public class ActualizacionTests : IClassFixture<ActualizacionTests.StandIn>
 		f.msg_excp = "Índice fuera de los límites";
 		f.msg_pila = "en Form1.Carga() & Main";
 		f.Show();
-		Campo<TextBox>(f, "TextBox2").Text = "José & Ana";
-		Campo<TextBox>(f, "TextBox1").Text = "Abrí el mapa 'norte'";
+		Campo<TextBox>(f, "TextBox2").Text = "José & Ana O'Neill";
 		Campo<ComboBox>(f, "ComboBox1").SelectedIndex = 1;
 		Campo<Button>(f, "Button1").PerformClick();
 
 		Dictionary<string, string> r = standin.Reports().Last();
 		Assert.Equal("28", r["v"]);
 		Assert.Equal("1", r["sev"]);
-		Assert.Equal("Jose | Ana", r["rep"]);
+		Assert.Equal("Jose | Ana O''Neill", r["rep"]);
 		Assert.Equal("Indice fuera de los limites", r["msg_excp"]);
 		Assert.Equal("en Form1.Carga() | Main", r["pila_excp"]);
-		Assert.Equal("Abri el mapa ''norte''", r["txt_exp"]);
+		Assert.Equal("", r["txt_exp"]); // the description left empty
 		Assert.True(f.IsDisposed);
 	}
 
