@@ -91,13 +91,13 @@ public class ActualizacionTests : IClassFixture<ActualizacionTests.StandIn>
 		f.Show();
 		int antes = standin.Reports().Count;
 		string aviso = null;
-		// Closes the message box from inside its modal loop.
+		// Closes the message box (a form of this thread) from inside its modal loop.
 		Timer t = new Timer();
 		t.Interval = 200;
 		t.Tick += delegate
 		{
 			foreach (Form o in Application.OpenForms)
-				if (o != f) { aviso = o.GetType().Name; o.Close(); t.Stop(); return; }
+				if (o != f && !o.InvokeRequired) { aviso = o.GetType().Name; o.Close(); t.Stop(); return; }
 		};
 		t.Start();
 		Campo<Button>(f, "Button1").PerformClick();
