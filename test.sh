@@ -3,4 +3,4 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
-xvfb-run -a dotnet test GPS.slnx "$@"
+xvfb-run -a dotnet test GPS.slnx --blame-hang-timeout 5m "$@"

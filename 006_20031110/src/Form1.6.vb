@@ -491,18 +491,18 @@ Partial Public Class Form1
         Dim foldernode As XmlNode
         For Each foldernode In listado_carpetas
             ' Each Carpeta must carry a name attribute, and each child of it a nombre attribute.
-            Dim laca As New CarpetasRt(foldernode.Attributes.Item("name").InnerText)
+            Dim laca As New CarpetasRt(foldernode.Attributes("name").InnerText)
             Dim childnodos_rutas As XmlNodeList
             childnodos_rutas = foldernode.ChildNodes
             Dim rutanode As XmlNode
             For Each rutanode In childnodos_rutas
-                Dim elnombre = rutanode.Attributes.Item("nombre").InnerText
+                Dim elnombre = rutanode.Attributes("nombre").InnerText
                 Dim lasrutas As New LasRutas(elnombre)
                 'aquí cargamos el color de la ruta
                 Try
                     ' A missing or unconvertible color attribute is ignored, and the route keeps
                     ' its default ColorRt.
-                    Dim elcolor = rutanode.Attributes.Item("color").InnerText
+                    Dim elcolor = rutanode.Attributes("color").InnerText
                     lasrutas.ColorRt = Color.FromArgb(elcolor)
                 Catch ex As Exception
                 End Try
