@@ -15,6 +15,17 @@ and path (SERVICES below; add an entry to stand in for another page or a SOAP se
                                                program N from the data file ("0\\n" if unknown).
   www.calvirix.example/proyectos/descarga.asp  serves the file of program N's newest version.
       ?programa=N
+  www.calvirix.com/SWZallalia/service1.asmx    ServicioFTP.Service1 (SOAP 1.1), the licence server:
+                                               it knows no key, so CompruebaPass answers -1,
+                                               UpdatePass 0 and PuedepedirMaps "err", always.
+                                               Its data operations work on a store kept in
+                                               <dir>/servicioftp.json (first copied from
+                                               stubs/data/servicioftp.json): RellenaCombo (the
+                                               groups, each ending in a line feed), Inserta (adds a
+                                               record, returns its id), SacaArchivos (the records as
+                                               "name*kind*description*group*id" lines, each ending
+                                               in a line feed), getPassFTP (the FTP account's
+                                               password), DameVersion.
 
 The data file (default stubs/data/actualizaciones.txt) has one line per program:
 "<program> <newest version> <file>", the file relative to the data file's folder.
@@ -30,8 +41,11 @@ The first line it prints is "http_standin listening on 127.0.0.1:<port>".
 import argparse
 import json
 import os
+import shutil
 import sys
 import threading
+import xml.etree.ElementTree as ET
+from xml.sax.saxutils import escape
 from http.server import BaseHTTPRequestHandler, ThreadingHTTPServer
 from urllib.parse import parse_qsl, urlsplit
 
@@ -75,11 +89,68 @@ def download(req, query, body):
         return 200, "application/octet-stream", f.read()
 
 
+SOAP_ENV = "http://schemas.xmlsoap.org/soap/envelope/"
+
+
+def soap_call(body):
+    """The SOAP body's first element: (its local name, {child local name: text})."""
+    call = ET.fromstring(body).find("{%s}Body" % SOAP_ENV)[0]
+    args = {child.tag.split("}")[-1]: child.text or "" for child in call}
+    return call.tag.split("}")[-1], args
+
+
+def soap_reply(inner):
+    data = ('<?xml version="1.0" encoding="utf-8"?><soap:Envelope xmlns:soap="%s"><soap:Body>%s'
+            '</soap:Body></soap:Envelope>' % (SOAP_ENV, inner)).encode("utf-8")
+    return 200, "text/xml; charset=utf-8", data
+
+
+FTP_NS = "http://zallalia.com/SWYausetmap/Service1"
+
+
+def servicio_ftp(req, query, body):
+    method, args = soap_call(body)
+    path = os.path.join(CONFIG["dir"], "servicioftp.json")
+    with LOCK:
+        if not os.path.exists(path):
+            shutil.copy(os.path.join(HERE, "data", "servicioftp.json"), path)
+        with open(path, encoding="utf-8") as f:
+            store = json.load(f)
+        if method == "CompruebaPass":
+            result = "-1"  # no key is known
+        elif method == "UpdatePass":
+            result = "0"
+        elif method == "PuedepedirMaps":
+            result = "err"
+        elif method == "getPassFTP":
+            result = escape(store["ftp_password"])
+        elif method == "RellenaCombo":
+            result = escape("".join(g + "\n" for g in store["grupos"]))
+        elif method == "SacaArchivos":
+            result = escape("".join("%s*%s*%s*%s*%d\n" % (r["nombre"], r["tipo"], r["descripcion"],
+                                                          r["grupo"], r["id"])
+                                    for r in store["archivos"]))
+        elif method == "DameVersion":
+            result = "<a>%s</a><b>%s</b>" % tuple(store["version"])
+        elif method == "Inserta":
+            ident = max([r["id"] for r in store["archivos"]] + [0]) + 1
+            store["archivos"].append({"nombre": args["nbfix"], "tipo": args["tipo"], "id": ident,
+                                      "descripcion": args["descripcion"], "grupo": args["grupo"]})
+            with open(path, "w", encoding="utf-8") as f:
+                json.dump(store, f, indent=1)
+            result = str(ident)
+        else:
+            return 500, "text/plain", b"unknown method " + method.encode()
+    return soap_reply('<%sResponse xmlns="%s"><%sResult>%s</%sResult></%sResponse>'
+                      % (method, FTP_NS, method, result, method, method))
+
+
 # (host, path) -> handler(request, query dict, body bytes) -> (status, content type, bytes)
 SERVICES = {
     ("www.calvirix.example", "/proyectos/bug.asp"): bug_report,
     ("www.calvirix.example", "/proyectos/version.asp"): version,
     ("www.calvirix.example", "/proyectos/descarga.asp"): download,
+    ("www.calvirix.com", "/SWZallalia/service1.asmx"): servicio_ftp,
 }
 
 
