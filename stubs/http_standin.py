@@ -27,6 +27,22 @@ and path (SERVICES below; add an entry to stand in for another page or a SOAP se
                                                in a line feed), getPassFTP (the FTP account's
                                                password), DameVersion.
 
+The map services of MPNet (SOAP 1.1, namespace http://s.mappoint.net/mappoint-30/), a plain
+stand-in of a map server; the Route service is not stood in for (the program never calls it):
+  findv3.staging.mappoint.net/Find-30/FindService.asmx  (wrapped calls)
+      Find           places of the gazetteer whose name holds InputPlace
+      FindAddress    street addresses whose fields hold the given street, city, province,
+                     postal code and country
+      FindNearby     places of interest of the filter's kind within Distance km of LatLong
+                     all answer FindResults (NumberFound and Results, always present), from the
+                     gazetteer stubs/data/nomenclator.txt (or $HTTP_STANDIN_GAZETTEER).
+  renderv3.staging.mappoint.net/Render-30/RenderService.asmx  (bare calls)
+      GetMap         one MapImage per view, whose MimeData holds a blank PNG of the requested
+                     Format Width x Height (296 x 240 when not sent)
+      ConvertToLatLong  latitude and longitude of each pixel for the view (bounding locations:
+                     their box stretched over width x height, north up; by scale: 1:MapScale at
+                     96 dpi around the centre point)
+
 The data file (default stubs/data/actualizaciones.txt) has one line per program:
 "<program> <newest version> <file>", the file relative to the data file's folder.
 
@@ -39,6 +55,7 @@ The first line it prints is "http_standin listening on 127.0.0.1:<port>".
 """
 
 import argparse
+import base64
 import json
 import os
 import shutil
@@ -154,6 +171,166 @@ SERVICES = {
 }
 
 
+# --- MPNet map services (Find and Render) ------------------------------------------------------
+
+MP_NS = "http://s.mappoint.net/mappoint-30/"
+XSI = "http://www.w3.org/2001/XMLSchema-instance"
+
+
+def local(elem):
+    return elem.tag.split("}")[-1]
+
+
+def child(elem, name):
+    """The child element of that local name, or None."""
+    for c in (elem if elem is not None else []):
+        if local(c) == name:
+            return c
+    return None
+
+
+def text(elem, name, default=""):
+    c = child(elem, name)
+    return c.text or default if c is not None else default
+
+
+def fold(value):
+    """Lower case without accents, for matching names."""
+    import unicodedata
+    return "".join(ch for ch in unicodedata.normalize("NFD", value.casefold())
+                   if unicodedata.category(ch) != "Mn").strip()
+
+
+def gazetteer():
+    entries = []
+    with open(CONFIG["gazetteer"], encoding="utf-8") as f:
+        for line in f:
+            if line.strip() and not line.startswith("#"):
+                kind, name, lat, lon, street, city, prov, postal, country = \
+                    line.rstrip("\n").split("\t")
+                entries.append(dict(kind=kind, name=name, lat=float(lat), lon=float(lon),
+                                    street=street, city=city, prov=prov, postal=postal,
+                                    country=country))
+    return entries
+
+
+def distance_km(lat1, lon1, lat2, lon2):
+    import math
+    p1, p2 = math.radians(lat1), math.radians(lat2)
+    h = (math.sin((p2 - p1) / 2) ** 2
+         + math.cos(p1) * math.cos(p2) * math.sin(math.radians(lon2 - lon1) / 2) ** 2)
+    return 2 * 6371.0 * math.asin(math.sqrt(h))
+
+
+def latlong_xml(lat, lon):
+    return "<LatLong><Latitude>%r</Latitude><Longitude>%r</Longitude></LatLong>" % (lat, lon)
+
+
+def find_results(found):
+    """found: [(score, entry)], best first."""
+    items = "".join("<FindResult><Score>%r</Score><FoundLocation><Entity><DisplayName>%s"
+                    "</DisplayName></Entity>%s</FoundLocation></FindResult>"
+                    % (score, escape(e["name"] if e["kind"] != "Lugar"
+                                     else "%s, %s, %s" % (e["name"], e["prov"], e["country"])),
+                       latlong_xml(e["lat"], e["lon"]))
+                    for score, e in found)
+    return "<NumberFound>%d</NumberFound><Results>%s</Results>" % (len(found), items)
+
+
+def mappoint_find(req, query, body):
+    method, _ = soap_call(body)
+    spec = child(ET.fromstring(body).find("{%s}Body" % SOAP_ENV)[0], "specification")
+    found = []
+    if method == "Find":
+        wanted = fold(text(spec, "InputPlace"))
+        for e in gazetteer():
+            if e["kind"] == "Lugar" and wanted and wanted in fold(e["name"]):
+                found.append((1.0 if wanted == fold(e["name"]) else 0.8, e))
+    elif method == "FindAddress":
+        addr = child(spec, "InputAddress")
+        fields = [("AddressLine", "street"), ("PrimaryCity", "city"), ("Subdivision", "prov"),
+                  ("PostalCode", "postal"), ("CountryRegion", "country")]
+        asked = [(fold(text(addr, tag)), key) for tag, key in fields if fold(text(addr, tag))]
+        for e in gazetteer():
+            if e["kind"] == "Calle" and asked and all(v in fold(e[k]) for v, k in asked):
+                found.append((1.0, e))
+    elif method == "FindNearby":
+        point = child(spec, "LatLong")
+        lat, lon = float(text(point, "Latitude", "0")), float(text(point, "Longitude", "0"))
+        radius = float(text(spec, "Distance", "0"))
+        kind = text(child(spec, "Filter"), "EntityTypeName")
+        for e in gazetteer():
+            d = distance_km(lat, lon, e["lat"], e["lon"])
+            if e["kind"] == kind and d <= radius:
+                found.append((1.0 - d / (radius or 1.0), e))
+    else:
+        return 500, "text/plain", b"unknown method " + method.encode()
+    found.sort(key=lambda f: -f[0])
+    return soap_reply('<%sResponse xmlns="%s"><%sResult>%s</%sResult></%sResponse>'
+                      % (method, MP_NS, method, find_results(found), method, method))
+
+
+def blank_png(width, height):
+    """A white RGB PNG of that size (PNG written with zlib)."""
+    import struct
+    import zlib
+
+    def chunk(kind, data):
+        return (struct.pack(">I", len(data)) + kind + data
+                + struct.pack(">I", zlib.crc32(kind + data) & 0xffffffff))
+    rows = (b"\0" + b"\xff" * (3 * width)) * height
+    return (b"\x89PNG\r\n\x1a\n" + chunk(b"IHDR", struct.pack(">IIBBBBB", width, height, 8, 2, 0, 0, 0))
+            + chunk(b"IDAT", zlib.compress(rows, 9)) + chunk(b"IEND", b""))
+
+
+def view_to_latlong(view, width, height):
+    """For a MapView element and image size: a function pixel (x, y) -> (lat, lon)."""
+    import math
+    kind = (view.get("{%s}type" % XSI) or "").split(":")[-1]
+    if kind == "ViewByBoundingLocations":
+        points = [child(loc, "LatLong") for loc in child(view, "Locations")]
+        lats = [float(text(p, "Latitude", "0")) for p in points]
+        lons = [float(text(p, "Longitude", "0")) for p in points]
+        north, south, west, east = max(lats), min(lats), min(lons), max(lons)
+    elif kind == "ViewByScale":
+        centre = child(view, "CenterPoint")
+        lat, lon = float(text(centre, "Latitude", "0")), float(text(centre, "Longitude", "0"))
+        metres = float(text(view, "MapScale", "0")) * 0.0254 / 96  # ground metres per pixel
+        dlat = metres / 111320.0
+        dlon = metres / (111320.0 * max(math.cos(math.radians(lat)), 1e-6))
+        north, south = lat + dlat * height / 2, lat - dlat * height / 2
+        west, east = lon - dlon * width / 2, lon + dlon * width / 2
+    else:
+        raise ValueError("view not stood in for: " + kind)
+    return lambda x, y: (north - (north - south) * y / height, west + (east - west) * x / width)
+
+
+def mappoint_render(req, query, body):
+    method = (req.headers.get("SOAPAction") or "").strip('"').rsplit("/", 1)[-1]
+    parts = {local(e): e for e in ET.fromstring(body).find("{%s}Body" % SOAP_ENV)}
+    if method == "GetMap":
+        spec = parts["specification"]
+        form = child(child(spec, "Options"), "Format")
+        width, height = int(text(form, "Width", "296")), int(text(form, "Height", "240"))
+        image = ("<MapImage><MimeData><Bits>%s</Bits><MimeType>image/png</MimeType></MimeData>"
+                 "</MapImage>" % base64.b64encode(blank_png(width, height)).decode("ascii"))
+        result = image * max(1, len(child(spec, "Views")))
+    elif method == "ConvertToLatLong":
+        width, height = int(parts["width"].text), int(parts["height"].text)
+        to_latlong = view_to_latlong(parts["view"], width, height)
+        result = "".join(latlong_xml(*to_latlong(int(text(p, "X", "0")), int(text(p, "Y", "0"))))
+                         for p in parts["pixels"])
+    else:
+        return 500, "text/plain", b"unknown method " + method.encode()
+    return soap_reply('<%sResult xmlns="%s">%s</%sResult>' % (method, MP_NS, result, method))
+
+
+SERVICES.update({
+    ("findv3.staging.mappoint.net", "/Find-30/FindService.asmx"): mappoint_find,
+    ("renderv3.staging.mappoint.net", "/Render-30/RenderService.asmx"): mappoint_render,
+})
+
+
 class Handler(BaseHTTPRequestHandler):
     protocol_version = "HTTP/1.1"  # answers Expect: 100-continue, keeps connections alive
 
@@ -186,6 +363,8 @@ def main():
                    or os.path.join(HERE, "data", "actualizaciones.txt"))
     a = p.parse_args()
     CONFIG.update(dir=os.path.abspath(a.dir), updates=os.path.abspath(a.updates))
+    CONFIG["gazetteer"] = os.path.abspath(os.environ.get("HTTP_STANDIN_GAZETTEER")
+                                          or os.path.join(HERE, "data", "nomenclator.txt"))
     os.makedirs(CONFIG["dir"], exist_ok=True)
     server = ThreadingHTTPServer(("127.0.0.1", a.port), Handler)
     port = server.server_address[1]
