@@ -58,6 +58,7 @@ import argparse
 import base64
 import json
 import os
+import re
 import shutil
 import sys
 import threading
@@ -109,9 +110,16 @@ def download(req, query, body):
 SOAP_ENV = "http://schemas.xmlsoap.org/soap/envelope/"
 
 
+def xml_text(body):
+    """The request as text, without the references to control characters (XML 1.0 forbids them;
+    .NET writes them for a key read from a binary file, and its servers read them)."""
+    return re.sub(r"&#(x0*[0-8bBcCeEfF]|x0*1[0-9a-fA-F]|0*[0-8]|0*1[1245-9]|0*2[0-9]|0*3[01]);",
+                  "", body.decode("utf-8"))
+
+
 def soap_call(body):
     """The SOAP body's first element: (its local name, {child local name: text})."""
-    call = ET.fromstring(body).find("{%s}Body" % SOAP_ENV)[0]
+    call = ET.fromstring(xml_text(body)).find("{%s}Body" % SOAP_ENV)[0]
     args = {child.tag.split("}")[-1]: child.text or "" for child in call}
     return call.tag.split("}")[-1], args
 

@@ -314,6 +314,7 @@ Partial Public Class Form1
 
         Dim fst As New FileStream(nomf.FileName, FileMode.Append)
         Dim sr As New StreamWriter(fst)
+        sr.NewLine = vbCrLf   ' dameposrev reads the lines with their CR LF, on every system
 
         ' No trailer field carries a key, so its meaning depends only on its line position.
         ' Adding, removing or reordering a line shifts every field after it.

@@ -17,6 +17,12 @@ Partial Public Class Form1
     ''' Errors end in a generic message box.
     ''' </summary>
     Private Sub pideMapa()
+        If Me.InvokeRequired Then
+            ' Started on the map-request thread (Hiloaux): the request, its windows and the save dialog
+            ' run on the window's own thread.
+            Me.Invoke(New MethodInvoker(AddressOf pideMapa))
+            Exit Sub
+        End If
         Dim ventana As New VentanaEmergente
         ventana.Visible = True
         ventana.TopMost = True

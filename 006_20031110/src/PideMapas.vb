@@ -40,8 +40,8 @@ Public Class PideMapas
         especificador.Options = New MPNet.MapOptions
         especificador.Options.Format = New MPNet.ImageFormat
         Dim conf As ConfTotalSingleton = ConfTotalSingleton.GetInstance()
-        especificador.Options.Format.Height = conf.Tam_mapx
-        especificador.Options.Format.Width = conf.Tam_mapy
+        especificador.Options.Format.Height = conf.Tam_mapy
+        especificador.Options.Format.Width = conf.Tam_mapx
         especificador.Options.Style = MPNet.MapStyle.Terrain
         especificador.Options.FontSize = MPNet.MapFontSize.Smallest
         especificador.Options.ReturnType = MPNet.MapReturnType.ReturnImage
@@ -63,12 +63,12 @@ Public Class PideMapas
 
         Form1.factorZoom = 1.0
         ' The model is lat = A*x + B*y + C and lon = D*x + E*y + F; with A and E zero, latitude
-        ' follows Y only and longitude follows X only. E.g. Tam_mapx 500 with corner latitudes
+        ' follows Y only and longitude follows X only. E.g. Tam_mapy 500 with corner latitudes
         ' 41.0 and 40.5 gives B = -0.001 per pixel.
-        fr.FixGPS.B = (latLongs(0).Latitude - latLongs(1).Latitude) / (0 - conf.Tam_mapx)
+        fr.FixGPS.B = (latLongs(0).Latitude - latLongs(1).Latitude) / (0 - conf.Tam_mapy)
         fr.FixGPS.C = latLongs(0).Latitude
         fr.FixGPS.A = 0
-        fr.FixGPS.D = (latLongs(0).Longitude - latLongs(1).Longitude) / (0 - conf.Tam_mapy)
+        fr.FixGPS.D = (latLongs(0).Longitude - latLongs(1).Longitude) / (0 - conf.Tam_mapx)
         fr.FixGPS.F = latLongs(0).Longitude
         fr.FixGPS.E = 0
 

@@ -240,14 +240,14 @@ Public Class VControlF3
             ' Converts the pixel corners (0,0) and (Tam_mapx,Tam_mapy) through the current view.
             ' Any failure here, including an empty VistaCentral(0), ends in the Catch below.
             vlips = Me.renderService.ConvertToLatLong(pp, Me.VistaCentral(0), conf_singleton.Tam_mapx, conf_singleton.Tam_mapy)
-            ' The value stored is the latitude change per pixel of Tam_mapx. With corner latitudes
-            ' 40.5 and 40.4 and Tam_mapx 1000: (40.5 - 40.4) / -1000 = -0.0001.
-            Me.frPral.FixGPS.B = (vlips(0).Latitude - vlips(1).Latitude) / (-conf_singleton.Tam_mapx)
+            ' The value stored is the latitude change per pixel of Tam_mapy. With corner latitudes
+            ' 40.5 and 40.4 and Tam_mapy 1000: (40.5 - 40.4) / -1000 = -0.0001.
+            Me.frPral.FixGPS.B = (vlips(0).Latitude - vlips(1).Latitude) / (-conf_singleton.Tam_mapy)
             Me.frPral.FixGPS.C = vlips(0).Latitude
             Me.frPral.FixGPS.A = 0.0
-            ' Same form for longitude over Tam_mapy. With corners -3.8 and -3.6 and Tam_mapy 1000:
+            ' Same form for longitude over Tam_mapx. With corners -3.8 and -3.6 and Tam_mapx 1000:
             ' (-3.8 - -3.6) / -1000 = 0.0002.
-            Me.frPral.FixGPS.D = (vlips(0).Longitude - vlips(1).Longitude) / (-conf_singleton.Tam_mapy)
+            Me.frPral.FixGPS.D = (vlips(0).Longitude - vlips(1).Longitude) / (-conf_singleton.Tam_mapx)
             Me.frPral.FixGPS.F = vlips(0).Longitude
             Me.frPral.FixGPS.E = 0.0
             Me.frPral.FixGPS.proyc = "Lat/Lon"
@@ -257,10 +257,10 @@ Public Class VControlF3
             Me.frPral.FixGPS.y1 = 0.0
             Me.frPral.FixGPS.lat1 = vlips(0).Latitude
             Me.frPral.FixGPS.lon1 = vlips(0).Longitude
-            Me.frPral.FixGPS.x1 = conf_singleton.Tam_mapx
-            Me.frPral.FixGPS.y1 = conf_singleton.Tam_mapy
-            Me.frPral.FixGPS.lat1 = vlips(1).Latitude
-            Me.frPral.FixGPS.lon1 = vlips(1).Longitude
+            Me.frPral.FixGPS.x2 = conf_singleton.Tam_mapx
+            Me.frPral.FixGPS.y2 = conf_singleton.Tam_mapy
+            Me.frPral.FixGPS.lat2 = vlips(1).Latitude
+            Me.frPral.FixGPS.lon2 = vlips(1).Longitude
 
             ' Hand the rendered map to bm before clearing Image. Reversing these two lines would
             ' store Nothing.
