@@ -114,7 +114,7 @@ def xml_text(body):
     """The request as text, without the references to control characters (XML 1.0 forbids them;
     .NET writes them for a key read from a binary file, and its servers read them)."""
     return re.sub(r"&#(x0*[0-8bBcCeEfF]|x0*1[0-9a-fA-F]|0*[0-8]|0*1[1245-9]|0*2[0-9]|0*3[01]);",
-                  "", body.decode("utf-8"))
+                  "", body.decode("utf-8-sig"))
 
 
 def soap_call(body):
@@ -247,7 +247,7 @@ def find_results(found):
 
 def mappoint_find(req, query, body):
     method, _ = soap_call(body)
-    spec = child(ET.fromstring(body).find("{%s}Body" % SOAP_ENV)[0], "specification")
+    spec = child(ET.fromstring(xml_text(body)).find("{%s}Body" % SOAP_ENV)[0], "specification")
     found = []
     if method == "Find":
         wanted = fold(text(spec, "InputPlace"))
@@ -315,7 +315,7 @@ def view_to_latlong(view, width, height):
 
 def mappoint_render(req, query, body):
     method = (req.headers.get("SOAPAction") or "").strip('"').rsplit("/", 1)[-1]
-    parts = {local(e): e for e in ET.fromstring(body).find("{%s}Body" % SOAP_ENV)}
+    parts = {local(e): e for e in ET.fromstring(xml_text(body)).find("{%s}Body" % SOAP_ENV)}
     if method == "GetMap":
         spec = parts["specification"]
         form = child(child(spec, "Options"), "Format")

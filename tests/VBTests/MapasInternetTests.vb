@@ -35,6 +35,7 @@ Public Class MapasInternetTests
             conf.Tam_mapx = x : conf.Tam_mapy = y
             psi.Arguments &= " --stop"
             Process.Start(psi).WaitForExit()
+            Directory.Delete(psi.EnvironmentVariables("STANDINS_DIR"), True)
         End Try
     End Sub
 
