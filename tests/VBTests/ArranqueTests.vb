@@ -5,8 +5,8 @@ Imports _20031110
 ' J08: the main window opens behind the splash with the shipped data files and settings.
 Public Class ArranqueTests
 
-    ' What the splash does before "Iniciar": es-ES culture, and the data files written beside the
-    ' program from the embedded copies.
+    ' What the splash does before "Iniciar": es-ES culture, the data files written beside the
+    ' program from the embedded copies, and the start of the session.
     Friend Shared Sub DetrasDelSplash()
         Dim cultura As New CultureInfo("es-ES", True)
         cultura.NumberFormat.NumberDecimalSeparator = ","
@@ -14,6 +14,8 @@ Public Class ArranqueTests
         Thread.CurrentThread.CurrentCulture = cultura
         Dim splash As New SplashScreen
         splash.Dispose()
+        ' The splash's Load starts the 30 minutes of a trial session here.
+        SplashScreen.tiempo = Environment.TickCount
     End Sub
 
     <Fact>
