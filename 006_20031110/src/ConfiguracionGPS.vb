@@ -53,6 +53,7 @@ Public Class ConfiguracionGPS
 
         ' Pestaña Propiedades: colores, grosor de la línea NMEA y tamaño de los mapas en blanco
         Label4.Text = "Color línea NMEA"
+        Label4.SetBounds(16, 26, 128, 16)
         Fila(TabPage2, "", BtColorNMEA, 24)
         Fila(TabPage2, "Grosor línea NMEA", NumGrosor, 56)
         Fila(TabPage2, "Color de las rutas", BtColorRutas, 88)
@@ -102,8 +103,8 @@ Public Class ConfiguracionGPS
         If filtro IsNot Nothing Then
             Dim bt As New Button
             bt.Text = "..."
-            bt.Location = New Point(364, y)
-            bt.Size = New Size(32, 21)
+            bt.Location = New Point(364, y - 1)
+            bt.Size = New Size(40, 24)
             AddHandler bt.Click, Sub(s As Object, e As EventArgs) EligeArchivo(CType(c, TextBox), filtro)
             pagina.Controls.Add(bt)
         End If

@@ -20,16 +20,16 @@ Public Class VOpcionesInicio
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.ClientSize = New System.Drawing.Size(360, 104)
+        Me.ClientSize = New System.Drawing.Size(396, 104)
         Label1.Text = "La clave introducida no es válida. ¿Qué desea hacer?"
-        Label1.SetBounds(12, 16, 336, 32)
+        Label1.SetBounds(12, 16, 372, 32)
         BtOtraClave.Text = "Escribir otra clave"
-        BtOtraClave.SetBounds(12, 64, 108, 28)
+        BtOtraClave.SetBounds(12, 64, 120, 28)
         BtEvaluacion.Text = "Seguir evaluando"
-        BtEvaluacion.SetBounds(126, 64, 108, 28)
+        BtEvaluacion.SetBounds(138, 64, 120, 28)
         BtEvaluacion.DialogResult = System.Windows.Forms.DialogResult.Cancel
         BtSalir.Text = "Salir"
-        BtSalir.SetBounds(240, 64, 108, 28)
+        BtSalir.SetBounds(264, 64, 120, 28)
         Me.Controls.AddRange(New Control() {Label1, BtOtraClave, BtEvaluacion, BtSalir})
         Me.CancelButton = BtEvaluacion
     End Sub
