@@ -12,6 +12,10 @@ mkdir -p "$STANDINS_DIR"
 STANDINS_DIR="$(cd "$STANDINS_DIR" && pwd)"
 env_file="$STANDINS_DIR/standins.env"
 
+if [ -f "$env_file" ]; then  # FTP stand-in: stop the one started before
+  pid=$(sed -n 's/^export FTP_STANDIN_PID=//p' "$env_file")
+  [ -n "$pid" ] && kill "$pid" 2>/dev/null || true
+fi
 if [ -f "$env_file" ]; then  # stop the ones started before
   pid=$(sed -n 's/^export HTTP_STANDIN_PID=//p' "$env_file")
   [ -n "$pid" ] && kill "$pid" 2>/dev/null || true
@@ -35,4 +39,23 @@ export HTTP_STANDIN_PID=$pid
 export http_proxy=http://127.0.0.1:$port
 export no_proxy=127.0.0.1,localhost
 END
+
+# FTP stand-in: Debian's FTP server (python3-pyftpdlib) on 127.0.0.1 port 21, with the account
+# and folder the ServicioFTP store names ($STANDINS_DIR/servicioftp.json, first copied from
+# stubs/data/servicioftp.json: ftp_usuario, ftp_password, ftp_carpeta under $STANDINS_DIR).
+store="$STANDINS_DIR/servicioftp.json"
+[ -f "$store" ] || cp "$here/data/servicioftp.json" "$store"
+read -r ftp_user ftp_pass ftp_dir < <(/usr/bin/python3 -c 'import json, sys
+s = json.load(open(sys.argv[1])); s.update(json.load(open(sys.argv[2])))  # a store older than these keys
+print(s["ftp_usuario"], s["ftp_password"], s["ftp_carpeta"])' "$here/data/servicioftp.json" "$store")
+mkdir -p "$STANDINS_DIR/$ftp_dir"
+nohup /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 21 -w -d "$STANDINS_DIR/$ftp_dir" \
+  -u "$ftp_user" -P "$ftp_pass" >"$STANDINS_DIR/ftp_standin.log" 2>&1 </dev/null &
+ftp_pid=$!
+for _ in $(seq 100); do
+  kill -0 "$ftp_pid" 2>/dev/null || { cat "$STANDINS_DIR/ftp_standin.log" >&2; break; }
+  (exec 3<>/dev/tcp/127.0.0.1/21) 2>/dev/null && break
+  sleep 0.1
+done
+echo "export FTP_STANDIN_PID=$ftp_pid" >>"$env_file"
 cat "$env_file"

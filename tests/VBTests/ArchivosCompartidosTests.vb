@@ -1,0 +1,147 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Linq
+Imports System.Net
+Imports System.Reflection
+Imports _20031110
+
+' J43: a data file sent with SubeFTP and fetched back through "Obtiene archivos" (VArchivosFTP),
+' over the ftp class, against the stand-ins of stubs/start-standins.sh (HTTP stand-in for
+' ServicioFTP, Debian's FTP server on 127.0.0.1:21).
+Public Class ArchivosCompartidosTests
+    Implements IClassFixture(Of ArchivosCompartidosTests.StandIns)
+
+    Public Class StandIns
+        Implements IDisposable
+        Public ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "standins-" & Guid.NewGuid().ToString())
+        Public ReadOnly Script As String
+        Public ReadOnly Port As Integer
+
+        Public Sub New()
+            Dim raiz As String = AppDomain.CurrentDomain.BaseDirectory
+            Do While Not File.Exists(Path.Combine(raiz, "stubs", "start-standins.sh"))
+                raiz = Path.GetDirectoryName(raiz.TrimEnd("/"c))
+            Loop
+            Script = Path.Combine(raiz, "stubs", "start-standins.sh")
+            Ejecuta("")
+            For Each l As String In File.ReadAllLines(Path.Combine(Dir, "standins.env"))
+                If l.StartsWith("export HTTP_STANDIN_PORT=") Then Port = Integer.Parse(l.Split("="c)(1))
+            Next
+        End Sub
+
+        Private Sub Ejecuta(ByVal args As String)
+            Dim psi As New ProcessStartInfo("/bin/bash", """" & Script & """ " & args) With {.UseShellExecute = False}
+            psi.EnvironmentVariables("STANDINS_DIR") = Dir
+            Dim p As Process = Process.Start(psi)
+            p.WaitForExit(30000)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Ejecuta("--stop")
+            Directory.Delete(Dir, True)
+        End Sub
+    End Class
+
+    Private ReadOnly servidores As StandIns
+    Private avisos As New List(Of String)
+
+    Public Sub New(ByVal s As StandIns)
+        servidores = s
+        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & s.Port)
+        ArranqueTests.DetrasDelSplash()
+        ' The splash writes Propiedades.xml beside the test host only when it is absent: one
+        ' written by an older build gets the FTP setting of the shipped copy.
+        Dim props As String = Path.Combine(Application.StartupPath, "Propiedades.xml")
+        Dim doc As New Xml.XmlDocument()
+        doc.Load(props)
+        If doc.SelectSingleNode("/raiz/ftp") Is Nothing Then
+            Dim enviado As New Xml.XmlDocument()
+            enviado.Load(GetType(Form1).Assembly.GetManifestResourceStream("_20031110.Propiedades.xml"))
+            doc.DocumentElement.AppendChild(doc.ImportNode(enviado.SelectSingleNode("/raiz/ftp"), True))
+            doc.Save(props)
+        End If
+    End Sub
+
+    Private Shared Function Miembro(ByVal o As Object, ByVal nombre As String) As Object
+        Return o.GetType().GetProperty(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o, Nothing)
+    End Function
+
+    ' Runs the call with a timer that closes each message box (a form of this thread) from inside
+    ' its modal loop and keeps its text.
+    Private Sub CerrandoAvisos(ByVal llamada As Action)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each o As Form In Application.OpenForms
+                                   If Not (TypeOf o Is Form1 OrElse TypeOf o Is SubeFTP OrElse TypeOf o Is VArchivosFTP) Then
+                                       avisos.Add(CStr(o.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)))
+                                       o.Close()
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        llamada()
+        t.Dispose()
+    End Sub
+
+    Private Function Envia(ByVal f As Form1, ByVal archivo As String) As SubeFTP
+        GetType(Form1).GetMethod("SubeArchivoFTP", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+        Dim sube As SubeFTP = Application.OpenForms.OfType(Of SubeFTP)().Last()
+        CType(Miembro(sube, "TxArchivo"), TextBox).Text = archivo
+        CType(Miembro(sube, "CbGrupo"), ComboBox).SelectedItem = "Senderismo"
+        CType(Miembro(sube, "TxDescripcion"), TextBox).Text = "Faros de la costa"
+        CerrandoAvisos(Sub() CType(Miembro(sube, "BtEnviar"), Button).PerformClick())
+        Return sube
+    End Function
+
+    <Fact>
+    Public Sub UnArchivoDeWaypointsEnviadoSeObtieneYSeCargaEnElPrograma()
+        Dim archivo As String = Path.Combine(Path.GetTempPath(), "Faros" & Guid.NewGuid().ToString("N") & ".wyp")
+        File.WriteAllText(archivo, "<?xml version=""1.0"" encoding=""utf-8""?><raiz><Carpeta name=""Faros""><Waypoint><nombre>Hércules</nombre>" &
+                          "<latitud>43,386</latitud><longitud>-8,406</longitud><altura>57</altura><descripcion>faro</descripcion>" &
+                          "<datum>WGS 1984(Global Definition)</datum><enlace></enlace></Waypoint></Carpeta></raiz>")
+        Dim f As New Form1
+        f.Show()
+        Dim sube As SubeFTP = Envia(f, archivo)
+        Assert.True(sube.IsDisposed)
+        Assert.Equal(File.ReadAllBytes(archivo), File.ReadAllBytes(Path.Combine(servidores.Dir, "ftp", Path.GetFileName(archivo))))
+
+        GetType(Form1).GetMethod("BajaArchivosFTP", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+        Dim ventana As VArchivosFTP = Application.OpenForms.OfType(Of VArchivosFTP)().Last()
+        Dim tabla As DataGridView = CType(Miembro(ventana, "GridWp"), DataGridView)
+        Dim fila As DataGridViewRow = tabla.Rows.Cast(Of DataGridViewRow)().Single(Function(r) r.Cells("Nombre").Value.Equals(Path.GetFileName(archivo)))
+        Assert.Equal("Senderismo", fila.Cells("Grupo").Value)
+        Assert.Equal("Faros de la costa", fila.Cells("Descripción").Value)
+        Dim pulsa As MethodInfo = GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance)
+        CerrandoAvisos(Sub() pulsa.Invoke(tabla, New Object() {New DataGridViewCellEventArgs(tabla.Columns("Boton").Index, fila.Index)}))
+
+        Dim carpeta As CarpetasWp = Form1.TodasCarpetas.Cast(Of CarpetasWp)().Last()
+        Assert.Equal("Faros", carpeta.Nombre)
+        Dim wp As Waypoint = CType(carpeta.loswp(0), Waypoint)
+        Assert.Equal("Hércules", wp.Nombre)
+        Assert.Equal(43.386, wp.Latitud, 6)
+        ventana.Dispose()
+        f.Hide()
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub UnaContrasenaFTPErroneaDaElAvisoDeLaClaseFtp()
+        Dim store As String = Path.Combine(servidores.Dir, "servicioftp.json")
+        Dim original As String = File.ReadAllText(store)
+        File.WriteAllText(store, original.Replace("""ftp_password"": ""zallalia""", """ftp_password"": ""otra"""))
+        Try
+            Dim archivo As String = Path.Combine(Path.GetTempPath(), "Mal" & Guid.NewGuid().ToString("N") & ".wyp")
+            File.WriteAllText(archivo, "<raiz/>")
+            Dim f As New Form1
+            Dim sube As SubeFTP = Envia(f, archivo)
+            Assert.Equal(New String() {"Falló la conexión: Usuario/Contraseña no autenticados"}, avisos.ToArray())
+            Assert.False(sube.IsDisposed)
+            Assert.False(File.Exists(Path.Combine(servidores.Dir, "ftp", Path.GetFileName(archivo))))
+            sube.Dispose()
+            f.Dispose()
+        Finally
+            File.WriteAllText(store, original)
+        End Try
+    End Sub
+End Class
