@@ -49,17 +49,6 @@ Public Class ArchivosCompartidosTests
         servidores = s
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & s.Port)
         ArranqueTests.DetrasDelSplash()
-        ' The splash writes Propiedades.xml beside the test host only when it is absent: one
-        ' written by an older build gets the FTP setting of the shipped copy.
-        Dim props As String = Path.Combine(Application.StartupPath, "Propiedades.xml")
-        Dim doc As New Xml.XmlDocument()
-        doc.Load(props)
-        If doc.SelectSingleNode("/raiz/ftp") Is Nothing Then
-            Dim enviado As New Xml.XmlDocument()
-            enviado.Load(GetType(Form1).Assembly.GetManifestResourceStream("_20031110.Propiedades.xml"))
-            doc.DocumentElement.AppendChild(doc.ImportNode(enviado.SelectSingleNode("/raiz/ftp"), True))
-            doc.Save(props)
-        End If
     End Sub
 
     Private Shared Function Miembro(ByVal o As Object, ByVal nombre As String) As Object

@@ -12,6 +12,10 @@ Public Class ArranqueTests
         cultura.NumberFormat.NumberDecimalSeparator = ","
         cultura.NumberFormat.NumberGroupSeparator = "."
         Thread.CurrentThread.CurrentCulture = cultura
+        ' The test host's folder outlives the run: start from the shipped files, as on a first run.
+        For Each nombre As String In New String() {"Propiedades.xml", "Waypoints.wyp", "Rutas.rut", "Tracks.trk"}
+            IO.File.Delete(IO.Path.Combine(Application.StartupPath, nombre))
+        Next
         Dim splash As New SplashScreen
         splash.Dispose()
         ' The splash's Load starts the 30 minutes of a trial session here.
