@@ -167,7 +167,7 @@ Partial Public Class Form1
         ' case too, including closing the serial port.
         If SplashScreen.nodemo = False Then
             MsgBox("Esta utilizando una versión de prueba del producto Zallalia Map ", MsgBoxStyle.Information, Application.ProductName)
-            System.Diagnostics.Process.Start("http://www.mapsoft.example/")
+            System.Diagnostics.Process.Start("xdg-open", "http://www.mapsoft.example/")
             Application.Exit()
         End If
         ok = True
@@ -775,7 +775,7 @@ Partial Public Class Form1
 
     Private Sub MenuButtonItem21_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuButtonItem21.Activate
         Dim proceso As New Diagnostics.Process
-        proceso.Start(Application.StartupPath + "/zallalia2.0.hlp")
+        proceso.Start("xdg-open", Application.StartupPath + "/zallalia2.0.hlp")
     End Sub
 
 
@@ -807,7 +807,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub MenuButtonItem23_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuButtonItem23.Activate
-        System.Diagnostics.Process.Start("http://www.mapsoft.example/asesoria.asp")
+        System.Diagnostics.Process.Start("xdg-open", "http://www.mapsoft.example/asesoria.asp")
     End Sub
 
     Private Sub MenuButtonItem24_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuButtonItem24.Activate

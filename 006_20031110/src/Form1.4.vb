@@ -1384,7 +1384,6 @@ Partial Public Class Form1
         Me.Controls.Add(Me.bottomSandBarDock)
         Me.Controls.Add(Me.topSandBarDock)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
-        Me.IsMdiContainer = True
         Me.Name = "Form1"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Zallalia 2.0"

@@ -36,7 +36,16 @@ namespace TD.SandBar
         public Icon Icon
         {
             get { return icon; }
-            set { icon = value; IconBitmap = value == null ? null : value.ToBitmap(); Changed(); }
+            set { icon = value; IconBitmap = value == null ? null : Shown(value.ToBitmap()); Changed(); }
+        }
+
+        /// <summary>A placeholder icon (missing art) with no visible pixel counts as none.</summary>
+        private static Bitmap Shown(Bitmap b)
+        {
+            for (int y = 0; y < b.Height; y++)
+                for (int x = 0; x < b.Width; x++)
+                    if (b.GetPixel(x, y).A != 0) return b;
+            return null;
         }
 
         public Size IconSize { get { return iconSize; } set { iconSize = value; Changed(); } }

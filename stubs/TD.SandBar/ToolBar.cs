@@ -75,11 +75,24 @@ namespace TD.SandBar
             return null;
         }
 
+        /// <summary>The item's text; an item with neither icon nor text shows its tooltip, wrapped.</summary>
+        private string LabelOf(ToolbarItemBase item, Image img, out TextFormatFlags wrap)
+        {
+            wrap = TextFormatFlags.Left;
+            if (item.Text.Length > 0 || img != null || item.ToolTipText == null) return item.Text;
+            wrap = TextFormatFlags.WordBreak | TextFormatFlags.HorizontalCenter;
+            return item.ToolTipText;
+        }
+
         private Size ContentSize(ToolbarItemBase item)
         {
             Size img;
-            if (ImageOf(item, out img) == null) img = Size.Empty;
-            Size txt = item.Text.Length == 0 ? Size.Empty : TextRenderer.MeasureText(item.Text, Font);
+            TextFormatFlags wrap;
+            Image image = ImageOf(item, out img);
+            string label = LabelOf(item, image, out wrap);
+            if (image == null) img = Size.Empty;
+            Size txt = label.Length == 0 ? Size.Empty : wrap == TextFormatFlags.Left ? TextRenderer.MeasureText(label, Font)
+                : TextRenderer.MeasureText(label, Font, new Size(Vertical ? Width - 12 - 2 * Border : 64, 0), wrap);
             int gap = img.Width > 0 && txt.Width > 0 ? 4 : 0;
             return new Size(Math.Max(img.Width + gap + txt.Width, 8), Math.Max(Math.Max(img.Height, txt.Height), 8));
         }
@@ -170,9 +183,11 @@ namespace TD.SandBar
                     }
                 x += imgSize.Width + 4;
             }
-            if (item.Text.Length > 0)
-                TextRenderer.DrawText(g, item.Text, Font, new Rectangle(x, r.Y, r.Right - x, r.Height),
-                    item.Enabled ? ForeColor : SystemColors.GrayText, TextFormatFlags.Left | TextFormatFlags.VerticalCenter);
+            TextFormatFlags wrap;
+            string label = LabelOf(item, img, out wrap);
+            if (label.Length > 0)
+                TextRenderer.DrawText(g, label, Font, new Rectangle(x, r.Y, wrap == TextFormatFlags.Left ? r.Right - x : c.Width, r.Height),
+                    item.Enabled ? ForeColor : SystemColors.GrayText, wrap | TextFormatFlags.VerticalCenter);
         }
 
         protected override void OnMouseMove(MouseEventArgs e)

@@ -5,9 +5,10 @@ Imports _20031110
 ' J08: the main window opens behind the splash with the shipped data files and settings.
 Public Class ArranqueTests
 
-    ' What the splash does before "Iniciar": es-ES culture, and the data files written beside the
-    ' program from the embedded copies.
+    ' What the splash does before "Iniciar": es-ES culture, the data files written beside the
+    ' program from the embedded copies, and the start of the session's 30 minutes (tiempo).
     Friend Shared Sub DetrasDelSplash()
+        SplashScreen.tiempo = Environment.TickCount
         Dim cultura As New CultureInfo("es-ES", True)
         cultura.NumberFormat.NumberDecimalSeparator = ","
         cultura.NumberFormat.NumberGroupSeparator = "."
