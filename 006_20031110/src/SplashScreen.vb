@@ -117,7 +117,7 @@ Public Class SplashScreen
         Culture.NumberFormat.NumberGroupSeparator = "."
         Culture.NumberFormat.PercentDecimalSeparator = ","
         Culture.NumberFormat.PercentGroupSeparator = "."
-        Application.CurrentCulture = Culture
+        Thread.CurrentThread.CurrentCulture = Culture
 
         Try
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\Explorer\FileExts\.RUT")
