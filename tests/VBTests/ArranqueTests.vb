@@ -6,8 +6,9 @@ Imports _20031110
 Public Class ArranqueTests
 
     ' What the splash does before "Iniciar": es-ES culture, the data files written beside the
-    ' program from the embedded copies, and the start of the session.
+    ' program from the embedded copies, and the start of the session's 30 minutes (tiempo).
     Friend Shared Sub DetrasDelSplash()
+        SplashScreen.tiempo = Environment.TickCount
         Dim cultura As New CultureInfo("es-ES", True)
         cultura.NumberFormat.NumberDecimalSeparator = ","
         cultura.NumberFormat.NumberGroupSeparator = "."
@@ -18,8 +19,10 @@ Public Class ArranqueTests
         Next
         Dim splash As New SplashScreen
         splash.Dispose()
-        ' The splash's Load starts the 30 minutes of a trial session here.
-        SplashScreen.tiempo = Environment.TickCount
+        ' A new process starts with no folders loaded.
+        Form1.TodasCarpetas.Clear()
+        Form1.TodasCarpRt.Clear()
+        Form1.TodasCarpTr.Clear()
     End Sub
 
     <Fact>
