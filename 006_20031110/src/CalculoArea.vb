@@ -86,6 +86,7 @@ Partial Public Class CalculoArea
         Form1.PtosArea.Clear()
         fpral.MapaGrande.Refresh()
         Me.Hide()
+        e.Cancel = True
 
     End Sub
 

@@ -102,7 +102,7 @@ Partial Public Class FGeorrDelOzi
                     largo3 = -largo3
                 End If
                 lado3 = (Double.Parse(TBLonMin3.Text) / (0.6) / 100) + (Double.Parse(TBLonGr3.Text))
-                If CBLon1.SelectedIndex = 1 Then
+                If CBLon3.SelectedIndex = 1 Then
                     lado3 = -lado3
                 End If
             End If
@@ -112,27 +112,27 @@ Partial Public Class FGeorrDelOzi
                     largo4 = -largo4
                 End If
                 lado4 = (Double.Parse(TBLonMin4.Text) / (0.6) / 100) + (Double.Parse(TBLonGr4.Text))
-                If CBLon1.SelectedIndex = 1 Then
+                If CBLon4.SelectedIndex = 1 Then
                     lado4 = -lado4
                 End If
             End If
             If numptos > 4 Then
                 largo5 = (Double.Parse(TBLatMin5.Text) / (0.6) / 100) + (Double.Parse(TBLatGr5.Text))
-                If CBLat4.SelectedIndex = 1 Then
+                If CBLat5.SelectedIndex = 1 Then
                     largo5 = -largo5
                 End If
                 lado5 = (Double.Parse(TBLonMin5.Text) / (0.6) / 100) + (Double.Parse(TBLonGr5.Text))
-                If CBLon1.SelectedIndex = 1 Then
+                If CBLon5.SelectedIndex = 1 Then
                     lado5 = -lado5
                 End If
             End If
             If numptos > 5 Then
                 largo6 = (Double.Parse(TBLatMin6.Text) / (0.6) / 100) + (Double.Parse(TBLatGr6.Text))
-                If CBLat4.SelectedIndex = 1 Then
+                If CBLat6.SelectedIndex = 1 Then
                     largo6 = -largo6
                 End If
                 lado6 = (Double.Parse(TBLonMin6.Text) / (0.6) / 100) + (Double.Parse(TBLonGr6.Text))
-                If CBLon1.SelectedIndex = 1 Then
+                If CBLon6.SelectedIndex = 1 Then
                     lado6 = -lado6
                 End If
             End If

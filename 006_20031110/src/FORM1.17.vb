@@ -28,9 +28,9 @@ Partial Public Class Form1: Inherits System.Windows.Forms.Form
         If FixGPS.proyc.Equals("Lat/Lon") Then
             Dim geografica1 As New geografica
             geografica1.Datum = datumActual
-            ' For Lat/Lon maps the value held in UTMx is the latitude and UTMy the longitude.
-            geografica1.latitud = nuevoPunto.UTMx
-            geografica1.longitud = nuevoPunto.UTMy
+            ' For Lat/Lon maps the value held in UTMy is the latitude and UTMx the longitude.
+            geografica1.latitud = nuevoPunto.UTMy
+            geografica1.longitud = nuevoPunto.UTMx
             Dim utm1 As New utm
             ' Every point is projected into zone zonaArea, so all points share one grid before the
             ' area is summed.

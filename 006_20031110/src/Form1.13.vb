@@ -258,6 +258,8 @@ Partial Public Class Form1
                 FrameGeorr.TBUTMY6.Text = FixGPS.lat6
             End If
         End If
+        ' The points were written in degrees and minutes, so that entry format is chosen.
+        FrameGeorr.RadioButton2.Checked = True
         ' Shown modally with this form as owner. Nothing is read back from the dialog here.
         FrameGeorr.ShowDialog(Me)
     End Sub
@@ -268,8 +270,13 @@ Partial Public Class Form1
 
     Private Sub MenuButtonItem2_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuButtonItem2.Activate
         Dim Conf As ConfTotalSingleton = ConfTotalSingleton.GetInstance
-        ' Reopens the map path stored as the last one in the shared configuration.
-        Abre_mapa(Conf.ultimo_mapa)
+        ' Reopens the map path stored as the last one in the shared configuration; a .map is
+        ' imported again.
+        If Conf.ultimo_mapa.EndsWith(".map") Then
+            abre_map_Zallalia(Conf.ultimo_mapa)
+        Else
+            Abre_mapa(Conf.ultimo_mapa)
+        End If
     End Sub
 
     Private Sub MenuButtonItem3_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuButtonItem3.Activate

@@ -76,7 +76,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub abre_map_Zallalia()
+    Private Sub abre_map_Zallalia(Optional ByVal fichero As String = Nothing)
         Dim ConfTotal As ConfTotalSingleton = ConfTotalSingleton.GetInstance
         Dim opendlg As New OpenFileDialog()
         With opendlg
@@ -86,7 +86,8 @@ Partial Public Class Form1
             .FilterIndex = 1
         End With
 
-        If opendlg.ShowDialog = DialogResult.OK Then
+        If fichero IsNot Nothing Then opendlg.FileName = fichero
+        If fichero IsNot Nothing OrElse opendlg.ShowDialog = DialogResult.OK Then
             Me.Cursor = Cursors.WaitCursor
             ' Files ending in ".map" take the OziExplorer path. All other files are read as the
             ' program's own format.

@@ -360,7 +360,7 @@ Partial Public Class FrameGeorr
         guardatodo()
     End Sub
     ''' <summary>
-    ''' Converts the UTM entries of points 1 to 4 into degrees, minutes and hemisphere. It uses the
+    ''' Converts the UTM entries of points 1 to 6 into degrees, minutes and hemisphere. It uses the
     ''' single datum chosen in Combo_Datum for every point.
     ''' </summary>
     Private Sub CambideUTM()
@@ -376,13 +376,16 @@ Partial Public Class FrameGeorr
             Dim dm As GM
             ' The count stops at the first point whose pixel position is missing. Example: points
             ' 1, 2 and 4 clicked but point 3 empty gives numptos = 2, so point 4 is not converted.
-            ' The count never exceeds 4, so points 5 and 6 are not converted here.
             If TBX3.Text.Equals("") Or TBY3.Text.Equals("") Then
                 numptos = 2
             ElseIf TBX4.Text.Equals("") Or TBY4.Text.Equals("") Then
                 numptos = 3
-            Else
+            ElseIf TBX5.Text.Equals("") Or TBY5.Text.Equals("") Then
                 numptos = 4
+            ElseIf TBX6.Text.Equals("") Or TBY6.Text.Equals("") Then
+                numptos = 5
+            Else
+                numptos = 6
             End If
             ' Index 0 of each CBUtm combo means the northern half; any other index means southern.
             If Me.CBUtm1.SelectedIndex = 0 Then
@@ -515,6 +518,68 @@ Partial Public Class FrameGeorr
                 dm.metoGrados(g.longitud)
                 TBLonGr4.Text = dm.grados
                 TBLonMin4.Text = dm.minutos
+            End If
+            If numptos > 4 Then
+                If Me.CBUtm5.SelectedIndex = 0 Then
+                    u.norte = True
+                Else
+                    u.norte = False
+                End If
+                u.Datum = lista.Lista(Me.Combo_Datum.SelectedIndex)
+                u.x = Double.Parse(TBUTMX5.Text)
+                u.y = Double.Parse(TBUTMY5.Text)
+                u.zona = Integer.Parse(TBZona5.Text)
+                g = u.dame_geografica()
+                If g.latitud < 0 Then
+                    CBLat5.SelectedIndex = 1
+                    g.latitud = -g.latitud
+                Else
+                    CBLat5.SelectedIndex = 0
+
+                End If
+                If g.longitud < 0 Then
+                    CBLon5.SelectedIndex = 1
+                    g.longitud = -g.longitud
+                Else
+                    CBLon5.SelectedIndex = 0
+                End If
+                dm.metoGrados(g.latitud)
+                TBLatGr5.Text = dm.grados
+                TBLatMin5.Text = dm.minutos
+                dm.metoGrados(g.longitud)
+                TBLonGr5.Text = dm.grados
+                TBLonMin5.Text = dm.minutos
+            End If
+            If numptos > 5 Then
+                If Me.CBUtm6.SelectedIndex = 0 Then
+                    u.norte = True
+                Else
+                    u.norte = False
+                End If
+                u.Datum = lista.Lista(Me.Combo_Datum.SelectedIndex)
+                u.x = Double.Parse(TBUTMX6.Text)
+                u.y = Double.Parse(TBUTMY6.Text)
+                u.zona = Integer.Parse(TBZona6.Text)
+                g = u.dame_geografica()
+                If g.latitud < 0 Then
+                    CBLat6.SelectedIndex = 1
+                    g.latitud = -g.latitud
+                Else
+                    CBLat6.SelectedIndex = 0
+
+                End If
+                If g.longitud < 0 Then
+                    CBLon6.SelectedIndex = 1
+                    g.longitud = -g.longitud
+                Else
+                    CBLon6.SelectedIndex = 0
+                End If
+                dm.metoGrados(g.latitud)
+                TBLatGr6.Text = dm.grados
+                TBLatMin6.Text = dm.minutos
+                dm.metoGrados(g.longitud)
+                TBLonGr6.Text = dm.grados
+                TBLonMin6.Text = dm.minutos
             End If
         End If
     End Sub

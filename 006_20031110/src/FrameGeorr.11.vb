@@ -115,7 +115,7 @@ Partial Public Class FrameGeorr
 
                 lont3 = Double.Parse(TBLonMin3.Text) / 0.6 / 100 + Double.Parse(TBLonGr3.Text)
 
-                If CBLon1.SelectedIndex = 1 Then lont3 = -lont3
+                If CBLon3.SelectedIndex = 1 Then lont3 = -lont3
             End If
             If numptos > 3 Then
                 latmin4 = Double.Parse(TBLatMin4.Text) / 0.6 / 100 + Double.Parse(TBLatGr4.Text)
@@ -124,25 +124,25 @@ Partial Public Class FrameGeorr
 
                 lont4 = Double.Parse(TBLonMin4.Text) / 0.6 / 100 + Double.Parse(TBLonGr4.Text)
 
-                If CBLon1.SelectedIndex = 1 Then lont4 = -lont4
+                If CBLon4.SelectedIndex = 1 Then lont4 = -lont4
             End If
             If numptos > 4 Then
                 latmin5 = Double.Parse(TBLatMin5.Text) / 0.6 / 100 + Double.Parse(TBLatGr5.Text)
 
-                If CBLat4.SelectedIndex = 1 Then latmin5 = -latmin5
+                If CBLat5.SelectedIndex = 1 Then latmin5 = -latmin5
 
                 lont5 = Double.Parse(TBLonMin5.Text) / 0.6 / 100 + Double.Parse(TBLonGr5.Text)
 
-                If CBLon1.SelectedIndex = 1 Then lont5 = -lont5
+                If CBLon5.SelectedIndex = 1 Then lont5 = -lont5
             End If
             If numptos > 5 Then
                 latmin6 = Double.Parse(TBLatMin6.Text) / 0.6 / 100 + Double.Parse(TBLatGr6.Text)
 
-                If CBLat4.SelectedIndex = 1 Then latmin6 = -latmin6
+                If CBLat6.SelectedIndex = 1 Then latmin6 = -latmin6
 
                 lont6 = Double.Parse(TBLonMin6.Text) / 0.6 / 100 + Double.Parse(TBLonGr6.Text)
 
-                If CBLon1.SelectedIndex = 1 Then lont6 = -lont6
+                If CBLon6.SelectedIndex = 1 Then lont6 = -lont6
             End If
 
             ' Accepted ranges are latitude degrees 0 to 90, longitude degrees 0 to 180 and minutes
@@ -725,6 +725,8 @@ Partial Public Class FrameGeorr
 
         If (guardatodo2.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
             ficherogps = New FicheroGPS(Me)
+            ficherogps.zona = zona_j
+            ficherogps.hemisferio_norte = True
             Dim str_garmin_type As String
             Dim str_puntos As String
             ' This format label goes into the file, and below it decides whether the corner values

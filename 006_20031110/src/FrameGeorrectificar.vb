@@ -7,8 +7,8 @@ Partial Public Class FrameGeorr
 #End Region
 
     ''' <summary>
-    ''' Converts the latitude/longitude of reference points 1 to 4 to UTM and writes the hemisphere,
-    ''' zone, X and Y into each point's UTM fields. It also sets numptos to 2, 3 or 4 from which
+    ''' Converts the latitude/longitude of reference points 1 to 6 to UTM and writes the hemisphere,
+    ''' zone, X and Y into each point's UTM fields. It also sets numptos to 2 to 6 from which
     ''' pixel X/Y pairs are filled. Empty or non-numeric degree or minute text makes Int32.Parse or
     ''' Double.Parse throw. Minutes are read with the current culture's decimal separator.
     ''' </summary>
@@ -22,8 +22,12 @@ Partial Public Class FrameGeorr
         Else
             If TBX4.Text.Equals("") Or TBY4.Text.Equals("") Then
                 numptos = 3
-            Else
+            ElseIf TBX5.Text.Equals("") Or TBY5.Text.Equals("") Then
                 numptos = 4
+            ElseIf TBX6.Text.Equals("") Or TBY6.Text.Equals("") Then
+                numptos = 5
+            Else
+                numptos = 6
             End If
         End If
         'primer punto recolocable-------------------------------------------------------
@@ -117,6 +121,48 @@ Partial Public Class FrameGeorr
             Me.TBZona4.Text = uutm.zona
             Me.TBUTMX4.Text = uutm.x
             Me.TBUTMY4.Text = uutm.y
+        End If
+        If numptos > 4 Then
+            g.grados = Int32.Parse(Me.TBLatGr5.Text)
+            g.minutos = Double.Parse(Me.TBLatMin5.Text)
+            geo.latitud = g.devuelvoGrados()
+            If Me.CBLat5.SelectedIndex = 1 Then geo.latitud = -geo.latitud
+            g.grados = Int32.Parse(Me.TBLonGr5.Text)
+            g.minutos = Double.Parse(Me.TBLonMin5.Text)
+            geo.longitud = g.devuelvoGrados()
+            If Me.CBLon5.SelectedIndex = 1 Then geo.longitud = -geo.longitud
+            'ponemos el datum
+            geo.Datum = lista.Lista(Me.Combo_Datum.SelectedIndex)
+            uutm = geo.dame_utm()
+            If uutm.norte = False Then
+                Me.CBUtm5.SelectedIndex = 1
+            Else
+                Me.CBUtm5.SelectedIndex = 0
+            End If
+            Me.TBZona5.Text = uutm.zona
+            Me.TBUTMX5.Text = uutm.x
+            Me.TBUTMY5.Text = uutm.y
+        End If
+        If numptos > 5 Then
+            g.grados = Int32.Parse(Me.TBLatGr6.Text)
+            g.minutos = Double.Parse(Me.TBLatMin6.Text)
+            geo.latitud = g.devuelvoGrados()
+            If Me.CBLat6.SelectedIndex = 1 Then geo.latitud = -geo.latitud
+            g.grados = Int32.Parse(Me.TBLonGr6.Text)
+            g.minutos = Double.Parse(Me.TBLonMin6.Text)
+            geo.longitud = g.devuelvoGrados()
+            If Me.CBLon6.SelectedIndex = 1 Then geo.longitud = -geo.longitud
+            'ponemos el datum
+            geo.Datum = lista.Lista(Me.Combo_Datum.SelectedIndex)
+            uutm = geo.dame_utm()
+            If uutm.norte = False Then
+                Me.CBUtm6.SelectedIndex = 1
+            Else
+                Me.CBUtm6.SelectedIndex = 0
+            End If
+            Me.TBZona6.Text = uutm.zona
+            Me.TBUTMX6.Text = uutm.x
+            Me.TBUTMY6.Text = uutm.y
         End If
     End Sub
 

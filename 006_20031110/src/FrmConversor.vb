@@ -76,8 +76,8 @@ Partial Public Class FrmConversor
             dia = dia / 60
             dia = Me.TextBoxGMSLONG.Text + dia
             longitud = dia
-            ' Latitud and longitud hold unsigned magnitudes; the hemisphere is carried over only
-            ' by copying the combo selection to the result boxes.
+            ' Latitud and longitud hold unsigned magnitudes; the hemisphere is carried over by
+            ' copying the combo selection to the result boxes.
             Me.ComboBoxresns.SelectedIndex = Me.ComboBox1.SelectedIndex
             Me.ComboBoxresew.SelectedIndex = Me.ComboBoxGMSEW.SelectedIndex
 
@@ -190,8 +190,13 @@ Partial Public Class FrmConversor
         ' geographic values.
         Dim puntero As New vitacora.geografica
 
-        puntero.latitud = Latitud
-        puntero.longitud = longitud
+        ' The results keep magnitudes, and the N/S and E/W boxes give the sign.
+        If TabControlGMSNS.SelectedIndex = 3 Then
+            Me.ComboBoxresns.SelectedIndex = IIf(Latitud < 0, 1, 0) : Latitud = Math.Abs(Latitud)
+            Me.ComboBoxresew.SelectedIndex = IIf(longitud < 0, 1, 0) : longitud = Math.Abs(longitud)
+        End If
+        puntero.latitud = IIf(Me.ComboBoxresns.SelectedIndex = 1, -Latitud, Latitud)
+        puntero.longitud = IIf(Me.ComboBoxresew.SelectedIndex = 1, -longitud, longitud)
         puntero.altura = 0
         dato_n = 0
         For dato_i = 0 To actualiza_datum.Lista.Length - 1
@@ -208,6 +213,7 @@ Partial Public Class FrmConversor
         utmx = h_utm.x
         utmy = h_utm.y
         zon = h_utm.zona
+        Me.ComboBoxUTMOUT.SelectedIndex = IIf(h_utm.norte, 0, 1)
         Call Muestra()
 
     End Sub
