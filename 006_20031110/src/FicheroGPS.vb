@@ -897,6 +897,8 @@ Public Class FicheroGPS
 
 
         Dim st As New StreamWriter(fich)
+        ' dameposrev reads CR LF line ends whatever the system's.
+        st.NewLine = vbCrLf
         ' The leading CR LF puts the marker on its own line after the image bytes. The backward
         ' scan in dameposrev needs the LF before the marker to find it.
         st.Write(vbCrLf & "datamap configuration" & vbCrLf)

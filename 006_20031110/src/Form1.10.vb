@@ -314,6 +314,7 @@ Partial Public Class Form1
 
         Dim fst As New FileStream(nomf.FileName, FileMode.Append)
         Dim sr As New StreamWriter(fst)
+        sr.NewLine = vbCrLf
 
         ' No trailer field carries a key, so its meaning depends only on its line position.
         ' Adding, removing or reordering a line shifts every field after it.
@@ -321,7 +322,7 @@ Partial Public Class Form1
 
         sr.WriteLine(nomf.FileName)
         sr.WriteLine(nomf.FileName)
-        sr.WriteLine("WGS 1984(Global Definition)")
+        sr.WriteLine(FixGPS.datum)
         sr.WriteLine(proyc)
 
         sr.WriteLine("0north")

@@ -62,44 +62,44 @@ Partial Public Class Form1
             FrameGeorr.TBY2.Text = FixGPS.y2
             'Introducimos los puntos en el Picture
             FrameGeorr.PBMapa.Posicion1 = New Point(FixGPS.x1, FixGPS.y1) : FrameGeorr.PBMapa.Posicion2 = New Point(FixGPS.x2, FixGPS.y2)
-            ' Negative decimal degrees select index 1 of the hemisphere combo and the degrees are
-            ' written negated. Zero and positive values take index 0. Minutes from GetDM are
-            ' written unchanged. Points 3 to 6 below repeat this pattern.
+            ' Negative decimal degrees select index 1 of the hemisphere combo, and the degrees and
+            ' minutes of the magnitude are written. Zero and positive values take index 0. Points
+            ' 3 to 6 below repeat this pattern.
             If FixGPS.proyc.Equals("Lat/Lon") Then
-                Dim GradoCX1 As Grados = New Grados : GradoCX1.grados = FixGPS.lat1 : Dim gm As GM = GradoCX1.GetDM()
+                Dim GradoCX1 As Grados = New Grados : GradoCX1.grados = Math.Abs(FixGPS.lat1) : Dim gm As GM = GradoCX1.GetDM()
                 If FixGPS.lat1 < 0 Then
                     FrameGeorr.CBLat1.SelectedIndex = 1
-                    FrameGeorr.TBLatGr1.Text = gm.grados * -1
+                    FrameGeorr.TBLatGr1.Text = gm.grados
                     FrameGeorr.TBLatMin1.Text = gm.minutos
                 Else
                     FrameGeorr.CBLat1.SelectedIndex = 0
                     FrameGeorr.TBLatGr1.Text = gm.grados
                     FrameGeorr.TBLatMin1.Text = gm.minutos
                 End If
-                GradoCX1.grados = FixGPS.lon1 : gm = GradoCX1.GetDM()
+                GradoCX1.grados = Math.Abs(FixGPS.lon1) : gm = GradoCX1.GetDM()
                 If FixGPS.lon1 < 0 Then
                     FrameGeorr.CBLon1.SelectedIndex = 1
-                    FrameGeorr.TBLonGr1.Text = gm.grados * -1
+                    FrameGeorr.TBLonGr1.Text = gm.grados
                     FrameGeorr.TBLonMin1.Text = gm.minutos
                 Else
                     FrameGeorr.CBLon1.SelectedIndex = 0
                     FrameGeorr.TBLonGr1.Text = gm.grados
                     FrameGeorr.TBLonMin1.Text = gm.minutos
                 End If
-                GradoCX1.grados = FixGPS.lat2 : gm = GradoCX1.GetDM()
+                GradoCX1.grados = Math.Abs(FixGPS.lat2) : gm = GradoCX1.GetDM()
                 If FixGPS.lat2 < 0 Then
                     FrameGeorr.CBLat2.SelectedIndex = 1
-                    FrameGeorr.TBLatGr2.Text = gm.grados * -1
+                    FrameGeorr.TBLatGr2.Text = gm.grados
                     FrameGeorr.TBLatMin2.Text = gm.minutos
                 Else
                     FrameGeorr.CBLat2.SelectedIndex = 0
                     FrameGeorr.TBLatGr2.Text = gm.grados
                     FrameGeorr.TBLatMin2.Text = gm.minutos
                 End If
-                GradoCX1.grados = FixGPS.lon2 : gm = GradoCX1.GetDM()
+                GradoCX1.grados = Math.Abs(FixGPS.lon2) : gm = GradoCX1.GetDM()
                 If FixGPS.lon2 < 0 Then
                     FrameGeorr.CBLon2.SelectedIndex = 1
-                    FrameGeorr.TBLonGr2.Text = gm.grados * -1
+                    FrameGeorr.TBLonGr2.Text = gm.grados
                     FrameGeorr.TBLonMin2.Text = gm.minutos
                 Else
                     FrameGeorr.CBLon2.SelectedIndex = 0
@@ -129,20 +129,20 @@ Partial Public Class Form1
             'Introducimos los puntos en el Picture
             If FixGPS.proyc.Equals("Lat/Lon") Then
                 'Cargamos grados minutos y segundos
-                Dim GradoCX1 As Grados = New Grados : GradoCX1.grados = FixGPS.lat3 : Dim gm As GM = GradoCX1.GetDM()
+                Dim GradoCX1 As Grados = New Grados : GradoCX1.grados = Math.Abs(FixGPS.lat3) : Dim gm As GM = GradoCX1.GetDM()
                 If FixGPS.lat3 < 0 Then
                     FrameGeorr.CBLat3.SelectedIndex = 1
-                    FrameGeorr.TBLatGr3.Text = gm.grados * -1
+                    FrameGeorr.TBLatGr3.Text = gm.grados
                     FrameGeorr.TBLatMin3.Text = gm.minutos
                 Else
                     FrameGeorr.CBLat3.SelectedIndex = 0
                     FrameGeorr.TBLatGr3.Text = gm.grados
                     FrameGeorr.TBLatMin3.Text = gm.minutos
                 End If
-                GradoCX1.grados = FixGPS.lon3 : gm = GradoCX1.GetDM()
+                GradoCX1.grados = Math.Abs(FixGPS.lon3) : gm = GradoCX1.GetDM()
                 If FixGPS.lon3 < 0 Then
                     FrameGeorr.CBLon3.SelectedIndex = 1
-                    FrameGeorr.TBLonGr3.Text = gm.grados * -1
+                    FrameGeorr.TBLonGr3.Text = gm.grados
                     FrameGeorr.TBLonMin3.Text = gm.minutos
                 Else
                     FrameGeorr.CBLon3.SelectedIndex = 0
@@ -163,20 +163,20 @@ Partial Public Class Form1
             'Introducimos los puntos en el Picture
             If FixGPS.proyc.Equals("Lat/Lon") Then
                 'Cargamos grados minutos y segundos
-                Dim GradoCX1 As Grados = New Grados : GradoCX1.grados = FixGPS.lat4 : Dim gm As GM = GradoCX1.GetDM()
+                Dim GradoCX1 As Grados = New Grados : GradoCX1.grados = Math.Abs(FixGPS.lat4) : Dim gm As GM = GradoCX1.GetDM()
                 If FixGPS.lat4 < 0 Then
                     FrameGeorr.CBLat4.SelectedIndex = 1
-                    FrameGeorr.TBLatGr4.Text = gm.grados * -1
+                    FrameGeorr.TBLatGr4.Text = gm.grados
                     FrameGeorr.TBLatMin4.Text = gm.minutos
                 Else
                     FrameGeorr.CBLat4.SelectedIndex = 0
                     FrameGeorr.TBLatGr4.Text = gm.grados
                     FrameGeorr.TBLatMin4.Text = gm.minutos
                 End If
-                GradoCX1.grados = FixGPS.lon4 : gm = GradoCX1.GetDM()
+                GradoCX1.grados = Math.Abs(FixGPS.lon4) : gm = GradoCX1.GetDM()
                 If FixGPS.lon4 < 0 Then
                     FrameGeorr.CBLon4.SelectedIndex = 1
-                    FrameGeorr.TBLonGr4.Text = gm.grados * -1
+                    FrameGeorr.TBLonGr4.Text = gm.grados
                     FrameGeorr.TBLonMin4.Text = gm.minutos
                 Else
                     FrameGeorr.CBLon4.SelectedIndex = 0
@@ -197,20 +197,20 @@ Partial Public Class Form1
             'Introducimos los puntos en el Picture
             If FixGPS.proyc.Equals("Lat/Lon") Then
                 'Cargamos grados minutos y segundos
-                Dim GradoCX1 As Grados = New Grados : GradoCX1.grados = FixGPS.lat5 : Dim gm As GM = GradoCX1.GetDM()
+                Dim GradoCX1 As Grados = New Grados : GradoCX1.grados = Math.Abs(FixGPS.lat5) : Dim gm As GM = GradoCX1.GetDM()
                 If FixGPS.lat5 < 0 Then
                     FrameGeorr.CBLat5.SelectedIndex = 1
-                    FrameGeorr.TBLatGr5.Text = gm.grados * -1
+                    FrameGeorr.TBLatGr5.Text = gm.grados
                     FrameGeorr.TBLatMin5.Text = gm.minutos
                 Else
                     FrameGeorr.CBLat5.SelectedIndex = 0
                     FrameGeorr.TBLatGr5.Text = gm.grados
                     FrameGeorr.TBLatMin5.Text = gm.minutos
                 End If
-                GradoCX1.grados = FixGPS.lon5 : gm = GradoCX1.GetDM()
+                GradoCX1.grados = Math.Abs(FixGPS.lon5) : gm = GradoCX1.GetDM()
                 If FixGPS.lon5 < 0 Then
                     FrameGeorr.CBLon5.SelectedIndex = 1
-                    FrameGeorr.TBLonGr5.Text = gm.grados * -1
+                    FrameGeorr.TBLonGr5.Text = gm.grados
                     FrameGeorr.TBLonMin5.Text = gm.minutos
                 Else
                     FrameGeorr.CBLon5.SelectedIndex = 0
@@ -231,20 +231,20 @@ Partial Public Class Form1
             'Introducimos los puntos en el Picture
             If FixGPS.proyc.Equals("Lat/Lon") Then
                 'Cargamos grados minutos y segundos
-                Dim GradoCX1 As Grados = New Grados : GradoCX1.grados = FixGPS.lat6 : Dim gm As GM = GradoCX1.GetDM()
+                Dim GradoCX1 As Grados = New Grados : GradoCX1.grados = Math.Abs(FixGPS.lat6) : Dim gm As GM = GradoCX1.GetDM()
                 If FixGPS.lat6 < 0 Then
                     FrameGeorr.CBLat6.SelectedIndex = 1
-                    FrameGeorr.TBLatGr6.Text = gm.grados * -1
+                    FrameGeorr.TBLatGr6.Text = gm.grados
                     FrameGeorr.TBLatMin6.Text = gm.minutos
                 Else
                     FrameGeorr.CBLat6.SelectedIndex = 0
                     FrameGeorr.TBLatGr6.Text = gm.grados
                     FrameGeorr.TBLatMin6.Text = gm.minutos
                 End If
-                GradoCX1.grados = FixGPS.lon6 : gm = GradoCX1.GetDM()
+                GradoCX1.grados = Math.Abs(FixGPS.lon6) : gm = GradoCX1.GetDM()
                 If FixGPS.lon6 < 0 Then
                     FrameGeorr.CBLon6.SelectedIndex = 1
-                    FrameGeorr.TBLonGr6.Text = gm.grados * -1
+                    FrameGeorr.TBLonGr6.Text = gm.grados
                     FrameGeorr.TBLonMin6.Text = gm.minutos
                 Else
                     FrameGeorr.CBLon6.SelectedIndex = 0

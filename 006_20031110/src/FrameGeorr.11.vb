@@ -743,17 +743,17 @@ Partial Public Class FrameGeorr
             Dim lon_a, lon_b, lon_c, lon_d As Double
             Dim px_a, px_b, px_c, px_d, py_a, py_b, py_c, py_d As Integer
 
-            ' Corners run clockwise from top-left: A (0,0), B (W,0), C (W,H), D (0,H), in PBMapa
+            ' Corners run clockwise from top-left: A (0,0), B (W,0), C (W,H), D (0,H), in image
             ' pixels with y growing downward. The reference pixels must be in this same pixel
             ' space for the corners to match the map.
             px_a = 0
             py_a = 0
-            px_b = PBMapa.Width
+            px_b = PBMapa.Image.Width
             py_b = 0
-            px_c = PBMapa.Width
-            py_c = PBMapa.Height
+            px_c = PBMapa.Image.Width
+            py_c = PBMapa.Image.Height
             px_d = 0
-            py_d = PBMapa.Height
+            py_d = PBMapa.Image.Height
 
             datum = lista.Lista(Combo_Datum.SelectedIndex)
 
