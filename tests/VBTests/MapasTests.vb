@@ -186,9 +186,9 @@ Public Class MapasTests
         Dim g As New FicheroGPS
         Dim ruta As String
         Using c As New Contestador()
-            c.Otra = Sub(f As Form)
-                         Ctl(f, "ComboDatum").SelectedIndex = 75
-                         Ctl(f, "BtAceptar").PerformClick()
+            c.Otra = Sub(v As Form)
+                         Ctl(v, "ComboDatum").SelectedIndex = 75
+                         Ctl(v, "BtAceptar").PerformClick()
                      End Sub
             ruta = g.abreOzi(map)
         End Using
@@ -198,6 +198,19 @@ Public Class MapasTests
         EnPixel(g, 400, 300, 40, 0.5)
         EnPixel(g, 0, 300, 40, -0.5)
         EnPixel(g, 200, 150, 40.5, 0)
+        ' "Abrir último mapa cargado" after the import: the .map is imported again.
+        Dim f As New Form1
+        f.Show()
+        Application.DoEvents()
+        ConfTotalSingleton.GetInstance.ultimo_mapa = map
+        Using c As New Contestador()
+            c.Otra = Sub(v As Form) Ctl(v, "BtAceptar").PerformClick()
+            Llama(f, "MenuButtonItem2_Activate", Nothing, EventArgs.Empty)
+            Assert.Empty(c.Mensajes)
+        End Using
+        Assert.Equal(img, f.PathMapaActual)
+        f.Hide()
+        f.Dispose()
     End Sub
 
     <Fact>
