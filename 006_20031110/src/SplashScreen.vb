@@ -118,6 +118,8 @@ Public Class SplashScreen
         Culture.NumberFormat.PercentDecimalSeparator = ","
         Culture.NumberFormat.PercentGroupSeparator = "."
         Application.CurrentCulture = Culture
+        ' Under Mono the line above leaves the thread's culture unchanged.
+        Thread.CurrentThread.CurrentCulture = Culture
 
         Try
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\Explorer\FileExts\.RUT")

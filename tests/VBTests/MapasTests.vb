@@ -367,7 +367,8 @@ Public Class MapasTests
         Dim c As New FrmConversor("WGS 1984(Global Definition)")
         c.Show()
         Application.DoEvents()
-        ' Degrees: 33,9 S 18,4 E (zone 34, southern) and 40,4 N 3,7 W (zone 30).
+        ' Degrees: 33,9 S 18,4 E (zone 34, southern); degrees, minutes and seconds: 40 24 N 3 42 W
+        ' (zone 30).
         Ctl(c, "TabControlGMSNS").SelectedIndex = 2
         Ctl(c, "TextBoxsologradoslat").Text = "33,9"
         Ctl(c, "ComboBox6").SelectedIndex = 1
@@ -378,13 +379,15 @@ Public Class MapasTests
         Assert.InRange(c.utmy, 6230000, 6260000)
         Dim x As Double = c.utmx, y As Double = c.utmy
         Assert.Equal(1, Ctl(c, "ComboBoxUTMOUT").SelectedIndex)
-        Ctl(c, "TabControlGMSNS").SelectedIndex = 1
-        Ctl(c, "TextBoxlatGM").Text = "40"
-        Ctl(c, "TextBoxLatGMMIN").Text = "24"
-        Ctl(c, "ComboBoxGMNS").SelectedIndex = 0
-        Ctl(c, "TextBoxlonGM").Text = "3"
-        Ctl(c, "TextBoxlonGMMIN").Text = "42"
-        Ctl(c, "ComboBoxGMEW").SelectedIndex = 1
+        Ctl(c, "TabControlGMSNS").SelectedIndex = 0
+        Ctl(c, "TextBoxGMSLATG").Text = "40"
+        Ctl(c, "TextBoxGMSMINLAT").Text = "24"
+        Ctl(c, "TextBoxGMSSEGLAT").Text = "0"
+        Ctl(c, "ComboBox1").SelectedIndex = 0
+        Ctl(c, "TextBoxGMSLONG").Text = "3"
+        Ctl(c, "TextBoxGMSMINLON").Text = "42"
+        Ctl(c, "TextBoxGMSLONSEG").Text = "0"
+        Ctl(c, "ComboBoxGMSEW").SelectedIndex = 1
         Ctl(c, "Buttonconvierte").PerformClick()
         Assert.Equal(30, c.zon)
         Assert.InRange(c.utmx, 439000, 442000)
