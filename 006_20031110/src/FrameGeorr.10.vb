@@ -86,9 +86,10 @@ Partial Public Class FrameGeorr
                     If (ctrl.Text.Equals("")) Then
                         ctrl.Text = 0
                     End If
-                    ' Both separators are accepted on entry but stored with a dot. The boxes are
-                    ' rewritten in place, so the user sees the normalised text afterwards.
-                    ctrl.Text = ctrl.Text.Replace(",", ".")
+                    ' Both separators are accepted on entry but stored with a comma, the decimal
+                    ' separator of es-ES. The boxes are rewritten in place, so the user sees the
+                    ' normalised text afterwards.
+                    ctrl.Text = ctrl.Text.Replace(".", ",")
                 End If
             Next
             For Each ctrl In (Me.TabPage5.Controls)
@@ -96,7 +97,7 @@ Partial Public Class FrameGeorr
                     If (ctrl.Text.Equals("")) Then
                         ctrl.Text = 0
                     End If
-                    ctrl.Text = ctrl.Text.Replace(",", ".")
+                    ctrl.Text = ctrl.Text.Replace(".", ",")
                 End If
             Next
             For Each ctrl In (Me.TabPage8.Controls)
@@ -104,7 +105,7 @@ Partial Public Class FrameGeorr
                     If (ctrl.Text.Equals("")) Then
                         ctrl.Text = 0
                     End If
-                    ctrl.Text = ctrl.Text.Replace(",", ".")
+                    ctrl.Text = ctrl.Text.Replace(".", ",")
                 End If
             Next
             For Each ctrl In (Me.TabPage11.Controls)
@@ -112,7 +113,7 @@ Partial Public Class FrameGeorr
                     If (ctrl.Text.Equals("")) Then
                         ctrl.Text = 0
                     End If
-                    ctrl.Text = ctrl.Text.Replace(",", ".")
+                    ctrl.Text = ctrl.Text.Replace(".", ",")
                 End If
             Next
             For Each ctrl In (Me.TabPage14.Controls)
@@ -120,7 +121,7 @@ Partial Public Class FrameGeorr
                     If (ctrl.Text.Equals("")) Then
                         ctrl.Text = 0
                     End If
-                    ctrl.Text = ctrl.Text.Replace(",", ".")
+                    ctrl.Text = ctrl.Text.Replace(".", ",")
                 End If
             Next
             For Each ctrl In (Me.TabPage17.Controls)
@@ -128,7 +129,7 @@ Partial Public Class FrameGeorr
                     If (ctrl.Text.Equals("")) Then
                         ctrl.Text = 0
                     End If
-                    ctrl.Text = ctrl.Text.Replace(",", ".")
+                    ctrl.Text = ctrl.Text.Replace(".", ",")
                 End If
             Next
             ' Latitude comes from the higher-numbered box of each pair and longitude from the
@@ -206,7 +207,7 @@ Partial Public Class FrameGeorr
                         If (ctrl2.Text.Equals("")) Then
                             ctrl2.Text = 0
                         End If
-                        ctrl2.Text = ctrl2.Text.Replace(",", ".")
+                        ctrl2.Text = ctrl2.Text.Replace(".", ",")
                     End If
                 Next
                 For Each ctrl2 In (Me.TabPage7.Controls)
@@ -214,7 +215,7 @@ Partial Public Class FrameGeorr
                         If (ctrl2.Text.Equals("")) Then
                             ctrl2.Text = 0
                         End If
-                        ctrl2.Text = ctrl2.Text.Replace(",", ".")
+                        ctrl2.Text = ctrl2.Text.Replace(".", ",")
                     End If
                 Next
                 For Each ctrl2 In (Me.TabPage10.Controls)
@@ -222,7 +223,7 @@ Partial Public Class FrameGeorr
                         If (ctrl2.Text.Equals("")) Then
                             ctrl2.Text = 0
                         End If
-                        ctrl2.Text = ctrl2.Text.Replace(",", ".")
+                        ctrl2.Text = ctrl2.Text.Replace(".", ",")
                     End If
                 Next
                 For Each ctrl2 In (Me.TabPage13.Controls)
@@ -230,7 +231,7 @@ Partial Public Class FrameGeorr
                         If (ctrl2.Text.Equals("")) Then
                             ctrl2.Text = 0
                         End If
-                        ctrl2.Text = ctrl2.Text.Replace(",", ".")
+                        ctrl2.Text = ctrl2.Text.Replace(".", ",")
                     End If
                 Next
                 For Each ctrl2 In (Me.TabPage16.Controls)
@@ -238,7 +239,7 @@ Partial Public Class FrameGeorr
                         If (ctrl2.Text.Equals("")) Then
                             ctrl2.Text = 0
                         End If
-                        ctrl2.Text = ctrl2.Text.Replace(",", ".")
+                        ctrl2.Text = ctrl2.Text.Replace(".", ",")
                     End If
                 Next
                 For Each ctrl2 In (Me.TabPage19.Controls)
@@ -246,7 +247,7 @@ Partial Public Class FrameGeorr
                         If (ctrl2.Text.Equals("")) Then
                             ctrl2.Text = 0
                         End If
-                        ctrl2.Text = ctrl2.Text.Replace(",", ".")
+                        ctrl2.Text = ctrl2.Text.Replace(".", ",")
                     End If
                 Next
 

@@ -115,7 +115,7 @@ Public Class MapasTests
 
     ' Calibrates the image in FrameGeorr with n points typed in degrees and minutes, as a Lat/Lon
     ' or a UTM map, and saves it as a .gps in the folder.
-    Friend Shared Function Calibra(ByVal dir As String, ByVal nombre As String, ByVal n As Integer, ByVal utm As Boolean, ByVal datum As Integer) As String
+    Friend Shared Function Calibra(ByVal dir As String, ByVal nombre As String, ByVal n As Integer, ByVal utm As Boolean, ByVal datum As Integer, Optional ByVal decimales As Boolean = False) As String
         Dim img As String = Path.Combine(dir, nombre & ".png")
         Using b As New Bitmap(400, 300)
             b.Save(img, Imaging.ImageFormat.Png)
@@ -123,7 +123,7 @@ Public Class MapasTests
         Dim fg As New FrameGeorr(img)
         fg.Show()
         Application.DoEvents()
-        Ctl(fg, "RadioButton2").Checked = True
+        Ctl(fg, If(decimales, "RadioButton1", "RadioButton2")).Checked = True
         Ctl(fg, If(utm, "RBUTM", "RBLatLon")).Checked = True
         Ctl(fg, "RBMeteLatLon").Checked = True
         Ctl(fg, "Combo_Datum").SelectedIndex = datum
@@ -140,6 +140,17 @@ Public Class MapasTests
             Ctl(fg, "TBLonMin" & i).Text = (Math.Abs(lo) - Int(Math.Abs(lo))) * 60
             Ctl(fg, "CBLon" & i).SelectedIndex = If(lo < 0, 1, 0)
         Next
+        If decimales Then
+            ' The "Gr" entry boxes of points 1 to 3 (latitude, N/S, longitude, E/W).
+            Dim cajas(,) As String = {{"TextBox8", "ComboBox10", "TextBox7", "ComboBox9"}, {"TextBox10", "ComboBox12", "TextBox9", "ComboBox11"}, {"TextBox12", "ComboBox14", "TextBox11", "ComboBox13"}}
+            For i As Integer = 0 To n - 1
+                Dim lo As Double = Longitud(px(i))
+                Ctl(fg, cajas(i, 0)).Text = Latitud(py(i)).ToString
+                Ctl(fg, cajas(i, 1)).SelectedIndex = 0
+                Ctl(fg, cajas(i, 2)).Text = Math.Abs(lo).ToString.Replace(",", If(i = 0, ".", ","))
+                Ctl(fg, cajas(i, 3)).SelectedIndex = If(lo < 0, 1, 0)
+            Next
+        End If
         Dim salida As String = Path.Combine(dir, nombre & ".gps")
         Using c As New Contestador(salida)
             Llama(fg, "BtGuardar_Click", Nothing, EventArgs.Empty)
@@ -247,6 +258,8 @@ Public Class MapasTests
         EnPixel(g, 400, 300, 40, 0.5)
         ' Two points.
         EnPixel(Lee(Calibra(dir, "dos", 2, False, 0)), 200, 150, 40.5, 0)
+        ' Three points typed in decimal degrees, with a dot or a comma.
+        EnPixel(Lee(Calibra(dir, "grados", 3, False, 0, True)), 400, 0, 41, 0.5)
         ' UTM from six points typed in Lat/Lon: all six converted, corners back in degrees from
         ' the map's zone.
         Dim u As FicheroGPS = Lee(Calibra(dir, "utm", 6, True, 0))
