@@ -229,6 +229,8 @@ Public Class MapasTests
         Detras()
         Dim dir As String = Carpeta("guarda")
         Dim gps As String = Calibra(dir, "ed50", 3, False, 75)
+        ' Shared, and left True by an earlier .map import in this process.
+        Form1.vienedelozi = False
         Dim f As New Form1
         f.Show()
         Application.DoEvents()
