@@ -322,7 +322,7 @@ Partial Public Class Form1
 
         sr.WriteLine(nomf.FileName)
         sr.WriteLine(nomf.FileName)
-        sr.WriteLine("WGS 1984(Global Definition)")
+        sr.WriteLine(FixGPS.datum)
         sr.WriteLine(proyc)
 
         sr.WriteLine("0north")

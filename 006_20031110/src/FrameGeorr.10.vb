@@ -86,9 +86,10 @@ Partial Public Class FrameGeorr
                     If (ctrl.Text.Equals("")) Then
                         ctrl.Text = 0
                     End If
-                    ' Both separators are accepted on entry but stored with a dot. The boxes are
-                    ' rewritten in place, so the user sees the normalised text afterwards.
-                    ctrl.Text = ctrl.Text.Replace(",", ".")
+                    ' Both separators are accepted on entry but stored with a comma, the decimal
+                    ' separator of es-ES. The boxes are rewritten in place, so the user sees the
+                    ' normalised text afterwards.
+                    ctrl.Text = ctrl.Text.Replace(".", ",")
                 End If
             Next
             For Each ctrl In (Me.TabPage5.Controls)
@@ -96,7 +97,7 @@ Partial Public Class FrameGeorr
                     If (ctrl.Text.Equals("")) Then
                         ctrl.Text = 0
                     End If
-                    ctrl.Text = ctrl.Text.Replace(",", ".")
+                    ctrl.Text = ctrl.Text.Replace(".", ",")
                 End If
             Next
             For Each ctrl In (Me.TabPage8.Controls)
@@ -104,7 +105,7 @@ Partial Public Class FrameGeorr
                     If (ctrl.Text.Equals("")) Then
                         ctrl.Text = 0
                     End If
-                    ctrl.Text = ctrl.Text.Replace(",", ".")
+                    ctrl.Text = ctrl.Text.Replace(".", ",")
                 End If
             Next
             For Each ctrl In (Me.TabPage11.Controls)
@@ -112,7 +113,7 @@ Partial Public Class FrameGeorr
                     If (ctrl.Text.Equals("")) Then
                         ctrl.Text = 0
                     End If
-                    ctrl.Text = ctrl.Text.Replace(",", ".")
+                    ctrl.Text = ctrl.Text.Replace(".", ",")
                 End If
             Next
             For Each ctrl In (Me.TabPage14.Controls)
@@ -120,7 +121,7 @@ Partial Public Class FrameGeorr
                     If (ctrl.Text.Equals("")) Then
                         ctrl.Text = 0
                     End If
-                    ctrl.Text = ctrl.Text.Replace(",", ".")
+                    ctrl.Text = ctrl.Text.Replace(".", ",")
                 End If
             Next
             For Each ctrl In (Me.TabPage17.Controls)
@@ -128,7 +129,7 @@ Partial Public Class FrameGeorr
                     If (ctrl.Text.Equals("")) Then
                         ctrl.Text = 0
                     End If
-                    ctrl.Text = ctrl.Text.Replace(",", ".")
+                    ctrl.Text = ctrl.Text.Replace(".", ",")
                 End If
             Next
             ' Latitude comes from the higher-numbered box of each pair and longitude from the
@@ -206,7 +207,7 @@ Partial Public Class FrameGeorr
                         If (ctrl2.Text.Equals("")) Then
                             ctrl2.Text = 0
                         End If
-                        ctrl2.Text = ctrl2.Text.Replace(",", ".")
+                        ctrl2.Text = ctrl2.Text.Replace(".", ",")
                     End If
                 Next
                 For Each ctrl2 In (Me.TabPage7.Controls)
@@ -214,7 +215,7 @@ Partial Public Class FrameGeorr
                         If (ctrl2.Text.Equals("")) Then
                             ctrl2.Text = 0
                         End If
-                        ctrl2.Text = ctrl2.Text.Replace(",", ".")
+                        ctrl2.Text = ctrl2.Text.Replace(".", ",")
                     End If
                 Next
                 For Each ctrl2 In (Me.TabPage10.Controls)
@@ -222,7 +223,7 @@ Partial Public Class FrameGeorr
                         If (ctrl2.Text.Equals("")) Then
                             ctrl2.Text = 0
                         End If
-                        ctrl2.Text = ctrl2.Text.Replace(",", ".")
+                        ctrl2.Text = ctrl2.Text.Replace(".", ",")
                     End If
                 Next
                 For Each ctrl2 In (Me.TabPage13.Controls)
@@ -230,7 +231,7 @@ Partial Public Class FrameGeorr
                         If (ctrl2.Text.Equals("")) Then
                             ctrl2.Text = 0
                         End If
-                        ctrl2.Text = ctrl2.Text.Replace(",", ".")
+                        ctrl2.Text = ctrl2.Text.Replace(".", ",")
                     End If
                 Next
                 For Each ctrl2 In (Me.TabPage16.Controls)
@@ -238,7 +239,7 @@ Partial Public Class FrameGeorr
                         If (ctrl2.Text.Equals("")) Then
                             ctrl2.Text = 0
                         End If
-                        ctrl2.Text = ctrl2.Text.Replace(",", ".")
+                        ctrl2.Text = ctrl2.Text.Replace(".", ",")
                     End If
                 Next
                 For Each ctrl2 In (Me.TabPage19.Controls)
@@ -246,7 +247,7 @@ Partial Public Class FrameGeorr
                         If (ctrl2.Text.Equals("")) Then
                             ctrl2.Text = 0
                         End If
-                        ctrl2.Text = ctrl2.Text.Replace(",", ".")
+                        ctrl2.Text = ctrl2.Text.Replace(".", ",")
                     End If
                 Next
 
@@ -360,7 +361,7 @@ Partial Public Class FrameGeorr
         guardatodo()
     End Sub
     ''' <summary>
-    ''' Converts the UTM entries of points 1 to 4 into degrees, minutes and hemisphere. It uses the
+    ''' Converts the UTM entries of points 1 to 6 into degrees, minutes and hemisphere. It uses the
     ''' single datum chosen in Combo_Datum for every point.
     ''' </summary>
     Private Sub CambideUTM()
@@ -376,13 +377,16 @@ Partial Public Class FrameGeorr
             Dim dm As GM
             ' The count stops at the first point whose pixel position is missing. Example: points
             ' 1, 2 and 4 clicked but point 3 empty gives numptos = 2, so point 4 is not converted.
-            ' The count never exceeds 4, so points 5 and 6 are not converted here.
             If TBX3.Text.Equals("") Or TBY3.Text.Equals("") Then
                 numptos = 2
             ElseIf TBX4.Text.Equals("") Or TBY4.Text.Equals("") Then
                 numptos = 3
-            Else
+            ElseIf TBX5.Text.Equals("") Or TBY5.Text.Equals("") Then
                 numptos = 4
+            ElseIf TBX6.Text.Equals("") Or TBY6.Text.Equals("") Then
+                numptos = 5
+            Else
+                numptos = 6
             End If
             ' Index 0 of each CBUtm combo means the northern half; any other index means southern.
             If Me.CBUtm1.SelectedIndex = 0 Then
@@ -515,6 +519,68 @@ Partial Public Class FrameGeorr
                 dm.metoGrados(g.longitud)
                 TBLonGr4.Text = dm.grados
                 TBLonMin4.Text = dm.minutos
+            End If
+            If numptos > 4 Then
+                If Me.CBUtm5.SelectedIndex = 0 Then
+                    u.norte = True
+                Else
+                    u.norte = False
+                End If
+                u.Datum = lista.Lista(Me.Combo_Datum.SelectedIndex)
+                u.x = Double.Parse(TBUTMX5.Text)
+                u.y = Double.Parse(TBUTMY5.Text)
+                u.zona = Integer.Parse(TBZona5.Text)
+                g = u.dame_geografica()
+                If g.latitud < 0 Then
+                    CBLat5.SelectedIndex = 1
+                    g.latitud = -g.latitud
+                Else
+                    CBLat5.SelectedIndex = 0
+
+                End If
+                If g.longitud < 0 Then
+                    CBLon5.SelectedIndex = 1
+                    g.longitud = -g.longitud
+                Else
+                    CBLon5.SelectedIndex = 0
+                End If
+                dm.metoGrados(g.latitud)
+                TBLatGr5.Text = dm.grados
+                TBLatMin5.Text = dm.minutos
+                dm.metoGrados(g.longitud)
+                TBLonGr5.Text = dm.grados
+                TBLonMin5.Text = dm.minutos
+            End If
+            If numptos > 5 Then
+                If Me.CBUtm6.SelectedIndex = 0 Then
+                    u.norte = True
+                Else
+                    u.norte = False
+                End If
+                u.Datum = lista.Lista(Me.Combo_Datum.SelectedIndex)
+                u.x = Double.Parse(TBUTMX6.Text)
+                u.y = Double.Parse(TBUTMY6.Text)
+                u.zona = Integer.Parse(TBZona6.Text)
+                g = u.dame_geografica()
+                If g.latitud < 0 Then
+                    CBLat6.SelectedIndex = 1
+                    g.latitud = -g.latitud
+                Else
+                    CBLat6.SelectedIndex = 0
+
+                End If
+                If g.longitud < 0 Then
+                    CBLon6.SelectedIndex = 1
+                    g.longitud = -g.longitud
+                Else
+                    CBLon6.SelectedIndex = 0
+                End If
+                dm.metoGrados(g.latitud)
+                TBLatGr6.Text = dm.grados
+                TBLatMin6.Text = dm.minutos
+                dm.metoGrados(g.longitud)
+                TBLonGr6.Text = dm.grados
+                TBLonMin6.Text = dm.minutos
             End If
         End If
     End Sub

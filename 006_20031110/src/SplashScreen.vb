@@ -117,6 +117,8 @@ Public Class SplashScreen
         Culture.NumberFormat.NumberGroupSeparator = "."
         Culture.NumberFormat.PercentDecimalSeparator = ","
         Culture.NumberFormat.PercentGroupSeparator = "."
+        Application.CurrentCulture = Culture
+        ' Under Mono the line above leaves the thread's culture unchanged.
         Thread.CurrentThread.CurrentCulture = Culture
 
         Try
