@@ -39,6 +39,8 @@ Partial Public Class CreaWpDeMano
         ' handlers below expect a comma as decimal separator.
         Me.TBLatGr.Text = lat
         Me.TBLonGr.Text = lon
+        Me.TBAltura.Text = wp.Altura
+        Me.TBDescripcion.Text = wp.Descripcion
 
         ' Blank coordinate boxes become "0" so the Double.Parse calls in the format handlers do
         ' not throw.

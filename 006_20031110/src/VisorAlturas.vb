@@ -99,7 +99,11 @@ Public Class VisorAlturas
                     ReDim valY(0 To (trac.Count - 1))
                     ' If every point has the first point's altitude, the user is told and nothing
                     ' is plotted. A one-point track also lands here, since t = 0 is already the
-                    ' last index.
+                    ' last index. A track with no points gets the same message.
+                    If trac.Count = 0 Then
+                        MsgBox("Este track no tiene diferentes alturas para construir gráfica de alturas ", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, Application.ProductName)
+                        Exit Sub
+                    End If
                     ValAux = CType(trac.Item(0), Track).Altura
                     For t = 0 To domX.Length - 1
                         If (ValAux <> CType(trac.Item(t), Track).Altura) Then

@@ -283,8 +283,8 @@ Public Class VisorDatosRt
             Dim ds As System.Data.DataSet
             Dim drr As DataRow
             ' A drag starts only while the left button is held and the pointer has left the
-            ' pressed row. Every selected row of the shown route is copied to dtmoviendo, and its
-            ' index goes to posiciones in ascending order.
+            ' pressed row. Every selected row of the shown route is copied to dtmoviendo, and the
+            ' row goes to posiciones.
             dtmoviendo.Clear()
             posiciones.Clear()
             For i = 0 To tablas.Count - 1 'Fórmula segura para acceder a las colecciones, no se sale de rango
@@ -302,15 +302,15 @@ Public Class VisorDatosRt
                                 ' skipped.
                                 If (DataGrid1.IsSelected(k)) Then
                                     drr = dtmoviendo.NewRow
-                                    drr(0) = ds.Tables(j).Rows(k)(0)
-                                    drr(1) = ds.Tables(j).Rows(k)(1)
-                                    drr(2) = ds.Tables(j).Rows(k)(2)
-                                    drr(3) = ds.Tables(j).Rows(k)(3)
-                                    drr(4) = ds.Tables(j).Rows(k)(4)
-                                    drr(5) = ds.Tables(j).Rows(k)(5)
-                                    drr(6) = ds.Tables(j).Rows(k)(6)
+                                    drr(0) = ds.Tables(j).DefaultView(k).Row(0)
+                                    drr(1) = ds.Tables(j).DefaultView(k).Row(1)
+                                    drr(2) = ds.Tables(j).DefaultView(k).Row(2)
+                                    drr(3) = ds.Tables(j).DefaultView(k).Row(3)
+                                    drr(4) = ds.Tables(j).DefaultView(k).Row(4)
+                                    drr(5) = ds.Tables(j).DefaultView(k).Row(5)
+                                    drr(6) = ds.Tables(j).DefaultView(k).Row(6)
                                     dtmoviendo.Rows.Add(drr)
-                                    posiciones.Add(k)
+                                    posiciones.Add(ds.Tables(j).DefaultView(k).Row)
                                 End If
                             Catch ex As IndexOutOfRangeException
                             End Try
@@ -490,16 +490,13 @@ Public Class VisorDatosRt
                                         ' with that name in any folder is taken.
                                         If ds.Tables(n).TableName.Equals(tablaseleccinda.TableName) Then
                                             Dim c As Integer
-                                            ' posiciones holds indices in ascending order, so
-                                            ' walking it backwards removes the highest row first
-                                            ' and keeps lower indices valid. If the target route
-                                            ' is the source route, the copies were appended at the
-                                            ' end and the original indices still hold. Example:
-                                            ' dragging B and C of A B C D onto their own route
-                                            ' gives A B C D B C, then removing 2 and 1 gives A D B
-                                            ' C.
+                                            ' posiciones holds the source rows. If the target
+                                            ' route is the source route, the copies were appended
+                                            ' at the end. Example: dragging B and C of A B C D
+                                            ' onto their own route gives A B C D B C, then
+                                            ' removing the first B and C gives A D B C.
                                             For c = posiciones.Count - 1 To 0 Step -1
-                                                ds.Tables(n).Rows.RemoveAt(CInt(posiciones(c)))
+                                                ds.Tables(n).Rows.Remove(posiciones(c))
                                             Next
                                             ' Reselecting the target fires AfterSelect, which
                                             ' rebinds the grid to the target route. Exit Sub stops
@@ -1071,24 +1068,24 @@ Public Class VisorDatosRt
                                 'Pues será lo más rápido de hacer ahora sí y hay que ver como se inserta
                                 Dim drr As DataRow
                                 drr = tp.NewRow
-                                drr(0) = ds.Tables.Item(j).Rows(k)(0)
-                                drr(1) = ds.Tables.Item(j).Rows(k)(1)
-                                drr(2) = ds.Tables.Item(j).Rows(k)(2)
-                                drr(3) = ds.Tables.Item(j).Rows(k)(3)
-                                drr(4) = ds.Tables.Item(j).Rows(k)(4)
-                                drr(5) = ds.Tables.Item(j).Rows(k)(5)
-                                drr(6) = ds.Tables.Item(j).Rows(k)(6)
+                                drr(0) = ds.Tables.Item(j).DefaultView(k).Row(0)
+                                drr(1) = ds.Tables.Item(j).DefaultView(k).Row(1)
+                                drr(2) = ds.Tables.Item(j).DefaultView(k).Row(2)
+                                drr(3) = ds.Tables.Item(j).DefaultView(k).Row(3)
+                                drr(4) = ds.Tables.Item(j).DefaultView(k).Row(4)
+                                drr(5) = ds.Tables.Item(j).DefaultView(k).Row(5)
+                                drr(6) = ds.Tables.Item(j).DefaultView(k).Row(6)
                                 tp.Rows.Add(drr)
                             Else
                                 Dim drr As DataRow
                                 drr = ti.NewRow
-                                drr(0) = ds.Tables.Item(j).Rows(k)(0)
-                                drr(1) = ds.Tables.Item(j).Rows(k)(1)
-                                drr(2) = ds.Tables.Item(j).Rows(k)(2)
-                                drr(3) = ds.Tables.Item(j).Rows(k)(3)
-                                drr(4) = ds.Tables.Item(j).Rows(k)(4)
-                                drr(5) = ds.Tables.Item(j).Rows(k)(5)
-                                drr(6) = ds.Tables.Item(j).Rows(k)(6)
+                                drr(0) = ds.Tables.Item(j).DefaultView(k).Row(0)
+                                drr(1) = ds.Tables.Item(j).DefaultView(k).Row(1)
+                                drr(2) = ds.Tables.Item(j).DefaultView(k).Row(2)
+                                drr(3) = ds.Tables.Item(j).DefaultView(k).Row(3)
+                                drr(4) = ds.Tables.Item(j).DefaultView(k).Row(4)
+                                drr(5) = ds.Tables.Item(j).DefaultView(k).Row(5)
+                                drr(6) = ds.Tables.Item(j).DefaultView(k).Row(6)
                                 ti.Rows.Add(drr)
                             End If
 
@@ -1514,6 +1511,7 @@ Public Class VisorDatosRt
             TreeView1.Nodes.Add("Rutas")
             ' Loads the new file into Form1.TodasCarpRt. The viewer opened below builds its tree
             ' from that list in its Load.
+            cf.ArchivoRts = nombrefichero
             Me.Cargart_paraPocket(nombrefichero)
             cf.GuardaProtocolo()
 

@@ -108,6 +108,7 @@ Partial Class VisorDatosTr
         '
         'TreeView1
         '
+        Me.TreeView1.AllowDrop = True
         Me.TreeView1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TreeView1.ImageList = Me.ImageList1
         Me.TreeView1.LabelEdit = True

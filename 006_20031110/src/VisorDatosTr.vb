@@ -525,10 +525,10 @@ Public Class VisorDatosTr
                                 fila = dtmoviendo.NewRow()
                                 'Copiamos los valores
 
-                                fila.Item(0) = tabla.Tables(j).Rows(k).Item(0)
-                                fila.Item(1) = tabla.Tables(j).Rows(k).Item(1)
-                                fila.Item(2) = tabla.Tables(j).Rows(k).Item(2)
-                                fila.Item(3) = tabla.Tables(j).Rows(k).Item(3)
+                                fila.Item(0) = tabla.Tables(j).DefaultView(k).Row.Item(0)
+                                fila.Item(1) = tabla.Tables(j).DefaultView(k).Row.Item(1)
+                                fila.Item(2) = tabla.Tables(j).DefaultView(k).Row.Item(2)
+                                fila.Item(3) = tabla.Tables(j).DefaultView(k).Row.Item(3)
 
                                 dtmoviendo.Rows.Add(fila)
                             End If
@@ -673,14 +673,11 @@ Public Class VisorDatosTr
                                 'Vamos eliminando las tablas
                                 Dim pos As Integer
 
-                                ' posiciones holds row indexes in ascending order, because
-                                ' TreeView1 MouseMove adds them as k rises. Removing from the last
-                                ' one keeps the earlier indexes valid. With positions 2 and 5,
-                                ' removing 5 first leaves row 2 where it was. tablaseleccinda is
-                                ' the live source track table, so this turns the copy into a move.
+                                ' posiciones holds the dragged rows. tablaseleccinda is the live
+                                ' source track table, so this turns the copy into a move.
                                 For pos = posiciones.Count - 1 To 0 Step -1
                                     'Eliminamos los puntos desde el grid
-                                    tablaseleccinda.Rows.RemoveAt(CInt(posiciones(pos)))
+                                    tablaseleccinda.Rows.Remove(posiciones(pos))
                                 Next
 
                                 TreeView1.SelectedNode = NodoDestino
@@ -916,10 +913,10 @@ Public Class VisorDatosTr
                                 fila = dtmoviendo.NewRow()
                                 'Copiamos los valores
 
-                                fila.Item(0) = tabla.Tables(j).Rows(k).Item(0)
-                                fila.Item(1) = tabla.Tables(j).Rows(k).Item(1)
-                                fila.Item(2) = tabla.Tables(j).Rows(k).Item(2)
-                                fila.Item(3) = tabla.Tables(j).Rows(k).Item(3)
+                                fila.Item(0) = tabla.Tables(j).DefaultView(k).Row.Item(0)
+                                fila.Item(1) = tabla.Tables(j).DefaultView(k).Row.Item(1)
+                                fila.Item(2) = tabla.Tables(j).DefaultView(k).Row.Item(2)
+                                fila.Item(3) = tabla.Tables(j).DefaultView(k).Row.Item(3)
 
                                 dtmoviendo.Rows.Add(fila)
                             End If
@@ -1223,8 +1220,8 @@ Public Class VisorDatosTr
                         tablaseleccinda.Namespace = tb.Tables(j).Namespace
 
                         For k = 0 To tb.Tables(j).Rows.Count - 1
-                            ' IsSelected takes the grid row index, which is paired here with the
-                            ' row at the same index in the bound table.
+                            ' IsSelected takes the grid row index, which is the row at the same
+                            ' index in the table's DefaultView the grid shows.
                             If DataGrid1.IsSelected(k) Then
                                 'La seleccionamos
 
@@ -1232,13 +1229,13 @@ Public Class VisorDatosTr
                                 'filas
                                 fila = dtmoviendo.NewRow()
 
-                                fila.Item(0) = tb.Tables(j).Rows(k).Item(0)
-                                fila.Item(1) = tb.Tables(j).Rows(k).Item(1)
-                                fila.Item(2) = tb.Tables(j).Rows(k).Item(2)
-                                fila.Item(3) = tb.Tables(j).Rows(k).Item(3)
+                                fila.Item(0) = tb.Tables(j).DefaultView(k).Row.Item(0)
+                                fila.Item(1) = tb.Tables(j).DefaultView(k).Row.Item(1)
+                                fila.Item(2) = tb.Tables(j).DefaultView(k).Row.Item(2)
+                                fila.Item(3) = tb.Tables(j).DefaultView(k).Row.Item(3)
 
                                 dtmoviendo.Rows.Add(fila)
-                                posiciones.Add(k)
+                                posiciones.Add(tb.Tables(j).DefaultView(k).Row)
                             End If
                         Next
                     End If

@@ -19,8 +19,8 @@ Public Class VisorDatosWp
     Public latabla As Integer = 0
     Dim fichero_wp As String
     ''' <summary>
-    ''' Source row indices in ds.Tables(latabla) of the rows being dragged, in ascending order. They
-    ''' match the rows of dtmoviendo one to one.
+    ''' Source rows in ds.Tables(latabla) of the rows being dragged, in grid order. They match the
+    ''' rows of dtmoviendo one to one.
     ''' </summary>
     Dim posiciones As ArrayList = New ArrayList()
 
@@ -235,8 +235,7 @@ Public Class VisorDatosWp
                 'Escribimos documento en el archivo
                 .Close()
             End With
-            ' The folder list is rebuilt from the rows left after the write. Links are set to
-            ' empty here even though they were written to the file.
+            ' The folder list is rebuilt from the rows left after the write.
             Form1.TodasCarpetas.Clear()
 
             For t = 0 To ds.Tables.Count - 1
@@ -250,7 +249,7 @@ Public Class VisorDatosWp
                     wp.Longitud = ds.Tables(t).Rows(j).Item(2)
                     wp.Altura = ds.Tables(t).Rows(j).Item(3)
                     wp.Descripcion = ds.Tables(t).Rows(j).Item(4)
-                    wp.HyperVinculo = ""
+                    wp.HyperVinculo = ds.Tables(t).Rows(j).Item(6).ToString()
 
                     Dim ro2 As Integer = 0
                     For i = 0 To d.Lista.Length - 1
@@ -313,8 +312,7 @@ Public Class VisorDatosWp
             End If
 
             ' dtmoviendo is shared scratch space, also used by both delete paths. It is refilled
-            ' at each drag start, and posiciones records the source row of each copied row in
-            ' ascending order.
+            ' at each drag start, and posiciones records the source row of each copied row.
             dtmoviendo.Clear()
             posiciones.Clear()
 
@@ -323,13 +321,13 @@ Public Class VisorDatosWp
                 If DGWaypoint.IsSelected(i) Then
                     Dim dr As DataRow = dtmoviendo.NewRow
 
-                    dr.Item(0) = ds.Tables(latabla).Rows(i).Item(0)
-                    dr.Item(1) = ds.Tables(latabla).Rows(i).Item(1)
-                    dr.Item(2) = ds.Tables(latabla).Rows(i).Item(2)
-                    dr.Item(3) = ds.Tables(latabla).Rows(i).Item(3)
-                    dr.Item(4) = ds.Tables(latabla).Rows(i).Item(4)
-                    dr.Item(5) = ds.Tables(latabla).Rows(i).Item(5)
-                    dr.Item(6) = ds.Tables(latabla).Rows(i).Item(6)
+                    dr.Item(0) = ds.Tables(latabla).DefaultView(i).Row.Item(0)
+                    dr.Item(1) = ds.Tables(latabla).DefaultView(i).Row.Item(1)
+                    dr.Item(2) = ds.Tables(latabla).DefaultView(i).Row.Item(2)
+                    dr.Item(3) = ds.Tables(latabla).DefaultView(i).Row.Item(3)
+                    dr.Item(4) = ds.Tables(latabla).DefaultView(i).Row.Item(4)
+                    dr.Item(5) = ds.Tables(latabla).DefaultView(i).Row.Item(5)
+                    dr.Item(6) = ds.Tables(latabla).DefaultView(i).Row.Item(6)
 
                     dtmoviendo.Rows.Add(dr)
                     posiciones.Add(i)
@@ -469,13 +467,13 @@ Public Class VisorDatosWp
             If DGWaypoint.IsSelected(i) = False Then
                 Dim dr As DataRow = dtmoviendo.NewRow
 
-                dr.Item(0) = ds.Tables(latabla).Rows(i).Item(0)
-                dr.Item(1) = ds.Tables(latabla).Rows(i).Item(1)
-                dr.Item(2) = ds.Tables(latabla).Rows(i).Item(2)
-                dr.Item(3) = ds.Tables(latabla).Rows(i).Item(3)
-                dr.Item(4) = ds.Tables(latabla).Rows(i).Item(4)
-                dr.Item(5) = ds.Tables(latabla).Rows(i).Item(5)
-                dr.Item(6) = ds.Tables(latabla).Rows(i).Item(6)
+                dr.Item(0) = ds.Tables(latabla).DefaultView(i).Row.Item(0)
+                dr.Item(1) = ds.Tables(latabla).DefaultView(i).Row.Item(1)
+                dr.Item(2) = ds.Tables(latabla).DefaultView(i).Row.Item(2)
+                dr.Item(3) = ds.Tables(latabla).DefaultView(i).Row.Item(3)
+                dr.Item(4) = ds.Tables(latabla).DefaultView(i).Row.Item(4)
+                dr.Item(5) = ds.Tables(latabla).DefaultView(i).Row.Item(5)
+                dr.Item(6) = ds.Tables(latabla).DefaultView(i).Row.Item(6)
 
                 dtmoviendo.Rows.Add(dr)
 
@@ -612,12 +610,10 @@ Public Class VisorDatosWp
                             Next
 
 
-                            ' Removes from the last position to the first, so earlier positions
-                            ' stay valid. For source rows 1, 3 and 4, row 4 goes first, then 3,
-                            ' then 1. This must run before SelectedNode changes below, because
-                            ' AfterSelect reassigns latabla.
+                            ' Removes the source rows. This must run before SelectedNode changes
+                            ' below, because AfterSelect reassigns latabla.
                             For p As Integer = posiciones.Count - 1 To 0 Step -1
-                                ds.Tables(latabla).Rows.RemoveAt(posiciones(p))
+                                ds.Tables(latabla).Rows.Remove(posiciones(p))
                             Next
 
                             ' Selecting the target runs AfterSelect, which shows that folder and
@@ -658,18 +654,18 @@ Public Class VisorDatosWp
 
                     Dim wp As Waypoint = New Waypoint
 
-                    wp.Nombre = ds.Tables(latabla).Rows(i).Item(0)
-                    wp.Latitud = ds.Tables(latabla).Rows(i).Item(1)
-                    wp.Longitud = ds.Tables(latabla).Rows(i).Item(2)
-                    wp.Altura = ds.Tables(latabla).Rows(i).Item(3)
-                    wp.Descripcion = ds.Tables(latabla).Rows(i).Item(4)
-                    wp.HyperVinculo = ds.Tables(latabla).Rows(i).Item(6)
+                    wp.Nombre = ds.Tables(latabla).DefaultView(i).Row.Item(0)
+                    wp.Latitud = ds.Tables(latabla).DefaultView(i).Row.Item(1)
+                    wp.Longitud = ds.Tables(latabla).DefaultView(i).Row.Item(2)
+                    wp.Altura = ds.Tables(latabla).DefaultView(i).Row.Item(3)
+                    wp.Descripcion = ds.Tables(latabla).DefaultView(i).Row.Item(4)
+                    wp.HyperVinculo = ds.Tables(latabla).DefaultView(i).Row.Item(6)
                     Dim ro As Integer = 0
                     Dim o As Integer
                     For o = 0 To d.Lista.Length - 1
                         Dim da As vitacora.datum = d.Lista(o)
 
-                        If da.nombre_datum.Equals(ds.Tables(latabla).Rows(i).Item(5)) = True Then
+                        If da.nombre_datum.Equals(ds.Tables(latabla).DefaultView(i).Row.Item(5)) = True Then
                             ro = o
                             Exit For
                         End If
@@ -691,18 +687,18 @@ Public Class VisorDatosWp
 
                     Dim wp As Waypoint = New Waypoint
 
-                    wp.Nombre = ds.Tables(latabla).Rows(i).Item(0)
-                    wp.Latitud = ds.Tables(latabla).Rows(i).Item(1)
-                    wp.Longitud = ds.Tables(latabla).Rows(i).Item(2)
-                    wp.Altura = ds.Tables(latabla).Rows(i).Item(3)
-                    wp.Descripcion = ds.Tables(latabla).Rows(i).Item(4)
-                    wp.HyperVinculo = ds.Tables(latabla).Rows(i).Item(6)
+                    wp.Nombre = ds.Tables(latabla).DefaultView(i).Row.Item(0)
+                    wp.Latitud = ds.Tables(latabla).DefaultView(i).Row.Item(1)
+                    wp.Longitud = ds.Tables(latabla).DefaultView(i).Row.Item(2)
+                    wp.Altura = ds.Tables(latabla).DefaultView(i).Row.Item(3)
+                    wp.Descripcion = ds.Tables(latabla).DefaultView(i).Row.Item(4)
+                    wp.HyperVinculo = ds.Tables(latabla).DefaultView(i).Row.Item(6)
                     Dim ro As Integer = 0
                     Dim o As Integer
                     For o = 0 To d.Lista.Length - 1
                         Dim da As vitacora.datum = d.Lista(o)
 
-                        If da.nombre_datum.Equals(ds.Tables(latabla).Rows(i).Item(5)) = True Then
+                        If da.nombre_datum.Equals(ds.Tables(latabla).DefaultView(i).Row.Item(5)) = True Then
                             ro = o
                             Exit For
                         End If
@@ -1283,6 +1279,7 @@ Public Class VisorDatosWp
             ' The folder list is replaced and refilled from the file just written. That file
             ' yields a single empty "Zallalia" folder, which the new viewer loads in its Load
             ' handler.
+            conftotal.ArchivoWpts = f
             Form1.TodasCarpetas = New ArrayList()
             Dim xt As System.Xml.XmlDocument = New System.Xml.XmlDocument()
             ' Without a resolver, no external DTD or entity is fetched while loading.
@@ -1337,13 +1334,13 @@ Public Class VisorDatosWp
                 If DGWaypoint.IsSelected(i) = False Then
                     Dim dr As DataRow = dtmoviendo.NewRow
 
-                    dr.Item(0) = ds.Tables(latabla).Rows(i).Item(0)
-                    dr.Item(1) = ds.Tables(latabla).Rows(i).Item(1)
-                    dr.Item(2) = ds.Tables(latabla).Rows(i).Item(2)
-                    dr.Item(3) = ds.Tables(latabla).Rows(i).Item(3)
-                    dr.Item(4) = ds.Tables(latabla).Rows(i).Item(4)
-                    dr.Item(5) = ds.Tables(latabla).Rows(i).Item(5)
-                    dr.Item(6) = ds.Tables(latabla).Rows(i).Item(6)
+                    dr.Item(0) = ds.Tables(latabla).DefaultView(i).Row.Item(0)
+                    dr.Item(1) = ds.Tables(latabla).DefaultView(i).Row.Item(1)
+                    dr.Item(2) = ds.Tables(latabla).DefaultView(i).Row.Item(2)
+                    dr.Item(3) = ds.Tables(latabla).DefaultView(i).Row.Item(3)
+                    dr.Item(4) = ds.Tables(latabla).DefaultView(i).Row.Item(4)
+                    dr.Item(5) = ds.Tables(latabla).DefaultView(i).Row.Item(5)
+                    dr.Item(6) = ds.Tables(latabla).DefaultView(i).Row.Item(6)
 
                     dtmoviendo.Rows.Add(dr)
 
