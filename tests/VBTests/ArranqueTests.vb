@@ -14,6 +14,8 @@ Public Class ArranqueTests
         Thread.CurrentThread.CurrentCulture = cultura
         Dim splash As New SplashScreen
         splash.Dispose()
+        ' The splash's Load starts the 30-minute demo session, which the map's paint checks.
+        SplashScreen.tiempo = Environment.TickCount
     End Sub
 
     <Fact>
