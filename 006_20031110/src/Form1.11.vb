@@ -492,9 +492,10 @@ Partial Public Class Form1
         End If
 
         Dim confs As ConfTotalSingleton = ConfTotalSingleton.GetInstance
-        ' This is reached only when no layer was checked or the checked layers were empty. The
-        ' fallback is the whole globe, from 90 down to -90 and from -180 to 180.
-        If xini = (-200) And xfin = (-200) And yini = -200 And yfin = (-200) Then
+        ' This is reached when no layer was checked, the checked layers were empty, or their
+        ' points span no width or no height (a single waypoint), which would give a calibration
+        ' with no area. The fallback is the whole globe, from 90 down to -90 and from -180 to 180.
+        If xini = xfin Or yini = yfin Then
             xini = +90.0#
             xfin = -90.0#
             yini = -180.0#

@@ -8,6 +8,9 @@ Public Class ArranqueTests
     ' What the splash does before "Iniciar": es-ES culture, the data files written beside the
     ' program from the embedded copies, and the start of the session's 30 minutes (tiempo).
     Friend Shared Sub DetrasDelSplash()
+        ' An error in a window's event fails the test instead of ending the message loop.
+        RemoveHandler Application.ThreadException, AddressOf Relanza
+        AddHandler Application.ThreadException, AddressOf Relanza
         SplashScreen.tiempo = Environment.TickCount
         Dim cultura As New CultureInfo("es-ES", True)
         cultura.NumberFormat.NumberDecimalSeparator = ","
@@ -19,10 +22,10 @@ Public Class ArranqueTests
         Next
         Dim splash As New SplashScreen
         splash.Dispose()
-        ' A new process starts with no folders loaded.
-        Form1.TodasCarpetas.Clear()
-        Form1.TodasCarpRt.Clear()
-        Form1.TodasCarpTr.Clear()
+    End Sub
+
+    Private Shared Sub Relanza(ByVal sender As Object, ByVal e As ThreadExceptionEventArgs)
+        Throw New Exception("Error en un evento de la ventana: " & e.Exception.ToString(), e.Exception)
     End Sub
 
     <Fact>
