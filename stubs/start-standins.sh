@@ -15,6 +15,8 @@ env_file="$STANDINS_DIR/standins.env"
 if [ -f "$env_file" ]; then  # stop the ones started before
   pid=$(sed -n 's/^export HTTP_STANDIN_PID=//p' "$env_file")
   [ -n "$pid" ] && kill "$pid" 2>/dev/null || true
+  pid=$(sed -n 's/^export GPS_STANDIN_PID=//p' "$env_file")
+  [ -n "$pid" ] && kill "$pid" 2>/dev/null || true
   rm -f "$env_file"
 fi
 [ "${1:-}" = "--stop" ] && exit 0
@@ -35,4 +37,25 @@ export HTTP_STANDIN_PID=$pid
 export http_proxy=http://127.0.0.1:$port
 export no_proxy=127.0.0.1,localhost
 END
+
+# GPS receiver stand-in (gps_standin.py), only when GPS_STANDIN_MODE is set (garmin): a
+# pseudo-terminal linked at $STANDINS_DIR/gps (or $GPS_STANDIN_LINK), which COM n reaches through
+# AXMSCOMM_PORT<n> (n: $GPS_STANDIN_COM, default 1, the port of Propiedades.xml); what the program
+# uploads goes to $STANDINS_DIR/gps_recibido.jsonl.
+if [ -n "${GPS_STANDIN_MODE:-}" ]; then
+  gps_link="${GPS_STANDIN_LINK:-$STANDINS_DIR/gps}"
+  rm -f "$gps_link"
+  nohup /usr/bin/python3 "$here/gps_standin.py" --mode "$GPS_STANDIN_MODE" --link "$gps_link" \
+    --recibido "$STANDINS_DIR/gps_recibido.jsonl" >"$STANDINS_DIR/gps_standin.log" 2>&1 </dev/null &
+  gps_pid=$!
+  for _ in $(seq 100); do
+    [ -L "$gps_link" ] && break
+    kill -0 "$gps_pid" 2>/dev/null || { cat "$STANDINS_DIR/gps_standin.log" >&2; exit 1; }
+    sleep 0.1
+  done
+  cat >>"$env_file" <<END
+export GPS_STANDIN_PID=$gps_pid
+export AXMSCOMM_PORT${GPS_STANDIN_COM:-1}=$gps_link
+END
+fi
 cat "$env_file"

@@ -99,7 +99,7 @@ Public Class DescTrGarmin
 
                     If Asc(strbF.Chars(i)) = 68 Then
 
-                        j = Asc(strbF.Chars(i + 2)) + Asc(strbF.Chars(i + 1))
+                        j = Asc(strbF.Chars(i + 2)) * 256 + Asc(strbF.Chars(i + 1))
 
                         If j > 299 And j < 305 Then
                             TipoTrackA = j

@@ -504,18 +504,13 @@ Partial Public Class Form1
             Dim inca As Integer = 0
             Dim trtemp As Track
             Dim lostrtemp As ArrayList
-            ' Every track in every folder is flattened into one list in folder order and sent
-            ' together. Folder and track-group boundaries are not passed on.
+            ' The point lists of every track in every folder, in folder order, sent together.
             For todb = 0 To TodasCarpTr.Count - 1
                 Dim ds As CarpetasTr = CType(TodasCarpTr(todb), CarpetasTr)
                 Dim dataset As New DataSet(ds.Nombre)
                 For ruta = 0 To ds.lostr.Count - 1
                     Dim tr As LosTracks = CType(ds.lostr(ruta), LosTracks)
-                    lostrtemp = tr.ListaTrack
-                    For inca = 0 To lostrtemp.Count - 1
-                        trtemp = CType(lostrtemp(inca), Track)
-                        todostrtemp.Add(trtemp)
-                    Next
+                    todostrtemp.Add(tr.ListaTrack)
                 Next
             Next
 
@@ -582,7 +577,7 @@ Partial Public Class Form1
             For todb = 0 To TodasCarpRt.Count - 1
                 Dim ds As CarpetasRt = CType(TodasCarpRt(todb), CarpetasRt)
                 For nds = 0 To ds.lasRt.Count - 1
-                    TodasRutasGarmin.Rutas.Add(CType(ds.lasRt(nds), LasRutas))
+                    TodasRutasGarmin.Rutas.Add(CType(ds.lasRt(nds), LasRutas).ListaRutas)
                     TodasRutasGarmin.NombrsPaRutas.Add(CType(ds.lasRt(nds), LasRutas).Nombre)
                 Next
             Next
