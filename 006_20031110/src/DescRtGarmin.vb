@@ -517,7 +517,7 @@ Public Class DescRtGarmin
         Dim notifier As NotificacionMsn = CType(sender, NotificacionMsn)
 
         If notifier.Equals(Me.taskbarNotifier1) Then
-            Dim vetr As New VisorDatosTr(fr)
+            Dim vetr As New VisorDatosRt(fr)
             vetr.Show()
         End If
 

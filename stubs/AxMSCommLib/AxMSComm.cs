@@ -67,7 +67,7 @@ namespace AxMSCommLib
             {
                 lock (recibido)
                 {
-                    if (serie != null) recibido.Append(serie.ReadExisting());
+                    if (serie != null && serie.BytesToRead > 0) recibido.Append(serie.ReadExisting()); // Mono's waits when nothing came
                     int n = InputLen > 0 ? Math.Min(InputLen, recibido.Length) : recibido.Length;
                     string s = recibido.ToString(0, n);
                     recibido.Remove(0, n);
@@ -119,7 +119,7 @@ namespace AxMSCommLib
         void Cerrar()
         {
             abierto = false;
-            if (serie != null) serie.Close();
+            if (serie != null) { serie.DiscardOutBuffer(); serie.Close(); } // a port with nothing attached never drains
             if (lector != null) lector.Join();
             if (fichero != null) fichero.Close();
             serie = null; fichero = null; lector = null;
