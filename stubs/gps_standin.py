@@ -174,11 +174,11 @@ class Garmin:
 
 
 class Magellan:
-    """Magellan $PMGN sentences: not written yet (see shared GPS.md)."""
+    """Magellan $PMGN sentences (Desc*/Envia*Magellan): not written yet."""
 
 
 class Nmea:
-    """Stream of NMEA sentences: not written yet (see shared GPS.md)."""
+    """Stream of NMEA sentences (the navigation panel, Form1.NMEA2): not written yet."""
 
 
 MODOS = {"garmin": Garmin, "magellan": Magellan, "nmea": Nmea}
