@@ -20,7 +20,7 @@ Public Class GarminTests
         SplashScreen.tiempo = Environment.TickCount ' the trial session starts, as in the splash's Load
         fr = New Form1
         fr.Show()
-        ' Propiedades.xml, configuracion/Protocolo GARMIN, read by Form1 at its start
+        ' in place of what Form1 read from Propiedades.xml (configuracion Protocolo, Puerto, Velocidad): GARMIN on COM 7
         Dim conf As ConfTotalSingleton = ConfTotalSingleton.GetInstance()
         conf.TipoProtocolo = 1
         conf.puerto = Puerto
