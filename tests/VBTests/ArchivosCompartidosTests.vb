@@ -55,14 +55,15 @@ Public Class ArchivosCompartidosTests
         Return o.GetType().GetProperty(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o, Nothing)
     End Function
 
-    ' Runs the call with a timer that closes each message box (a form of this thread) from inside
-    ' its modal loop and keeps its text.
+    ' Runs the call with a timer that closes each message box from inside its modal loop and keeps
+    ' its text.
     Private Sub CerrandoAvisos(ByVal llamada As Action)
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                For Each o As Form In Application.OpenForms
-                                   If Not (TypeOf o Is Form1 OrElse TypeOf o Is SubeFTP OrElse TypeOf o Is VArchivosFTP) Then
-                                       avisos.Add(CStr(o.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)))
+                                   Dim texto As FieldInfo = o.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                   If texto IsNot Nothing Then
+                                       avisos.Add(CStr(texto.GetValue(o)))
                                        o.Close()
                                        Exit For
                                    End If
