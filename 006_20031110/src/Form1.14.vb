@@ -518,6 +518,8 @@ Partial Public Class Form1
         ' 2. Convertimos los puntos gps a pixels
         Dim ListaGps As New ArrayList
         Dim xpant4, ypant4, xpant3, ypant3, xpant2, ypant2, xpant1, ypant1 As Double
+        Dim ptox As Double = Me.MapaGrande.ptoxanterior / Me.MapaGrande.Zoom + Me.MapaGrande.srcx
+        Dim ptoy As Double = Me.MapaGrande.ptoyanterior / Me.MapaGrande.Zoom + Me.MapaGrande.srcy
         For Each ficIndice In lista
             ' Hacemos las transf. para calc posicon punto GPS dada en pixels
             losindices = New PuntosCuadrado
@@ -592,9 +594,9 @@ Partial Public Class Form1
                 losindices.AbajoDcha.Y = losindices.Punto4.Y
             End If
             ' The comparisons are strict, so a point lying exactly on the edge of an index
-            ' rectangle is not matched. ptoxanterior and ptoyanterior are compared directly with
-            ' the pixel corners, so they must be in the same pixel units.
-            If losindices.ArribaIzda.X < Me.MapaGrande.ptoxanterior And losindices.AbajoDcha.X > Me.MapaGrande.ptoxanterior And losindices.ArribaIzda.Y > Me.MapaGrande.ptoyanterior And losindices.AbajoDcha.Y < Me.MapaGrande.ptoyanterior Then
+            ' rectangle is not matched. The clicked point is taken in image pixels, as dgeoref
+            ' takes the mouse.
+            If losindices.ArribaIzda.X < ptox And losindices.AbajoDcha.X > ptox And losindices.ArribaIzda.Y > ptoy And losindices.AbajoDcha.Y < ptoy Then
                 ' si se encuentra el punto pasado metemos el nombre del fichero
                 ListaGps.Add(ficIndice.Nombre)
             End If

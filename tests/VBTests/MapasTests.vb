@@ -341,6 +341,39 @@ Public Class MapasTests
     End Sub
 
     <Fact>
+    Public Sub J15_BuscarMapaTomaElPuntoEnPixelsDelMapa()
+        Detras()
+        Dim dir As String = Carpeta("buscar")
+        Dim gps As String = Calibra(dir, "latlon", 4, False, 0)
+        Dim f As New Form1
+        f.Show()
+        Application.DoEvents()
+        f.Abre_mapa(gps)
+        Dim conf As ConfTotalSingleton = ConfTotalSingleton.GetInstance
+        Dim ruta As String = conf.ruta_map_indice
+        conf.ruta_map_indice = dir
+        ' The map moved 500 and 400 pixels: pixel (100, 75) of the map is at (600, 475) on screen.
+        Dim mg As MapaGrande = Ctl(f, "MapaGrande")
+        mg.srcx = -500
+        mg.srcy = -400
+        mg.ptoxanterior = 600
+        mg.ptoyanterior = 475
+        Dim elegido As Object = Nothing
+        Using c As New Contestador()
+            c.Otra = Sub(v As Form)
+                         elegido = Ctl(v, "ListBox1").Items(0)
+                         v.Close()
+                     End Sub
+            Llama(f, "MenuItem1_Click_1", Nothing, EventArgs.Empty)
+            Assert.Empty(c.Mensajes)
+        End Using
+        conf.ruta_map_indice = ruta
+        f.Hide()
+        f.Dispose()
+        Assert.Equal(gps, elegido)
+    End Sub
+
+    <Fact>
     Public Sub J38_AreaDeUnPoligonoEnCadaUnidadYReabre()
         Detras()
         Dim dir As String = Carpeta("area")
