@@ -154,6 +154,8 @@ Public Class VisorDatosRt
             ds.Namespace = t_car.Nombre
             tablas.Add(ds)
         Next m
+        ' With nothing bound, Mono's DataGrid throws when it loses the focus: an empty table instead.
+        DataGrid1.DataSource = New DataTable
         TreeView1.ExpandAll()
     End Sub
     Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
@@ -245,7 +247,7 @@ Public Class VisorDatosRt
                 End If
             Next
         Next
-        DataGrid1.DataSource = Nothing
+        DataGrid1.DataSource = New DataTable
         DataGrid1.Text = ""
 
     End Sub
