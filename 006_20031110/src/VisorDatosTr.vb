@@ -155,6 +155,8 @@ Public Class VisorDatosTr
             tst.Namespace = c.Nombre
             tablas.Add(tst)
         Next
+        ' With nothing bound, Mono's DataGrid throws when it loses the focus: an empty table instead.
+        DataGrid1.DataSource = New DataTable
 
         'Nos aseguramos que sale expandido
         TreeView1.ExpandAll()
@@ -868,7 +870,7 @@ Public Class VisorDatosTr
                 Next
             Next
             'No hay ningun nodo cargado
-            .DataSource = Nothing
+            .DataSource = New DataTable
             .Text = ""
 
         End With
