@@ -101,7 +101,6 @@ Public Class VisorDatosTr
             For i = 0 To c.lostr.Count - 1
                 'Sacaremos los tracks
                 losptos = DirectCast(c.lostr(i), LosTracks).ListaTrack
-                nodecarp.Nodes.Add(DirectCast(c.lostr(i), LosTracks).Nombre)
 
 
                 dtmoviendo2 = New DataTable(DirectCast(c.lostr(i), LosTracks).Nombre)
@@ -142,6 +141,7 @@ Public Class VisorDatosTr
 
                 Try
                     tst.Tables.Add(dtmoviendo2)
+                    nodecarp.Nodes.Add(DirectCast(c.lostr(i), LosTracks).Nombre)
                 Catch ex As DuplicateNameException
                     DirectCast(c.lostr(i), LosTracks).Nombre = DirectCast(c.lostr(i), LosTracks).Nombre & "(1)"
                     ' After a name clash, "(1)" is appended and i is stepped back so the For
