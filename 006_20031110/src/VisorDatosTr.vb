@@ -1247,7 +1247,7 @@ Public Class VisorDatosTr
 
             ' DoDragDrop blocks until the drop ends. Resetting iMouseDownRow afterwards stops the
             ' same button press from starting a second drag.
-            DataGrid1.DoDragDrop(dtmoviendo, DragDropEffects.Copy)
+            DataGrid1.DoDragDrop(dtmoviendo, DragDropEffects.Move)
             Me.iMouseDownRow = -1
 
         End If

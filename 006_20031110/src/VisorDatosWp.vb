@@ -82,8 +82,6 @@ Public Class VisorDatosWp
             dtp.Columns.Add("Enlace", System.Type.GetType("System.String"))
 
 
-            Me.TreeView1.Nodes(0).Nodes.Add(dtp.TableName)
-
             Dim i As Integer
             For i = 0 To (CType(Form1.TodasCarpetas(t), CarpetasWp).loswp.Count - 1)
 
@@ -100,6 +98,7 @@ Public Class VisorDatosWp
 
             Try
                 ds.Tables.Add(dtp)
+                Me.TreeView1.Nodes(0).Nodes.Add(dtp.TableName)
 
             Catch ex As DuplicateNameException
                 ' On a duplicate table name, "(1)" is appended to the folder's name and t is
@@ -112,6 +111,8 @@ Public Class VisorDatosWp
 
 
         Next
+        ' With nothing bound, Mono's DataGrid throws when it loses the focus: an empty table instead.
+        DGWaypoint.DataSource = New DataTable
 
         Me.TreeView1.ExpandAll()
 
