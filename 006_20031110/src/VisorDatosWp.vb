@@ -331,7 +331,7 @@ Public Class VisorDatosWp
                     dr.Item(6) = ds.Tables(latabla).DefaultView(i).Row.Item(6)
 
                     dtmoviendo.Rows.Add(dr)
-                    posiciones.Add(i)
+                    posiciones.Add(ds.Tables(latabla).DefaultView(i).Row)
                 End If
 
             Next
