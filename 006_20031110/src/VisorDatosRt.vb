@@ -171,6 +171,8 @@ Public Class VisorDatosRt
                     ' Clone keeps the table name and schema without rows. The tree drop later uses
                     ' this name to find the route the dragged points came from.
                     tablaseleccinda = t_c.Tables(j).Clone
+                    ' Mono's DataGrid fails on entering an empty table that is open to new rows (the grid is read-only).
+                    t_c.Tables(j).DefaultView.AllowNew = False
                     DataGrid1.DataSource = t_c.Tables(j)
                     ' Creamos un nuevo estilo
                     DataGrid1.TableStyles.Clear()

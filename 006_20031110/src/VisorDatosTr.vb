@@ -793,6 +793,8 @@ Public Class VisorDatosTr
                 For j = 0 To ds.Tables.Count - 1
 
                     If ds.Tables(j).TableName.Equals(e.Node.Text) Then
+                        ' Mono's DataGrid fails on entering an empty table that is open to new rows (the grid is read-only).
+                        ds.Tables(j).DefaultView.AllowNew = False
                         .DataSource = ds.Tables(j)
 
                         'Hemos encontrado el track buscado

@@ -1009,6 +1009,8 @@ Public Class VisorDatosWp
                 ' together with DataSource.
                 latabla = i
 
+                ' Mono's DataGrid fails on entering an empty table that is open to new rows (the grid is read-only).
+                ds.Tables(i).DefaultView.AllowNew = False
                 DGWaypoint.DataSource = ds.Tables(i)
                 DGWaypoint.TableStyles.Clear()
 
