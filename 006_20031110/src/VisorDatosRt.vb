@@ -154,6 +154,8 @@ Public Class VisorDatosRt
             ds.Namespace = t_car.Nombre
             tablas.Add(ds)
         Next m
+        ' With nothing bound, Mono's DataGrid throws when it loses the focus: an empty table instead.
+        DataGrid1.DataSource = New DataTable
         TreeView1.ExpandAll()
     End Sub
     Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
@@ -169,6 +171,8 @@ Public Class VisorDatosRt
                     ' Clone keeps the table name and schema without rows. The tree drop later uses
                     ' this name to find the route the dragged points came from.
                     tablaseleccinda = t_c.Tables(j).Clone
+                    ' Mono's DataGrid fails on entering an empty table that is open to new rows (the grid is read-only).
+                    t_c.Tables(j).DefaultView.AllowNew = False
                     DataGrid1.DataSource = t_c.Tables(j)
                     ' Creamos un nuevo estilo
                     DataGrid1.TableStyles.Clear()
@@ -245,7 +249,7 @@ Public Class VisorDatosRt
                 End If
             Next
         Next
-        DataGrid1.DataSource = Nothing
+        DataGrid1.DataSource = New DataTable
         DataGrid1.Text = ""
 
     End Sub

@@ -101,7 +101,6 @@ Public Class VisorDatosTr
             For i = 0 To c.lostr.Count - 1
                 'Sacaremos los tracks
                 losptos = DirectCast(c.lostr(i), LosTracks).ListaTrack
-                nodecarp.Nodes.Add(DirectCast(c.lostr(i), LosTracks).Nombre)
 
 
                 dtmoviendo2 = New DataTable(DirectCast(c.lostr(i), LosTracks).Nombre)
@@ -142,6 +141,7 @@ Public Class VisorDatosTr
 
                 Try
                     tst.Tables.Add(dtmoviendo2)
+                    nodecarp.Nodes.Add(DirectCast(c.lostr(i), LosTracks).Nombre)
                 Catch ex As DuplicateNameException
                     DirectCast(c.lostr(i), LosTracks).Nombre = DirectCast(c.lostr(i), LosTracks).Nombre & "(1)"
                     ' After a name clash, "(1)" is appended and i is stepped back so the For
@@ -155,6 +155,8 @@ Public Class VisorDatosTr
             tst.Namespace = c.Nombre
             tablas.Add(tst)
         Next
+        ' With nothing bound, Mono's DataGrid throws when it loses the focus: an empty table instead.
+        DataGrid1.DataSource = New DataTable
 
         'Nos aseguramos que sale expandido
         TreeView1.ExpandAll()
@@ -791,6 +793,8 @@ Public Class VisorDatosTr
                 For j = 0 To ds.Tables.Count - 1
 
                     If ds.Tables(j).TableName.Equals(e.Node.Text) Then
+                        ' Mono's DataGrid fails on entering an empty table that is open to new rows (the grid is read-only).
+                        ds.Tables(j).DefaultView.AllowNew = False
                         .DataSource = ds.Tables(j)
 
                         'Hemos encontrado el track buscado
@@ -868,7 +872,7 @@ Public Class VisorDatosTr
                 Next
             Next
             'No hay ningun nodo cargado
-            .DataSource = Nothing
+            .DataSource = New DataTable
             .Text = ""
 
         End With
@@ -1245,7 +1249,7 @@ Public Class VisorDatosTr
 
             ' DoDragDrop blocks until the drop ends. Resetting iMouseDownRow afterwards stops the
             ' same button press from starting a second drag.
-            DataGrid1.DoDragDrop(dtmoviendo, DragDropEffects.Copy)
+            DataGrid1.DoDragDrop(dtmoviendo, DragDropEffects.Move)
             Me.iMouseDownRow = -1
 
         End If

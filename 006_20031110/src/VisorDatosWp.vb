@@ -82,8 +82,6 @@ Public Class VisorDatosWp
             dtp.Columns.Add("Enlace", System.Type.GetType("System.String"))
 
 
-            Me.TreeView1.Nodes(0).Nodes.Add(dtp.TableName)
-
             Dim i As Integer
             For i = 0 To (CType(Form1.TodasCarpetas(t), CarpetasWp).loswp.Count - 1)
 
@@ -100,6 +98,7 @@ Public Class VisorDatosWp
 
             Try
                 ds.Tables.Add(dtp)
+                Me.TreeView1.Nodes(0).Nodes.Add(dtp.TableName)
 
             Catch ex As DuplicateNameException
                 ' On a duplicate table name, "(1)" is appended to the folder's name and t is
@@ -112,6 +111,8 @@ Public Class VisorDatosWp
 
 
         Next
+        ' With nothing bound, Mono's DataGrid throws when it loses the focus: an empty table instead.
+        DGWaypoint.DataSource = New DataTable
 
         Me.TreeView1.ExpandAll()
 
@@ -330,7 +331,7 @@ Public Class VisorDatosWp
                     dr.Item(6) = ds.Tables(latabla).DefaultView(i).Row.Item(6)
 
                     dtmoviendo.Rows.Add(dr)
-                    posiciones.Add(i)
+                    posiciones.Add(ds.Tables(latabla).DefaultView(i).Row)
                 End If
 
             Next
@@ -1008,6 +1009,8 @@ Public Class VisorDatosWp
                 ' together with DataSource.
                 latabla = i
 
+                ' Mono's DataGrid fails on entering an empty table that is open to new rows (the grid is read-only).
+                ds.Tables(i).DefaultView.AllowNew = False
                 DGWaypoint.DataSource = ds.Tables(i)
                 DGWaypoint.TableStyles.Clear()
 
