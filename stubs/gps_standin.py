@@ -3,13 +3,13 @@
 
 It opens a pseudo-terminal in raw mode, makes its path known through a symlink (the path that
 AXMSCOMM_PORT<n> points COM n at) and speaks, as --mode says, the protocol the program's transfer
-code uses. Only the Garmin binary protocol is written; the dispatch in MODOS takes a Magellan or
-NMEA class later. It sends the waypoints, routes and tracks of a data file
+code uses: garmin (binary packets), magellan ($PMGN sentences) or nmea (a stream of $GPRMC, $GPGGA
+and $GPGSV, moving along the first track). It sends the waypoints, routes and tracks of a data file
 (stubs/data/gps_datos.json) and appends what the program uploads to a file (one JSON line each).
 
-    python3 stubs/gps_standin.py --link /tmp/gps --mode garmin [--datos F] [--recibido F] [--log F]
+    python3 stubs/gps_standin.py --link /tmp/gps --mode garmin|magellan|nmea [--datos F] [--recibido F] [--log F]
 """
-import argparse, json, os, pty, select, signal, struct, sys, termios, tty
+import argparse, json, math, os, pty, select, signal, struct, sys, termios, time, tty
 
 AQUI = os.path.dirname(os.path.abspath(__file__))
 DLE, ETX = 0x10, 0x03
@@ -173,12 +173,169 @@ class Garmin:
             log("desconocido", cod)
 
 
+def frase(cuerpo):
+    """'$' cuerpo '*' CS CR LF, CS the XOR of the characters of cuerpo (two upper-case hex digits)."""
+    cs = 0
+    for c in cuerpo.encode("cp1252"):
+        cs ^= c
+    return "$%s*%02X\r\n" % (cuerpo, cs)
+
+
+def ddmm(grados, cifras_grado, decimales):
+    """Degrees to the NMEA ddmm.mmm (dddmm.mmm) text and its hemisphere letter index (0 +, 1 -)."""
+    a = abs(grados)
+    g = int(a)
+    m = round((a - g) * 60, decimales)
+    if m >= 60:
+        g, m = g + 1, 0.0
+    return "%0*d%0*.*f" % (cifras_grado, g, decimales + 3, decimales, m), (0 if grados >= 0 else 1)
+
+
+def grados(texto, hemisferio):
+    v = float(texto)
+    g = int(v / 100)
+    d = g + (v - g * 100) / 60.0
+    return round(-d if hemisferio in ("S", "W") else d, 6)
+
+
 class Magellan:
-    """Magellan $PMGN sentences (Desc*/Envia*Magellan): not written yet."""
+    """Magellan $PMGN sentences, as the program's Desc*Magellan / Envia*Magellan classes use them.
+
+    Every line the device sends waits for the host's $PMGNCSM (the checksum of that line); every
+    WPL, RTE, TRK or END the host sends gets one from the device."""
+
+    def __init__(self, datos, escribe, recibido):
+        self.datos, self.escribe, self.recibido = datos, escribe, recibido
+        self.buf = b""
+        self.cola = []  # lines still to send, one per ACK
+
+    def wpl(self, w):
+        lat, hl = ddmm(w["lat"], 2, 3)
+        lon, ho = ddmm(w["lon"], 3, 3)
+        return frase("PMGNWPL,%s,%s,%s,%s,%07d,M,%s,%s,a" % (lat, "NS"[hl], lon, "EW"[ho], round(w["alt"]),
+                                                             w["nombre"], w.get("comentario", "")))
+
+    def manda_siguiente(self):
+        if self.cola:
+            self.escribe(self.cola.pop(0).encode("cp1252"))
+
+    def guarda(self, item):
+        with open(self.recibido, "a", encoding="utf-8") as f:
+            f.write(json.dumps(item, ensure_ascii=False) + "\n")
+        log("recibido", item)
+
+    def recibe(self, datos):
+        self.buf += datos
+        while b"\n" in self.buf:
+            linea, self.buf = self.buf.split(b"\n", 1)
+            self.linea(linea.decode("cp1252").strip())
+
+    def linea(self, l):
+        if not l.startswith("$") or "*" not in l:
+            return
+        cuerpo, cs = l[1:].rsplit("*", 1)
+        if frase(cuerpo)[-4:-2] != cs:
+            log("checksum erróneo", l)
+            return
+        d, f = self.datos, cuerpo.split(",")
+        if cuerpo == "PMGNCMD,HANDON":
+            self.cola = []
+        elif cuerpo == "PMGNCMD,WAYPOINT":  # the waypoints, and the routes' points, then END
+            vistos, self.cola = set(), []
+            for w in d["waypoints"] + [p for r in d["rutas"] for p in r["puntos"]]:
+                if w["nombre"] not in vistos:
+                    vistos.add(w["nombre"])
+                    self.cola.append(self.wpl(w))
+            self.cola.append(frase("PMGNCMD,END"))
+            self.manda_siguiente()
+        elif cuerpo == "PMGNCMD,ROUTE":  # two points a line: total,num,c,route,name1,icon1,name2,icon2
+            self.cola = []
+            for n, r in enumerate(d["rutas"], 1):
+                pares = [r["puntos"][i:i + 2] for i in range(0, len(r["puntos"]), 2)]
+                for k, par in enumerate(pares, 1):
+                    nombres = [p["nombre"] + ",a" for p in par] + ([","] if len(par) == 1 else [])
+                    self.cola.append(frase("PMGNRTE,%d,%d,c,%d,%s" % (len(pares), k, n, ",".join(nombres))))
+            self.cola.append(frase("PMGNCMD,END"))
+            self.manda_siguiente()
+        elif cuerpo == "PMGNCMD,TRACK":
+            self.cola = []
+            for t in d["tracks"]:
+                for k, p in enumerate(t["puntos"]):
+                    lat, hl = ddmm(p["lat"], 2, 3)
+                    lon, ho = ddmm(p["lon"], 3, 3)
+                    self.cola.append(frase("PMGNTRK,%s,%s,%s,%s,%05d,M,%02d%02d%02d.00,A" % (
+                        lat, "NS"[hl], lon, "EW"[ho], round(p["alt"]), 12, k // 60, k % 60)))
+            self.cola.append(frase("PMGNCMD,END"))
+            self.manda_siguiente()
+        elif f[0] == "PMGNCSM":  # the host's ACK: the next line
+            self.manda_siguiente()
+        elif f[0] in ("PMGNWPL", "PMGNTRK", "PMGNRTE", "PMGNCMD"):  # uploads, upload end
+            if f[0] == "PMGNWPL":
+                if len(f) != 10 or f[6] != "M":
+                    log("WPL malformado", l)
+                    return
+                self.guarda({"tipo": "waypoint", "nombre": f[7], "lat": grados(f[1], f[2]),
+                             "lon": grados(f[3], f[4]), "alt": float(f[5])})
+            elif f[0] == "PMGNTRK":
+                if len(f) != 9 or f[6] != "M":
+                    log("TRK malformado", l)
+                    return
+                self.guarda({"tipo": "punto_track", "lat": grados(f[1], f[2]), "lon": grados(f[3], f[4]),
+                             "alt": float(f[5])})
+            elif f[0] == "PMGNRTE":
+                self.guarda({"tipo": "ruta", "numero": f[4], "linea": "%s/%s" % (f[2], f[1]),
+                             "puntos": [x for x in f[5:] if x]})
+            self.escribe(frase("PMGNCSM," + cs).encode("cp1252"))
+        else:
+            log("desconocido", l)
 
 
 class Nmea:
-    """Stream of NMEA sentences (the navigation panel, Form1.NMEA2): not written yet."""
+    """Stream of NMEA sentences for the navigation panel (Form1.NMEA2): $GPRMC, $GPGGA and two
+    $GPGSV once a second, moving along the first track of the data file and back to its start."""
+    PASO = 0.1  # part of a leg of the track gone each second
+    SATELITES = [(1, 40, 83, 46), (2, 17, 308, 41), (12, 7, 344, 39), (14, 22, 228, 45),
+                 (17, 65, 110, 44), (22, 33, 160, 38), (25, 12, 45, ""), (31, 54, 270, 42)]
+
+    def __init__(self, datos, escribe, recibido):
+        self.escribe = escribe
+        self.puntos = datos["tracks"][0]["puntos"]
+        self.t = 0.0
+        self.ultimo = 0.0
+
+    def recibe(self, datos):
+        pass  # the panel only listens
+
+    def posicion(self, t):
+        n = len(self.puntos)
+        i = int(t) % n
+        a, b, x = self.puntos[i], self.puntos[(i + 1) % n], t - int(t)
+        return tuple(a[k] + (b[k] - a[k]) * x for k in ("lat", "lon", "alt"))
+
+    def tic(self):
+        ahora = time.time()
+        if ahora - self.ultimo < 1.0:
+            return
+        self.ultimo = ahora
+        lat0, lon0, _ = self.posicion(self.t)
+        self.t += self.PASO
+        lat, lon, alt = self.posicion(self.t)
+        dn = (lat - lat0) * 60.0  # nautical miles in the last second
+        de = (lon - lon0) * 60.0 * math.cos(math.radians(lat))
+        nudos = math.hypot(dn, de) * 3600
+        rumbo = math.degrees(math.atan2(de, dn)) % 360
+        hora = time.strftime("%H%M%S", time.gmtime(ahora))
+        la, hl = ddmm(lat, 2, 4)
+        lo, ho = ddmm(lon, 3, 4)
+        sats = self.SATELITES
+        salida = frase("GPRMC,%s,A,%s,%s,%s,%s,%.1f,%.1f,%s,,," % (
+            hora, la, "NS"[hl], lo, "EW"[ho], nudos, rumbo, time.strftime("%d%m%y", time.gmtime(ahora))))
+        salida += frase("GPGGA,%s,%s,%s,%s,%s,1,%02d,0.9,%.1f,M,51.0,M,," % (
+            hora, la, "NS"[hl], lo, "EW"[ho], sum(1 for s in sats if s[3] != ""), alt))
+        for k in range(0, len(sats), 4):
+            grupo = ",".join("%02d,%02d,%03d,%s" % s for s in sats[k:k + 4])
+            salida += frase("GPGSV,%d,%d,%02d,%s" % ((len(sats) + 3) // 4, k // 4 + 1, len(sats), grupo))
+        self.escribe(salida.encode("cp1252"))
 
 
 MODOS = {"garmin": Garmin, "magellan": Magellan, "nmea": Nmea}
@@ -212,17 +369,25 @@ def main():
 
     def escribe(b):
         log("->", b.hex(" "))
-        os.write(maestro, b)
+        try:
+            os.write(maestro, b)
+        except BlockingIOError:
+            pass  # nmea: nobody reads the port and its buffer is full; the sentence is lost
 
     modo = MODOS[a.mode](datos, escribe, a.recibido)
+    tic = getattr(modo, "tic", None)
+    if tic:
+        os.set_blocking(maestro, False)
     signal.signal(signal.SIGTERM, lambda *_: sys.exit(0))
     try:
         while True:  # the slave end stays open here, so the program can close and reopen it
-            r, _, _ = select.select([maestro], [], [], 1.0)
+            r, _, _ = select.select([maestro], [], [], 0.1 if tic else 1.0)
             if r:
                 b = os.read(maestro, 4096)
                 log("<-", b.hex(" "))
                 modo.recibe(b)
+            if tic:
+                tic()
     except KeyboardInterrupt:
         pass
     finally:
