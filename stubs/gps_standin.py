@@ -195,7 +195,7 @@ def grados(texto, hemisferio):
     v = float(texto)
     g = int(v / 100)
     d = g + (v - g * 100) / 60.0
-    return round(-d if hemisferio in ("S", "W") else d, 6)
+    return round(-d if hemisferio in ("S", "W") else d, 4)  # ddmm.mmm holds about 1e-5 degrees
 
 
 class Magellan:

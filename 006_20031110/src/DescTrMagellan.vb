@@ -155,10 +155,10 @@ Public Class DescTrMagellan
                                 'Si entra en un punto distinto al final es que es un punto track
                                 palabras_pl = arr(posx)
                                 ultimos_campos = palabras_pl.Split(CChar(","))
-                                ' A line with fewer than seven comma fields is not acknowledged.
+                                ' A line with fewer than nine comma fields is not acknowledged.
                                 ' It stays in Respuesta and is parsed again once more data is
                                 ' appended.
-                                If ultimos_campos.Length >= 7 Then
+                                If ultimos_campos.Length >= 9 Then
                                     Track = New Track
                                     Track.Altura = CDbl(ultimos_campos(5).Replace(".", ","))
                                     gmt = New GM
@@ -312,7 +312,7 @@ Public Class DescTrMagellan
         ' Here, if you had more than one clickable NotificationTest object for this form, you could id the one that was clicked by testing equality
         If clickedNotifier.Equals(taskbarNotifier1) Then
             ' Clicking the notifier title opens the website in the default browser.
-            System.Diagnostics.Process.Start("http://www.mapas-gps.example")
+            System.Diagnostics.Process.Start("xdg-open", "http://www.mapas-gps.example")
         End If
     End Sub
 

@@ -280,7 +280,7 @@ Public Class DescWpMagellan
         ' Here, if you had more than one clickable NotificationTest object for this form, you could id the one that was clicked by testing equality
         If clickedNotifier.Equals(taskbarNotifier1) Then
             ' Clicking the notifier title opens the website in the default browser.
-            System.Diagnostics.Process.Start("http://www.mapas-gps.example")
+            System.Diagnostics.Process.Start("xdg-open", "http://www.mapas-gps.example")
         End If
     End Sub
 

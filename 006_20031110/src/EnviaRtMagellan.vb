@@ -184,7 +184,7 @@ Public Class EnviaRtMagellan
                 Else
                     str = str + "W" + ","
                 End If
-                Cadalt = alt.ToString
+                Cadalt = alt.ToString.Replace(",", ".")
 
                 If Cadalt.Length > 7 Then
                     Cadalt = Cadalt.Substring(0, 7)
@@ -373,7 +373,7 @@ Public Class EnviaRtMagellan
     Private Sub Notifier_TitleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles taskbarNotifier1.TitleClick
         Dim tn1 As NotificacionMsn = CType(sender, NotificacionMsn)
         If tn1.Equals(taskbarNotifier1) Then
-            System.Diagnostics.Process.Start("http://www.vendor.example")
+            System.Diagnostics.Process.Start("xdg-open", "http://www.vendor.example")
         End If
 
     End Sub

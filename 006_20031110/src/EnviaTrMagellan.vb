@@ -189,7 +189,7 @@ Public Class EnviaTrMagellan
             Else
                 str = str + "W" + ","
             End If
-            Cadalt = alt.ToString
+            Cadalt = alt.ToString.Replace(",", ".")
 
             ' Altitude is forced to seven characters. Longer strings are cut, shorter ones get
             ' leading zeros, so 12 becomes "0000012".
@@ -257,7 +257,7 @@ Public Class EnviaTrMagellan
             Dim recibiendo() As String = salida.Split(Chr(10))
 
             For j = 0 To recibiendo.Length - 1
-                If recibiendo(j).Length > 10 Then
+                If recibiendo(j).Length > 13 Then
                     Dim cadenaverdad As String = "$PMGNCSM,3D*12"
                     If recibiendo(j).Substring(0, cadenaverdad.Length).Equals(cadenaverdad) Then
                         terminado = True
@@ -329,7 +329,7 @@ Public Class EnviaTrMagellan
     Private Sub Notifier_TitleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles taskbarNotifier1.TitleClick
         Dim tn1 As NotificacionMsn = CType(sender, NotificacionMsn)
         If tn1.Equals(taskbarNotifier1) Then
-            System.Diagnostics.Process.Start("http://www.vendor.example")
+            System.Diagnostics.Process.Start("xdg-open", "http://www.vendor.example")
         End If
 
     End Sub

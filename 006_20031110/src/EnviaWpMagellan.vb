@@ -168,7 +168,7 @@ Public Class EnviaWpMagellan
                 Rp = Rp & "W,"
             End If
             Dim altu As String
-            altu = h.ToString
+            altu = h.ToString.Replace(",", ".")
             ' Altitude text is cut or zero-padded on the left to 7 characters, e.g. 12.5 gives
             ' "00012.5".
             If altu.Length > 7 Then
@@ -311,7 +311,7 @@ Public Class EnviaWpMagellan
 
         If notifier.Equals(taskbarNotifier1) Then
 
-            Process.Start("http://www.mapasoft.example")
+            Process.Start("xdg-open", "http://www.mapasoft.example")
 
         End If
 

@@ -125,7 +125,7 @@ Partial Public Class Form1
                     longi1 = WpElegido.Longitud * Math.PI / 180
                     ' Spherical law of cosines. If rounding pushes the value past 1, Acos returns
                     ' NaN.
-                    numerito = Math.Sin(primerRad) * Math.Sin(longi1) + Math.Cos(primerRad) * Math.Cos(longi1) * Math.Cos(latit1 - segundoRad)
+                    numerito = Math.Sin(segundoRad) * Math.Sin(latit1) + Math.Cos(segundoRad) * Math.Cos(latit1) * Math.Cos(longi1 - primerRad)
                     numerito = Math.Acos(numerito)
                     ' Radians to degrees, then to minutes of arc. For example 0.5 degrees gives
                     ' 30.
@@ -144,7 +144,7 @@ Partial Public Class Form1
                 Dim info() As String
                 Dim msgNumber, msgCurrent As Integer
 
-                info = g.Split(","c)
+                info = g.Split("*"c)(0).Split(","c)
 
                 ' GSV fields: 1 total sentences in the cycle, 2 number of this sentence, 3
                 ' satellites in view, then four groups of number, elevation, azimuth and SNR.
