@@ -60,7 +60,7 @@ for _ in $(seq 100); do
   sleep 0.1
 done
 echo "export FTP_STANDIN_PID=$ftp_pid" >>"$env_file"
-# GPS receiver stand-in (gps_standin.py), only when GPS_STANDIN_MODE is set (garmin): a
+# GPS receiver stand-in (gps_standin.py), only when GPS_STANDIN_MODE is set (garmin, magellan or nmea): a
 # pseudo-terminal linked at $STANDINS_DIR/gps (or $GPS_STANDIN_LINK), which COM n reaches through
 # AXMSCOMM_PORT<n> (n: $GPS_STANDIN_COM, default 1, the port of Propiedades.xml); what the program
 # uploads goes to $STANDINS_DIR/gps_recibido.jsonl.
