@@ -48,15 +48,20 @@ Public Class MagellanNmeaTests
         Environment.SetEnvironmentVariable("AXMSCOMM_PORT" & Puerto, enlace)
     End Sub
 
-    ' Pumps the UI thread until hecho holds and the port is closed, or 30 s pass; message boxes are noted and closed.
+    ' Pumps the UI thread until hecho holds, the port is closed and the end popup or a message shows, or 30 s pass; message boxes are noted and closed.
     Private Sub Espera(ByVal hecho As Func(Of Boolean))
         Dim reloj As Stopwatch = Stopwatch.StartNew()
         Do
             Application.DoEvents()
             CierraMensajes()
             Thread.Sleep(20)
-        Loop Until (hecho() AndAlso Not PuertoAbierto()) OrElse reloj.Elapsed.TotalSeconds > 30
+        Loop Until (hecho() AndAlso Not PuertoAbierto() AndAlso (Notificadores().Any() OrElse mensajes.Any())) OrElse reloj.Elapsed.TotalSeconds > 30
     End Sub
+
+    ' The popup that ends a transfer (shown through Invoke from the worker thread).
+    Private Shared Function Notificadores() As IEnumerable(Of Form)
+        Return Application.OpenForms.OfType(Of NotificacionMsn)().Where(Function(n) n.Visible).ToArray()
+    End Function
 
     Private Sub CierraMensajes()
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
@@ -250,6 +255,9 @@ Public Class MagellanNmeaTests
         conf.TipoProtocolo = CInt(antes(0)) : conf.puerto = CInt(antes(1)) : conf.Velocidad = CInt(antes(2))
         For Each f As String In {enlace, enlace & ".log", fichRecibido}
             If File.Exists(f) Then File.Delete(f)
+        Next
+        For Each n As Form In Notificadores()
+            n.Close() : n.Dispose()
         Next
         fr.Hide()
         fr.Dispose()
