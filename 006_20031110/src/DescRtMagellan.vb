@@ -326,17 +326,14 @@ Public Class DescRtMagellan
                                                     End If
                                                 Next
 
-                                                ' On this path the acknowledgement is sent only when
-                                                ' field 7 matches a stored waypoint name.
-                                                temas = substrings(8).Split("*")
-                                                msaskpositi = "$PMGNCSM," & temas(1).Trim
-                                                msaskpositi = msaskpositi & "*" & GetChecksum(msaskpositi)
-                                                strInput = ""
-                                                fr.AxMSComm3.Output = msaskpositi & Chr(13) & Chr(10)
-                                                contadorDeIntentos = 0
-
                                             End If
                                         Next
+                                        temas = substrings(8).Split("*")
+                                        msaskpositi = "$PMGNCSM," & temas(1).Trim
+                                        msaskpositi = msaskpositi & "*" & GetChecksum(msaskpositi)
+                                        strInput = ""
+                                        fr.AxMSComm3.Output = msaskpositi & Chr(13) & Chr(10)
+                                        contadorDeIntentos = 0
                                     End If
                                 End If
                             End If
