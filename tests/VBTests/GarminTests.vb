@@ -58,7 +58,7 @@ Public Class GarminTests
                 End If
             Next
             Thread.Sleep(20)
-        Loop Until (hecho() AndAlso Not PuertoAbierto()) OrElse reloj.Elapsed.TotalSeconds > 30
+        Loop Until (hecho() AndAlso Not PuertoAbierto() AndAlso (Application.OpenForms.OfType(Of NotificacionMsn)().Any(Function(n) n.Visible) OrElse mensajes.Any())) OrElse reloj.Elapsed.TotalSeconds > 30
     End Sub
 
     Private Function PuertoAbierto() As Boolean
@@ -195,6 +195,9 @@ Public Class GarminTests
         If standin IsNot Nothing AndAlso Not standin.HasExited Then standin.Kill() : standin.WaitForExit()
         For Each f As String In {enlace, enlace & ".log", fichRecibido}
             If File.Exists(f) Then File.Delete(f)
+        Next
+        For Each n As Form In Application.OpenForms.OfType(Of NotificacionMsn)().Where(Function(x) x.Visible).ToArray()
+            n.Close() : n.Dispose() ' the popup that ends a transfer
         Next
         fr.Hide()
         fr.Dispose()
