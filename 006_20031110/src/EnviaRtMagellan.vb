@@ -132,6 +132,8 @@ Public Class EnviaRtMagellan
                         enlat = gm.minutos.ToString.ToString.Replace(",", ".")
                     End If
                 End If
+                ' Whole minutes get their point before the zeros: 30 gives "30.000".
+                If enlat.IndexOf(".") < 0 Then enlat &= "."
                 If enlat.Length < 6 Then
                     While enlat.Length < 6
                         enlat = enlat + "0"
@@ -171,6 +173,8 @@ Public Class EnviaRtMagellan
                         enlat = gm.minutos.ToString.ToString.Replace(",", ".")
                     End If
                 End If
+                ' Whole minutes get their point before the zeros: 30 gives "30.000".
+                If enlat.IndexOf(".") < 0 Then enlat &= "."
                 If enlat.Length < 6 Then
                     While enlat.Length < 6
                         enlat = enlat + "0"

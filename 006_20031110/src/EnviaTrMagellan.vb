@@ -135,6 +135,8 @@ Public Class EnviaTrMagellan
             End If
             ' The minutes field is forced to six characters. For example, 7.25 becomes "07.25" and
             ' then "07.250", and 12.3456 is cut to "12.345". Zero minutes is written as "00.000".
+            ' Whole minutes get their point before the zeros: 30 gives "30.000".
+            If enlat.IndexOf(".") < 0 Then enlat &= "."
             If enlat.Length < 6 Then
                 While enlat.Length < 6
                     enlat = enlat + "0"
@@ -176,6 +178,8 @@ Public Class EnviaTrMagellan
                     enlat = gm.minutos.ToString.ToString.Replace(",", ".")
                 End If
             End If
+            ' Whole minutes get their point before the zeros: 30 gives "30.000".
+            If enlat.IndexOf(".") < 0 Then enlat &= "."
             If enlat.Length < 6 Then
                 While enlat.Length < 6
                     enlat = enlat + "0"

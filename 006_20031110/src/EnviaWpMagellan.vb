@@ -112,6 +112,8 @@ Public Class EnviaWpMagellan
             End If
             ' Minutes end up exactly six characters, cut and never rounded: 7.5 gives "07.500",
             ' 12.34567 gives "12.345".
+            ' Whole minutes get their point before the zeros: 30 gives "30.000".
+            If minu.IndexOf(".") < 0 Then minu &= "."
             If minu.Length < 6 Then
                 Do Until minu.Length = 6
                     minu &= "0"
@@ -154,6 +156,8 @@ Public Class EnviaWpMagellan
                 minu = (gradMin.minutos).ToString.ToString.Replace(",", ".")
             End If
 
+            ' Whole minutes get their point before the zeros: 30 gives "30.000".
+            If minu.IndexOf(".") < 0 Then minu &= "."
             If minu.Length < 6 Then
                 Do Until minu.Length = 6
                     minu &= "0"

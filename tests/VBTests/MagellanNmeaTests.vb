@@ -187,13 +187,13 @@ Public Class MagellanNmeaTests
         Dim e As New EnviaTrMagellan(fr)
         For i As Integer = 0 To 1
             Dim t As New Track
-            t.Latitud = 42.1 + i / 100 : t.Longitud = -1.51 : t.Altura = 300.5 + i
+            t.Latitud = 42.1 + i / 100 : t.Longitud = -1.5 : t.Altura = 300.5 + i
             t.Datum = New vitacora.datum("WGS 1984(Global Definition)", 0, 0, 0, 21)
             e.LosTr.Add(t)
         Next
         e.EnviaTr()
         Espera(Function() Recibido().Contains("""alt"": 301.5"))
-        Assert.Contains("""lat"": 42.11, ""lon"": -1.51, ""alt"": 301.5", Recibido())
+        Assert.Contains("""lat"": 42.11, ""lon"": -1.5, ""alt"": 301.5", Recibido())
         Assert.Empty(mensajes)
     End Sub
 
