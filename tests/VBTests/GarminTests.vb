@@ -6,80 +6,15 @@ Imports _20031110
 ' J25-J30: the Garmin transfers, through the program's Desc*/Envia* classes and the AxMSComm
 ' replacement, against the receiver stand-in (stubs/gps_standin.py) on a pseudo-terminal.
 Public Class GarminTests
-    Implements IDisposable
-
-    Private Const Puerto As Short = 7
-    Private ReadOnly enlace As String = Path.Combine(Path.GetTempPath(), "gps_i11_" & Process.GetCurrentProcess().Id)
-    Private ReadOnly fichRecibido As String = enlace & ".jsonl"
-    Private standin As Process
-    Private fr As Form1
-    Private mensajes As New List(Of String)
+    Inherits ReceptorTests
 
     Public Sub New()
-        ArranqueTests.DetrasDelSplash()
-        SplashScreen.tiempo = Environment.TickCount ' the trial session starts, as in the splash's Load
-        fr = New Form1
-        fr.Show()
-        ' in place of what Form1 read from Propiedades.xml (configuracion Protocolo, Puerto, Velocidad): GARMIN on COM 7
-        Dim conf As ConfTotalSingleton = ConfTotalSingleton.GetInstance()
-        conf.TipoProtocolo = 1
-        conf.puerto = Puerto
-        conf.Velocidad = 9600
-        Dim mapa As String = Path.Combine(Path.GetTempPath(), "indice_i11.gps")
-        Using s As Stream = GetType(Form1).Assembly.GetManifestResourceStream("_20031110.Indice.gps"), f As FileStream = File.Create(mapa)
-            s.CopyTo(f)
-        End Using
-        fr.Abre_mapa(mapa)
+        MyBase.New(7, 1, 9600) ' GARMIN on COM 7
     End Sub
-
-    Private Sub ArrancaStandin()
-        Dim raiz As String = AppDomain.CurrentDomain.BaseDirectory
-        While Not File.Exists(Path.Combine(raiz, "stubs", "gps_standin.py"))
-            raiz = Path.GetDirectoryName(raiz.TrimEnd("/"c))
-        End While
-        standin = Process.Start(New ProcessStartInfo("python3", String.Format("""{0}"" --mode garmin --link ""{1}"" --recibido ""{2}"" --log ""{1}.log""",
-            Path.Combine(raiz, "stubs", "gps_standin.py"), enlace, fichRecibido)) With {.UseShellExecute = False})
-        Dim t As Integer = 0
-        While Not File.Exists(enlace) AndAlso t < 100
-            Thread.Sleep(100) : t += 1
-        End While
-        Environment.SetEnvironmentVariable("AXMSCOMM_PORT" & Puerto, enlace)
-    End Sub
-
-    ' Pumps the UI thread until hecho holds or 30 s pass; message boxes are noted and closed.
-    Private Sub Espera(ByVal hecho As Func(Of Boolean))
-        Dim reloj As Stopwatch = Stopwatch.StartNew()
-        Do
-            Application.DoEvents()
-            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                If f.GetType().Name.Contains("MessageBox") Then
-                    mensajes.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
-                    f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
-                End If
-            Next
-            Thread.Sleep(20)
-        Loop Until (hecho() AndAlso Not PuertoAbierto() AndAlso (Application.OpenForms.OfType(Of NotificacionMsn)().Any(Function(n) n.Visible) OrElse mensajes.Any())) OrElse reloj.Elapsed.TotalSeconds > 30
-    End Sub
-
-    Private Function PuertoAbierto() As Boolean
-        Dim p = GetType(Form1).GetProperty("AxMSComm3", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        Return CType(p.GetValue(fr), AxMSCommLib.AxMSComm).PortOpen
-    End Function
-
-    Private Shared Function Zallalia(ByVal carpetas As ArrayList) As Object
-        For Each c As Object In carpetas
-            If CStr(CallByName(c, "Nombre", CallType.Get)) = "Zallalia" Then Return c
-        Next
-        Return Nothing
-    End Function
-
-    Private Function Recibido() As String
-        Return If(File.Exists(fichRecibido), File.ReadAllText(fichRecibido), "")
-    End Function
 
     <Fact>
     Public Sub DescargaWaypoints()
-        ArrancaStandin()
+        ArrancaStandin("garmin")
         Dim c As CarpetasWp = CType(Zallalia(Form1.TodasCarpetas), CarpetasWp)
         Call New DescWpGarmin(fr).DescarWaypoints()
         Espera(Function() c.loswp.Cast(Of Waypoint)().Any(Function(w) w.Nombre = "SEGOVIA"))
@@ -92,7 +27,7 @@ Public Class GarminTests
 
     <Fact>
     Public Sub DescargaRutas()
-        ArrancaStandin()
+        ArrancaStandin("garmin")
         Dim c As CarpetasRt = CType(Zallalia(Form1.TodasCarpRt), CarpetasRt)
         Call New DescRtGarmin(fr).DescarRutas()
         Espera(Function() c.lasRt.Cast(Of LasRutas)().Any(Function(r) r.Nombre = "RUTA CENTRO" AndAlso r.ListaRutas.Count = 2))
@@ -104,7 +39,7 @@ Public Class GarminTests
 
     <Fact>
     Public Sub DescargaTracks()
-        ArrancaStandin()
+        ArrancaStandin("garmin")
         Dim c As CarpetasTr = CType(Zallalia(Form1.TodasCarpTr), CarpetasTr)
         Call New DescTrGarmin(fr).DescarTracks()
         Espera(Function() c.lostr.Cast(Of LosTracks)().Any(Function(t) t.Nombre = "PASEO" AndAlso t.ListaTrack.Count = 3))
@@ -124,7 +59,7 @@ Public Class GarminTests
 
     <Fact>
     Public Sub EnviaWaypoints()
-        ArrancaStandin()
+        ArrancaStandin("garmin")
         Dim e As New EnviaWpGarmin(fr)
         e.LosWp.Add(Punto("CUENCA", 40.07, -2.134, 946))
         e.EnviaWp()
@@ -136,7 +71,7 @@ Public Class GarminTests
 
     <Fact>
     Public Sub EnviaRutas()
-        ArrancaStandin()
+        ArrancaStandin("garmin")
         Dim e As New EnviaRtGarmin(fr)
         e.Rutas.Add(New ArrayList From {Punto("SORIA", 41.764, -2.468, 1063), Punto("ALMAZAN", 41.486, -2.531, 945)})
         e.NombrsPaRutas.Add("DUERO")
@@ -149,7 +84,7 @@ Public Class GarminTests
 
     <Fact>
     Public Sub EnviaTracks()
-        ArrancaStandin()
+        ArrancaStandin("garmin")
         Dim pts As New ArrayList
         For i As Integer = 0 To 1
             Dim t As New Track
@@ -189,17 +124,5 @@ Public Class GarminTests
         Espera(Function() mensajes.Count > 0)
         Assert.Contains(mensajes, Function(m) m.StartsWith("Existen problemas entre la comunicación del GPS"))
         Assert.False(PuertoAbierto())
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If standin IsNot Nothing AndAlso Not standin.HasExited Then standin.Kill() : standin.WaitForExit()
-        For Each f As String In {enlace, enlace & ".log", fichRecibido}
-            If File.Exists(f) Then File.Delete(f)
-        Next
-        For Each n As Form In Application.OpenForms.OfType(Of NotificacionMsn)().Where(Function(x) x.Visible).ToArray()
-            n.Close() : n.Dispose() ' the popup that ends a transfer
-        Next
-        fr.Hide()
-        fr.Dispose()
     End Sub
 End Class

@@ -6,87 +6,11 @@ Imports _20031110
 ' J31-J36: the Magellan transfers through the program's Desc*/Envia*Magellan classes, and J37: the
 ' navigation panel (Form1.NMEA2), against the receiver stand-in (stubs/gps_standin.py) on a pty.
 Public Class MagellanNmeaTests
-    Implements IDisposable
-
-    Private Const Puerto As Short = 8
-    Private ReadOnly enlace As String = Path.Combine(Path.GetTempPath(), "gps_i12_" & Process.GetCurrentProcess().Id)
-    Private ReadOnly fichRecibido As String = enlace & ".jsonl"
-    Private standin As Process
-    Private fr As Form1
-    Private mensajes As New List(Of String)
-    Private ReadOnly conf As ConfTotalSingleton = ConfTotalSingleton.GetInstance()
-    Private ReadOnly antes As Object()
+    Inherits ReceptorTests
 
     Public Sub New()
-        ArranqueTests.DetrasDelSplash()
-        SplashScreen.tiempo = Environment.TickCount
-        fr = New Form1
-        fr.Show()
-        ' in place of Propiedades.xml's configuracion: MAGELLAN on COM 8 (restored in Dispose)
-        antes = {conf.TipoProtocolo, conf.puerto, conf.Velocidad}
-        conf.TipoProtocolo = 2
-        conf.puerto = Puerto
-        conf.Velocidad = 4800
-        Dim mapa As String = Path.Combine(Path.GetTempPath(), "indice_i12.gps")
-        Using s As Stream = GetType(Form1).Assembly.GetManifestResourceStream("_20031110.Indice.gps"), f As FileStream = File.Create(mapa)
-            s.CopyTo(f)
-        End Using
-        fr.Abre_mapa(mapa)
+        MyBase.New(8, 2, 4800) ' MAGELLAN on COM 8
     End Sub
-
-    Private Sub ArrancaStandin(ByVal modo As String)
-        Dim raiz As String = AppDomain.CurrentDomain.BaseDirectory
-        While Not File.Exists(Path.Combine(raiz, "stubs", "gps_standin.py"))
-            raiz = Path.GetDirectoryName(raiz.TrimEnd("/"c))
-        End While
-        standin = Process.Start(New ProcessStartInfo("python3", String.Format("""{0}"" --mode {3} --link ""{1}"" --recibido ""{2}"" --log ""{1}.log""",
-            Path.Combine(raiz, "stubs", "gps_standin.py"), enlace, fichRecibido, modo)) With {.UseShellExecute = False})
-        Dim t As Integer = 0
-        While Not File.Exists(enlace) AndAlso t < 100
-            Thread.Sleep(100) : t += 1
-        End While
-        Environment.SetEnvironmentVariable("AXMSCOMM_PORT" & Puerto, enlace)
-    End Sub
-
-    ' Pumps the UI thread until hecho holds, the port is closed and the end popup or a message shows, or 30 s pass; message boxes are noted and closed.
-    Private Sub Espera(ByVal hecho As Func(Of Boolean))
-        Dim reloj As Stopwatch = Stopwatch.StartNew()
-        Do
-            Application.DoEvents()
-            CierraMensajes()
-            Thread.Sleep(20)
-        Loop Until (hecho() AndAlso Not PuertoAbierto() AndAlso (Notificadores().Any() OrElse mensajes.Any())) OrElse reloj.Elapsed.TotalSeconds > 30
-    End Sub
-
-    ' The popup that ends a transfer (shown through Invoke from the worker thread).
-    Private Shared Function Notificadores() As IEnumerable(Of Form)
-        Return Application.OpenForms.OfType(Of NotificacionMsn)().Where(Function(n) n.Visible).ToArray()
-    End Function
-
-    Private Sub CierraMensajes()
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-            If f.GetType().Name.Contains("MessageBox") Then
-                mensajes.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
-                f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
-            End If
-        Next
-    End Sub
-
-    Private Function PuertoAbierto() As Boolean
-        Dim p = GetType(Form1).GetProperty("AxMSComm3", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        Return CType(p.GetValue(fr), AxMSCommLib.AxMSComm).PortOpen
-    End Function
-
-    Private Shared Function Zallalia(ByVal carpetas As ArrayList) As Object
-        For Each c As Object In carpetas
-            If CStr(CallByName(c, "Nombre", CallType.Get)) = "Zallalia" Then Return c
-        Next
-        Return Nothing
-    End Function
-
-    Private Function Recibido() As String
-        Return If(File.Exists(fichRecibido), File.ReadAllText(fichRecibido), "")
-    End Function
 
     Private Shared Function Punto(ByVal nombre As String, ByVal lat As Double, ByVal lon As Double, ByVal alt As Double) As Waypoint
         Dim w As New Waypoint
@@ -247,19 +171,5 @@ Public Class MagellanNmeaTests
         cierra.Stop()
         Assert.Contains(mensajes, Function(m) m.StartsWith("Existen problemas entre la comunicación del GPS"))
         Assert.False(PuertoAbierto())
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If standin IsNot Nothing AndAlso Not standin.HasExited Then standin.Kill() : standin.WaitForExit()
-        Environment.SetEnvironmentVariable("AXMSCOMM_PORT" & Puerto, Nothing)
-        conf.TipoProtocolo = CInt(antes(0)) : conf.puerto = CInt(antes(1)) : conf.Velocidad = CInt(antes(2))
-        For Each f As String In {enlace, enlace & ".log", fichRecibido}
-            If File.Exists(f) Then File.Delete(f)
-        Next
-        For Each n As Form In Notificadores()
-            n.Close() : n.Dispose()
-        Next
-        fr.Hide()
-        fr.Dispose()
     End Sub
 End Class
