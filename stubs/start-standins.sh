@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
-# Starts the stand-ins of stubs/ in the background (for now the HTTP stand-in, http_standin.py, on
-# a free port, or on $HTTP_STANDIN_PORT) and writes their ports and pids to
+# Starts the stand-ins of stubs/ in the background (the HTTP stand-in, http_standin.py, on a free
+# port, or on $HTTP_STANDIN_PORT; the FTP server; the GPS receiver stand-in when GPS_STANDIN_MODE
+# is set) and writes their ports and pids to
 # $STANDINS_DIR/standins.env (default stubs/run/standins.env) as export lines, with the
 # http_proxy that points the program at the HTTP stand-in:   . stubs/run/standins.env
 # What the stand-ins keep (bug_reports.txt) and their logs go to the same folder.
@@ -12,11 +13,9 @@ mkdir -p "$STANDINS_DIR"
 STANDINS_DIR="$(cd "$STANDINS_DIR" && pwd)"
 env_file="$STANDINS_DIR/standins.env"
 
-if [ -f "$env_file" ]; then  # FTP stand-in: stop the one started before
+if [ -f "$env_file" ]; then  # stop the ones started before
   pid=$(sed -n 's/^export FTP_STANDIN_PID=//p' "$env_file")
   [ -n "$pid" ] && kill "$pid" 2>/dev/null || true
-fi
-if [ -f "$env_file" ]; then  # stop the ones started before
   pid=$(sed -n 's/^export HTTP_STANDIN_PID=//p' "$env_file")
   [ -n "$pid" ] && kill "$pid" 2>/dev/null || true
   pid=$(sed -n 's/^export GPS_STANDIN_PID=//p' "$env_file")

@@ -124,8 +124,8 @@ namespace vitacora
 			double avar,f_flat;
 			avar = Datum.Ellipsoid.a;
 			f_flat = Datum.Ellipsoid.f;
-			// Here a latitude of exactly zero counts as south, unlike the Mercator branch.
-			if(latitud>0)
+			// The equator counts as north, as in the false northing below.
+			if(latitud>=0)
 				u.norte=true;
 			else
 				u.norte=false;

@@ -31,6 +31,19 @@ public class VitacoraTests
 	}
 
 	[Fact]
+	public void UnPuntoDelEcuadorVuelveDeUtm()
+	{
+		geografica g = new geografica(0, 0, 0);
+		g.Datum = Dat("WGS 1984(Global Definition)");
+		utm u = g.dame_utm();
+		u.Datum = g.Datum;
+		geografica v = u.dame_geografica();
+		// 0 E is on the edge of zone 31, where the series are good to about a metre.
+		Assert.Equal(0, v.latitud, 1e-4);
+		Assert.Equal(0, v.longitud, 1e-4);
+	}
+
+	[Fact]
 	public void CambioDeDatumEd50AWgs84()
 	{
 		// ED50 (mean, shift -87/-98/-121 m) to WGS 84 the way 006 does it; the expected values
