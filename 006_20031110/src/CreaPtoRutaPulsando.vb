@@ -348,9 +348,8 @@ Public Class CreaPtoRutaPulsando
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Try
-            ' An empty link makes Process.Start throw InvalidOperationException, which is shown as
-            ' a message instead of propagating.
-            System.Diagnostics.Process.Start(Me.TBHLink.Text)
+            ' The link goes to the desktop (xdg-open): Mono's Process.Start opens no URL or document.
+            System.Diagnostics.Process.Start("xdg-open", """" & Me.TBHLink.Text & """")
         Catch ex As InvalidOperationException
             MsgBox("Operación inválida", MsgBoxStyle.Information, Application.ProductName)
         End Try

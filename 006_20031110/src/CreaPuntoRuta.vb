@@ -443,9 +443,8 @@ Public Class CreaPuntoRuta
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Try
-            ' An empty link raises InvalidOperationException and shows the message; other
-            ' exceptions from Process.Start are not caught here.
-            System.Diagnostics.Process.Start(Me.TBHLink.Text)
+            ' The link goes to the desktop (xdg-open): Mono's Process.Start opens no URL or document.
+            System.Diagnostics.Process.Start("xdg-open", """" & Me.TBHLink.Text & """")
         Catch exp As System.InvalidOperationException
             MsgBox("Operación inválida", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, Application.ProductName)
         End Try

@@ -459,9 +459,8 @@ Public Class CreaWp
     Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         'el hyperVinculo introducido ha de ser una pagina web, pdf, archivo de excel ...
         Try
-            ' Opens the path or URL with its associated program. Only InvalidOperationException is
-            ' caught, which covers an empty text.
-            System.Diagnostics.Process.Start(TBHLink.Text)
+            ' The link goes to the desktop (xdg-open): Mono's Process.Start opens no URL or document.
+            System.Diagnostics.Process.Start("xdg-open", """" & TBHLink.Text & """")
         Catch ex As System.InvalidOperationException
             MsgBox("Operación inválida", MsgBoxStyle.Information, Application.ProductName)
         End Try

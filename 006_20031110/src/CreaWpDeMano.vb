@@ -345,9 +345,8 @@ Partial Public Class CreaWpDeMano
     End Sub
     Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Try
-            ' Only InvalidOperationException is caught; any other failure to open the link
-            ' propagates.
-            System.Diagnostics.Process.Start(Me.TBHLink.Text)
+            ' The link goes to the desktop (xdg-open): Mono's Process.Start opens no URL or document.
+            System.Diagnostics.Process.Start("xdg-open", """" & Me.TBHLink.Text & """")
         Catch errorProceso As System.InvalidOperationException
             MsgBox("Operación inválida", 0 + 64, Application.ProductName)
 

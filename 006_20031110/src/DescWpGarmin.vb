@@ -386,7 +386,7 @@ Public Class DescWpGarmin
         Dim notifier As NotificacionMsn = CType(sender, NotificacionMsn)
 
         If notifier.Equals(Me.taskbarNotifier1) Then
-            Process.Start("http://www.mapas-gps.example")
+            Process.Start("xdg-open", "http://www.mapas-gps.example")
         End If
     End Sub
 

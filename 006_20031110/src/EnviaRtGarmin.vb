@@ -524,7 +524,7 @@ Public Class EnviaRtGarmin
     Private Sub Notifier_TitleClick(ByVal sender As Object, ByVal e As EventArgs) Handles taskbarNotifier1.TitleClick
         Dim notificator As NotificacionMsn = CType(sender, NotificacionMsn)
         If notificator.Equals(taskbarNotifier1) Then
-            System.Diagnostics.Process.Start("http://www.Zallalia.example")
+            System.Diagnostics.Process.Start("xdg-open", "http://www.Zallalia.example")
         End If
     End Sub
 

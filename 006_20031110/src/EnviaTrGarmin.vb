@@ -482,7 +482,7 @@ Public Class EnviaTrGarmin
         Dim notifier As NotificacionMsn = CType(sender, NotificacionMsn)
         If notifier.Equals(Me.taskbarNotifier1) Then
 
-            Process.Start("http://www.Zallalia.com")
+            Process.Start("xdg-open", "http://www.Zallalia.com")
 
 
         End If

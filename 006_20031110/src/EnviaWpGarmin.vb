@@ -549,7 +549,7 @@ Public Class EnviaWpGarmin
          ByVal e As System.EventArgs) Handles taskbarNotifier1.TitleClick
         Dim notifier As NotificacionMsn = CType(sender, NotificacionMsn)
         If notifier.Equals(taskbarNotifier1) Then
-            System.Diagnostics.Process.Start("http://www.zallalia.example")
+            System.Diagnostics.Process.Start("xdg-open", "http://www.zallalia.example")
         End If
     End Sub
 

@@ -284,8 +284,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub MenuButtonItem6_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuButtonItem6.Activate
-        ' Process.Start with a URL hands it to the shell, which opens it in the default browser.
-        System.Diagnostics.Process.Start("http://www.mapas-gps.example/producto/mapas_map.asp")
+        System.Diagnostics.Process.Start("xdg-open", "http://www.mapas-gps.example/producto/mapas_map.asp")
     End Sub
 
     Private Sub MenuButtonItem4_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuButtonItem4.Activate

@@ -803,9 +803,7 @@ Partial Public Class Form1
     Public Sub actcierra(ByVal sender As Object, ByVal e As EventArgs)
         ' descargado is read late-bound from the closed window, and when it is True the program
         ' exits.
-        If sender.descargado Then
-            Application.Exit()
-        End If
+        SplashScreen.actcierra(sender, e)
     End Sub
 
     Private Sub MenuButtonItem23_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuButtonItem23.Activate

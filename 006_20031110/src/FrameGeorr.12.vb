@@ -682,11 +682,11 @@ Partial Public Class FrameGeorr
 
     ''' <summary>
     ''' The help file is looked up next to the executable, not in the current directory.
-    ''' Process.Start opens it with whatever program Windows associates with that file type.
+    ''' It is handed to the desktop (xdg-open), which opens it with the program for its type.
     ''' </summary>
     Private Sub LinkLabelayuda_calibrar_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelayuda_calibrar.LinkClicked
         Dim Proceso As New Process
-        Process.Start(Application.StartupPath & "/zallalia2.0.hlp")
+        Process.Start("xdg-open", Application.StartupPath & "/zallalia2.0.hlp")
     End Sub
 
 #End Region

@@ -271,7 +271,7 @@ Public Class MapaGrande
             If System.Environment.TickCount - SplashScreen.tiempo > 1800000 Then
                 SplashScreen.nodemo = True
                 MsgBox("El tiempo de prueba ha expirado, por favor registre su producto ", MsgBoxStyle.Information, Application.ProductName)
-                System.Diagnostics.Process.Start("http://www.Zallalia.com/")
+                System.Diagnostics.Process.Start("xdg-open", "http://www.Zallalia.com/")
                 fr.Close()
             End If
         End If

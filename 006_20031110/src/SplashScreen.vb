@@ -227,9 +227,16 @@ Public Class SplashScreen
         archivol.Close()
         Cerrar_Ventana()
     End Sub
-    Sub actcierra(ByVal sender As Object, ByVal e As System.EventArgs)
+    Shared Sub actcierra(ByVal sender As Object, ByVal e As System.EventArgs)
         If sender.descargado Then
-            Application.Exit()
+            ' Application.Exit from the dialog's Closed would end only the dialog's loop under Mono: it
+            ' runs once the dialog has returned.
+            Dim salida As New Windows.Forms.Timer
+            AddHandler salida.Tick, Sub()
+                                        salida.Stop()
+                                        Application.Exit()
+                                    End Sub
+            salida.Start()
         End If
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtonIniciar.Click

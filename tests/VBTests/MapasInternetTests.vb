@@ -14,7 +14,7 @@ Public Class MapasInternetTests
 
     ' Starts the stand-ins in a folder of their own and points web requests at the HTTP one, as
     ' http_proxy does for the program; maps are asked 400 x 300 pixels.
-    Private Shared Sub ConStandIn(prueba As Action)
+    Friend Shared Sub ConStandIn(prueba As Action)
         Dim raiz As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until File.Exists(Path.Combine(raiz, "stubs", "start-standins.sh"))
             raiz = Path.GetDirectoryName(raiz.TrimEnd("/"c))
