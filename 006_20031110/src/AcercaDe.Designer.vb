@@ -36,7 +36,7 @@ Partial Public Class AcercaDe
         Me.Label1.Font = New System.Drawing.Font("Verdana", 15.75!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label1.Location = New System.Drawing.Point(312, 216)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(184, 24)
+        Me.Label1.Size = New System.Drawing.Size(184, 25)
         Me.Label1.TabIndex = 0
         Me.Label1.Text = "Versión Demo"
         Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleRight

@@ -486,7 +486,7 @@ Partial Public Class Form1
         Me.LBWpDest.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold)
         Me.LBWpDest.Location = New System.Drawing.Point(80, 8)
         Me.LBWpDest.Name = "LBWpDest"
-        Me.LBWpDest.Size = New System.Drawing.Size(88, 16)
+        Me.LBWpDest.Size = New System.Drawing.Size(88, 17)
         Me.LBWpDest.TabIndex = 68
         Me.LBWpDest.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
@@ -580,7 +580,7 @@ Partial Public Class Form1
         Me.LBLat.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LBLat.Location = New System.Drawing.Point(152, 8)
         Me.LBLat.Name = "LBLat"
-        Me.LBLat.Size = New System.Drawing.Size(16, 16)
+        Me.LBLat.Size = New System.Drawing.Size(16, 17)
         Me.LBLat.TabIndex = 4
         '
         'LbLati
@@ -588,7 +588,7 @@ Partial Public Class Form1
         Me.LbLati.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LbLati.Location = New System.Drawing.Point(80, 8)
         Me.LbLati.Name = "LbLati"
-        Me.LbLati.Size = New System.Drawing.Size(64, 16)
+        Me.LbLati.Size = New System.Drawing.Size(64, 17)
         Me.LbLati.TabIndex = 1
         Me.LbLati.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
@@ -597,7 +597,7 @@ Partial Public Class Form1
         Me.LbLongi.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LbLongi.Location = New System.Drawing.Point(80, 40)
         Me.LbLongi.Name = "LbLongi"
-        Me.LbLongi.Size = New System.Drawing.Size(64, 16)
+        Me.LbLongi.Size = New System.Drawing.Size(64, 17)
         Me.LbLongi.TabIndex = 3
         Me.LbLongi.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
@@ -624,7 +624,7 @@ Partial Public Class Form1
         Me.LBLon.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LBLon.Location = New System.Drawing.Point(152, 40)
         Me.LBLon.Name = "LBLon"
-        Me.LBLon.Size = New System.Drawing.Size(16, 16)
+        Me.LBLon.Size = New System.Drawing.Size(16, 17)
         Me.LBLon.TabIndex = 36
         '
         'PanelEstado5
@@ -707,7 +707,7 @@ Partial Public Class Form1
         Me.LBVel.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LBVel.Location = New System.Drawing.Point(80, 8)
         Me.LBVel.Name = "LBVel"
-        Me.LBVel.Size = New System.Drawing.Size(64, 16)
+        Me.LBVel.Size = New System.Drawing.Size(64, 17)
         Me.LBVel.TabIndex = 1
         Me.LBVel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '

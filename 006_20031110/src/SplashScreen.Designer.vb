@@ -48,7 +48,7 @@ Partial Class SplashScreen
         Me.Label1.Font = New System.Drawing.Font("Verdana", 15.75!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label1.Location = New System.Drawing.Point(312, 216)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(184, 24)
+        Me.Label1.Size = New System.Drawing.Size(184, 25)
         Me.Label1.TabIndex = 0
         Me.Label1.Text = "Versión Demo"
         Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -59,7 +59,7 @@ Partial Class SplashScreen
         Me.LbelSec.Font = New System.Drawing.Font("Verdana", 15.75!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LbelSec.Location = New System.Drawing.Point(208, 216)
         Me.LbelSec.Name = "LbelSec"
-        Me.LbelSec.Size = New System.Drawing.Size(96, 24)
+        Me.LbelSec.Size = New System.Drawing.Size(96, 25)
         Me.LbelSec.TabIndex = 1
         Me.LbelSec.Text = "10 sec"
         Me.LbelSec.TextAlign = System.Drawing.ContentAlignment.MiddleRight
