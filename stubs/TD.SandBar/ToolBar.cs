@@ -1,9 +1,9 @@
 // Stand-in for the third-party TD.SandBar toolbar and menu library (not available here), written
 // for this project on Windows Forms with only the members the program uses. This file: the
-// toolbar, which draws its items in a row (a column on a side container), shows their tooltips
-// and on a click raises the item's Activate and the bar's ButtonClick; and the menu bar, whose
-// titles drop down their menus, whose shortcuts work on its form, and which gives controls a
-// context menu.
+// toolbar, which draws its items in a row (a column on a side container), shows their tooltips,
+// on a click raises the item's Activate and the bar's ButtonClick, and drops down at its end the
+// items that do not fit; and the menu bar, whose titles drop down their menus, whose shortcuts
+// work on its form, and which gives controls a context menu.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -25,6 +25,7 @@ namespace TD.SandBar
         private ImageList imageList;
         private ToolbarItemBase hot, pressed, open;
         private ContextMenuStrip dropDown;
+        private readonly ButtonItem more = new ButtonItem { Text = "»" }; // the overflow's button
 
         public ToolBar()
         {
@@ -97,8 +98,9 @@ namespace TD.SandBar
             return new Size(Math.Max(img.Width + gap + txt.Width, 8), Math.Max(Math.Max(img.Height, txt.Height), 8));
         }
 
-        /// <summary>The bounds of the shown items, in order, and where the separators go.</summary>
-        private List<KeyValuePair<ToolbarItemBase, Rectangle>> Arrange(List<int> separators)
+        /// <summary>The bounds of the shown items, in order, and where the separators go; when
+        /// they do not fit, the overflow's button at the end and the items it holds.</summary>
+        private List<KeyValuePair<ToolbarItemBase, Rectangle>> Arrange(List<int> separators, List<ToolbarItemBase> hidden = null)
         {
             var list = new List<KeyValuePair<ToolbarItemBase, Rectangle>>();
             bool vertical = Vertical;
@@ -121,6 +123,19 @@ namespace TD.SandBar
                 list.Add(new KeyValuePair<ToolbarItemBase, Rectangle>(item, r));
                 pos += vertical ? r.Height : r.Width;
             }
+            int end = (vertical ? Height : Width) - 2;
+            if (pos <= end) return list;
+            Size m = ContentSize(more);
+            end -= (vertical ? m.Height : m.Width) + 4 + 2 * Border;
+            while (list.Count > 0 && (vertical ? list[list.Count - 1].Value.Bottom : list[list.Count - 1].Value.Right) > end)
+            {
+                if (hidden != null) hidden.Insert(0, list[list.Count - 1].Key);
+                list.RemoveAt(list.Count - 1);
+            }
+            pos = list.Count == 0 ? 0 : vertical ? list[list.Count - 1].Value.Bottom : list[list.Count - 1].Value.Right;
+            if (separators != null) separators.RemoveAll(s => s > pos);
+            list.Add(new KeyValuePair<ToolbarItemBase, Rectangle>(more, vertical
+                ? new Rectangle(2, end, Width - 4, Height - 2 - end) : new Rectangle(end, 2, Width - 2 - end, Height - 4)));
             return list;
         }
 
@@ -233,8 +248,7 @@ namespace TD.SandBar
             Rectangle r;
             ToolbarItemBase item = ItemAt(e.Location, out r);
             if (item == null || !item.Enabled) return;
-            MenuBarItem menu = item as MenuBarItem;
-            if (menu != null) ShowMenu(menu, r);
+            if (item is MenuBarItem || item == more) ShowMenu(item, r);
             else pressed = item;
             Invalidate();
         }
@@ -252,17 +266,43 @@ namespace TD.SandBar
             OnButtonClick(new ToolBarItemEventArgs(was));
         }
 
-        private void ShowMenu(MenuBarItem menu, Rectangle r)
+        private void ShowMenu(ToolbarItemBase item, Rectangle r)
         {
             if (dropDown == null)
             {
                 dropDown = new ContextMenuStrip();
                 dropDown.Closed += delegate { open = null; Invalidate(); };
             }
-            MenuBar.Fill(dropDown.Items, menu.MenuItems);
+            if (item == more) FillOverflow(dropDown.Items);
+            else MenuBar.Fill(dropDown.Items, ((MenuBarItem)item).MenuItems);
             if (dropDown.Items.Count == 0) return;
-            open = menu;
-            dropDown.Show(this, new Point(r.Left, r.Bottom));
+            open = item;
+            dropDown.Show(this, Vertical ? new Point(r.Right, r.Top) : new Point(r.Left, r.Bottom));
+        }
+
+        /// <summary>The entries of the items that do not fit, as they are now; a click on one
+        /// does what a click on the item does.</summary>
+        private void FillOverflow(ToolStripItemCollection entries)
+        {
+            entries.Clear();
+            var hidden = new List<ToolbarItemBase>();
+            Arrange(null, hidden);
+            foreach (ToolbarItemBase item in hidden)
+            {
+                if (item.BeginGroup && entries.Count > 0) entries.Add(new ToolStripSeparator());
+                Size size;
+                var entry = new ToolStripMenuItem(item.Text.Length > 0 ? item.Text : item.ToolTipText, ImageOf(item, out size));
+                entry.Checked = item.Checked;
+                entry.Enabled = item.Enabled;
+                MenuBarItem menu = item as MenuBarItem;
+                if (menu != null) MenuBar.Fill(entry.DropDownItems, menu.MenuItems);
+                else
+                {
+                    ToolbarItemBase target = item;
+                    entry.Click += delegate { target.OnActivate(EventArgs.Empty); OnButtonClick(new ToolBarItemEventArgs(target)); };
+                }
+                entries.Add(entry);
+            }
         }
 
         protected override void Dispose(bool disposing)
