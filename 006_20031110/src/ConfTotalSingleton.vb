@@ -151,6 +151,8 @@ Public Class ConfTotalSingleton
         elem.InnerText = ruta_map_indice
         elem = documento.SelectSingleNode("/raiz/map_indice")
         elem.InnerText = map_indice
+        elem = documento.SelectSingleNode("/raiz/ultimo_mapa")
+        elem.InnerText = ultimo_mapa
         elem = documento.SelectSingleNode("/raiz/icowp")
         elem.InnerText = stricowp
         elem = documento.SelectSingleNode("/raiz/icotr")

@@ -287,9 +287,10 @@ Partial Public Class Form1
         End With
 
         ' Cancelling the dialog does not abort the save. The map still goes to mapa_temp.gps in
-        ' the startup folder, replacing any earlier one.
+        ' the startup folder, replacing any earlier one. GDI+ writes the image, so the path takes
+        ' the system's separator.
         If nomf.ShowDialog <> DialogResult.OK Then
-            nomf.FileName = Application.StartupPath & "\mapa_temp.gps"
+            nomf.FileName = IO.Path.Combine(Application.StartupPath, "mapa_temp.gps")
         End If
         ' strings necesarios para meter datos en la cabecera
         Dim proyc As String = FixGPS.proyc

@@ -501,14 +501,14 @@ Partial Public Class Form1
             yini = -180.0#
             yfin = +180.0#
         End If
-        ' Row 0 maps to xini, and row Tam_mapx-30 maps to xfin. Example: Tam_mapx 1000 with 90 and
+        ' Row 0 maps to xini, and row Tam_mapy-30 maps to xfin. Example: Tam_mapy 1000 with 90 and
         ' -90 gives B = 180 / -970, about -0.186 per pixel, so row 970 reaches -90.
-        FixGPS.B = (xini - xfin) / (15 - (confs.Tam_mapx - 15))
+        FixGPS.B = (xini - xfin) / (15 - (confs.Tam_mapy - 15))
         FixGPS.C = xini
         ' With A and E at zero, latitude depends only on the row and longitude only on the column.
         FixGPS.A = 0
-        ' Likewise, column 0 maps to yini and column Tam_mapy-30 maps to yfin.
-        FixGPS.D = (yini - yfin) / (15 - (confs.Tam_mapy - 15))
+        ' Likewise, column 0 maps to yini and column Tam_mapx-30 maps to yfin.
+        FixGPS.D = (yini - yfin) / (15 - (confs.Tam_mapx - 15))
         FixGPS.F = yini
         FixGPS.E = 0
         MapaGrande.bm = New Bitmap(confs.Tam_mapx, confs.Tam_mapy)

@@ -315,7 +315,7 @@ Partial Public Class Form1
         Else
             Me.MapaGrande.Mostrar_Wpts = False
         End If
-
+        Me.MapaGrande.Refresh()
     End Sub
 
     Private Sub MenuButtonItem14_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MBItemVRts.Activate

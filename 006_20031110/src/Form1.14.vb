@@ -421,6 +421,7 @@ Partial Public Class Form1
         ' The new bitmap takes the current size, so bm must already exist. A fresh Bitmap starts
         ' with every pixel transparent.
         Me.MapaGrande.bm = New Bitmap(Me.MapaGrande.bm.Width, Me.MapaGrande.bm.Height)
+        Me.MapaGrande.Refresh()
     End Sub
 
     Private Sub MenuItem1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click

@@ -76,7 +76,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub abre_map_Zallalia(Optional ByVal fichero As String = Nothing)
+    Friend Sub abre_map_Zallalia(Optional ByVal fichero As String = Nothing)
         Dim ConfTotal As ConfTotalSingleton = ConfTotalSingleton.GetInstance
         Dim opendlg As New OpenFileDialog()
         With opendlg
@@ -121,12 +121,13 @@ Partial Public Class Form1
                 MapaGrande.centraMapa()
                 recalcula()
                 Dim doc As New System.Xml.XmlDocument
-                ' Stores the image path, not the .map path, as the last map. The file must contain
-                ' /raiz/ultimo_mapa or SelectSingleNode returns Nothing and the next line throws.
+                ' Stores the .map path as the last map, so that it is imported again. The file
+                ' must contain /raiz/ultimo_mapa or SelectSingleNode returns Nothing and the next
+                ' line throws.
                 doc.Load(Application.StartupPath & "\Propiedades.xml")
                 Dim nodo As System.Xml.XmlNode
                 nodo = doc.SelectSingleNode("/raiz/ultimo_mapa")
-                nodo.InnerText = nombre
+                nodo.InnerText = opendlg.FileName
                 doc.Save(Application.StartupPath & "\Propiedades.xml")
                 MenuButtonItem5.Enabled = True
 

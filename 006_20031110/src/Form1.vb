@@ -78,7 +78,7 @@ Partial Public Class Form1
     Public longitud_negativa As Boolean
     Public pintaLupa As Boolean = False
 
-    Private lpconcuadrado As Lupa
+    Friend lpconcuadrado As Lupa
     Private modoGMS As Short = 0
     Dim ScreenBuffer As String
     Dim frase1 As String

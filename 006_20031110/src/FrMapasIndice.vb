@@ -31,7 +31,7 @@ Public Class FrMapasIndice
             MsgBox("Por favor, escoja un nombre de mapa válido para realizar la operación", MsgBoxStyle.Information, Application.ProductName)
             Exit Sub
         Else
-            fpral.Abre_mapa(ListBox1.SelectedItem)
+            fpral.abre_map_Zallalia(ListBox1.SelectedItem)
             Me.Close()
         End If
     End Sub

@@ -286,6 +286,8 @@ Partial Public Class FrameGeorr
         For Each c As Control In Me.TabPage18.Controls
             c.Enabled = False
         Next
+        ' "Gr Min" chosen before the form loads (Modificar calibración) keeps its boxes editable.
+        If Me.RadioButton2.Checked Then RadioButton2_CheckedChanged(sender, e)
     End Sub
 
     Private Sub RBMeteUTM_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RBMeteUTM.CheckedChanged

@@ -297,7 +297,8 @@ Public Class MapaGrande
                 Next
             Next
         End If
-
+        ' While the overview shows, it is redrawn with the view's rectangle.
+        If fr.pintaLupa Then fr.lpconcuadrado.Refresh()
     End Sub
 #End Region
 

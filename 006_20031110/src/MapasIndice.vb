@@ -392,7 +392,7 @@ Public Class MapasIndice
         ' choose from. No hit does nothing.
         If arr.Count = 1 Then
             Me.MapaIndice1.BackgroundImage = Nothing
-            Me.fr.Abre_mapa(CType(arr.Item(0), String))
+            Me.fr.abre_map_Zallalia(CType(arr.Item(0), String))
             Me.Close()
         ElseIf arr.Count > 0 Then
             Dim frasq As New FrMapasIndice(arr, Me.fr)

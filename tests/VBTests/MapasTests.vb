@@ -225,6 +225,28 @@ Public Class MapasTests
     End Sub
 
     <Fact>
+    Public Sub J09_ElUltimoGpsSeReabreTrasGuardarYLeerLaConfiguracion()
+        Detras()
+        Dim gps As String = Calibra(Carpeta("ultimo"), "ultimo", 4, False, 0)
+        Dim f As New Form1
+        f.Show()
+        Application.DoEvents()
+        ' Archivo > "Cargar Archivo de mapa" with the file chosen: it saves the settings.
+        Llama(f, "abre_map_Zallalia", gps)
+        f.Hide()
+        f.Dispose()
+        ' The next start reads them again from Propiedades.xml.
+        ConfTotalSingleton.GetInstance.ultimo_mapa = Nothing
+        Dim otra As New Form1
+        otra.Show()
+        Application.DoEvents()
+        Llama(otra, "MenuButtonItem2_Activate", Nothing, EventArgs.Empty)
+        Assert.Equal(gps, otra.PathMapaActual)
+        otra.Hide()
+        otra.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub J10_GuardaElMapaYLoReabreConLaMismaCalibracion()
         Detras()
         Dim dir As String = Carpeta("guarda")
@@ -246,6 +268,29 @@ Public Class MapasTests
         Assert.Equal(a.proyc, b.proyc)
         EnPixel(b, 0, 0, 41, -0.5)
         EnPixel(b, 400, 300, 40, 0.5)
+    End Sub
+
+    <Fact>
+    Public Sub J10_GuardarMapaCanceladoDejaUnMapaTempQueSeAbre()
+        Detras()
+        Dim gps As String = Calibra(Carpeta("temp"), "temp", 4, False, 0)
+        Form1.vienedelozi = False
+        Dim f As New Form1
+        f.Show()
+        Application.DoEvents()
+        f.Abre_mapa(gps)
+        Dim temp As String = Path.Combine(Application.StartupPath, "mapa_temp.gps")
+        File.Delete(temp)
+        ' Cancel in the file dialog: GuardaMapa saves to mapa_temp.gps and opens it.
+        Using c As New Contestador()
+            c.Otra = Sub(v As Form) v.Close()
+            f.GuardaMapa()
+        End Using
+        f.Hide()
+        f.Dispose()
+        Assert.Equal(temp, f.PathMapaActual)
+        EnPixel(Lee(temp), 400, 300, 40, 0.5)
+        File.Delete(temp)
     End Sub
 
     <Fact>
@@ -298,6 +343,51 @@ Public Class MapasTests
         Assert.Equal(4, g.num_ptos)
         EnPixel(g, 0, 300, 40, -0.5)
         EnPixel(g, 400, 0, 41, 0.5)
+    End Sub
+
+    <Fact>
+    Public Sub J11_ModificarCalibracionDejaEditarLasCajasDeUnMapaLatLon()
+        Detras()
+        Dim gps As String = Calibra(Carpeta("cajas"), "cajas", 4, False, 0)
+        Dim f As New Form1
+        f.Show()
+        Application.DoEvents()
+        Llama(f, "abre_map_Zallalia", gps)
+        Dim editables As Boolean = False
+        Using c As New Contestador()
+            c.Otra = Sub(v As Form)
+                         editables = Ctl(v, "TBLatMin1").Enabled AndAlso Ctl(v, "TBLonGr4").Enabled
+                         v.Close()
+                     End Sub
+            Llama(f, "ModificarCalibracion")
+        End Using
+        f.Hide()
+        f.Dispose()
+        Assert.True(editables)
+    End Sub
+
+    <Fact>
+    Public Sub J13_MapaEnBlancoDe600x300TieneLasEsquinasDelAreaVisible()
+        Detras()
+        Dim gps As String = Calibra(Carpeta("blanco"), "blanco", 4, False, 0)
+        Dim f As New Form1
+        f.Show()
+        Application.DoEvents()
+        f.Abre_mapa(gps)
+        ' The visible area in the scanned map's pixels.
+        Dim mg As MapaGrande = Ctl(f, "MapaGrande"), vista As Panel = Ctl(f, "Panel4")
+        Dim x0 As Integer = mg.srcx, y0 As Integer = mg.srcy
+        Dim x1 As Integer = mg.srcx + vista.Width / mg.Zoom, y1 As Integer = mg.srcy + vista.Height / mg.Zoom
+        Dim conf As ConfTotalSingleton = ConfTotalSingleton.GetInstance
+        conf.Tam_mapx = 600
+        conf.Tam_mapy = 300
+        InicioTests.Pulsa(f, "BItemMapBlnco")
+        f.Hide()
+        f.Dispose()
+        ' The area spans the blank map from its first pixel to 30 pixels short of its right and
+        ' bottom edges.
+        EnPixel(f.FixGPS, 0, 0, Latitud(y0), Longitud(x0))
+        EnPixel(f.FixGPS, 570, 270, Latitud(y1), Longitud(x1))
     End Sub
 
     <Fact>
