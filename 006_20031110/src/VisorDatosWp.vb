@@ -312,8 +312,8 @@ Public Class VisorDatosWp
                 Exit Sub
             End If
 
-            ' dtmoviendo is shared scratch space, also used by both delete paths. It is refilled
-            ' at each drag start, and posiciones records the source row of each copied row.
+            ' dtmoviendo is scratch space for the drag. It is refilled at each drag start, and
+            ' posiciones records the source row of each copied row.
             dtmoviendo.Clear()
             posiciones.Clear()
 
@@ -461,47 +461,19 @@ Public Class VisorDatosWp
 
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
 
-        dtmoviendo.Clear()
+        Dim borrar As New ArrayList
 
         Dim i As Integer
         For i = 0 To ds.Tables(latabla).Rows.Count - 1
-            If DGWaypoint.IsSelected(i) = False Then
-                Dim dr As DataRow = dtmoviendo.NewRow
-
-                dr.Item(0) = ds.Tables(latabla).DefaultView(i).Row.Item(0)
-                dr.Item(1) = ds.Tables(latabla).DefaultView(i).Row.Item(1)
-                dr.Item(2) = ds.Tables(latabla).DefaultView(i).Row.Item(2)
-                dr.Item(3) = ds.Tables(latabla).DefaultView(i).Row.Item(3)
-                dr.Item(4) = ds.Tables(latabla).DefaultView(i).Row.Item(4)
-                dr.Item(5) = ds.Tables(latabla).DefaultView(i).Row.Item(5)
-                dr.Item(6) = ds.Tables(latabla).DefaultView(i).Row.Item(6)
-
-                dtmoviendo.Rows.Add(dr)
-
-
+            If DGWaypoint.IsSelected(i) Then
+                borrar.Add(ds.Tables(latabla).DefaultView(i).Row)
             End If
 
         Next
 
-        ' Same rebuild as the toolbar delete: unselected rows are kept in order and the selected
-        ' ones are dropped, here without a confirmation prompt.
-        ds.Tables(latabla).Rows.Clear()
-
-        For i = 0 To dtmoviendo.Rows.Count - 1
-            Dim dr As DataRow = ds.Tables(latabla).NewRow
-
-            dr.Item(0) = dtmoviendo.Rows(i).Item(0)
-            dr.Item(1) = dtmoviendo.Rows(i).Item(1)
-            dr.Item(2) = dtmoviendo.Rows(i).Item(2)
-            dr.Item(3) = dtmoviendo.Rows(i).Item(3)
-            dr.Item(4) = dtmoviendo.Rows(i).Item(4)
-            dr.Item(5) = dtmoviendo.Rows(i).Item(5)
-            dr.Item(6) = dtmoviendo.Rows(i).Item(6)
-
-            With ds.Tables(latabla)
-                .Rows.Add(dr)
-            End With
-
+        ' Same delete as the toolbar's, here without a confirmation prompt.
+        For Each dr As DataRow In borrar
+            ds.Tables(latabla).Rows.Remove(dr)
         Next
 
 
@@ -1318,13 +1290,12 @@ Public Class VisorDatosWp
 
         If e.Item Is Me.BIEliminaWp Then
             Dim g As Boolean = False
-            dtmoviendo.Clear()
+            Dim borrar As New ArrayList
 
             Dim i As Integer
             For i = 0 To ds.Tables(latabla).Rows.Count - 1
                 ' Asks only once, at the first selected row. Answering No leaves the table
-                ' untouched. With nothing selected there is no prompt and the table is rebuilt
-                ' unchanged.
+                ' untouched. With nothing selected there is no prompt and nothing is removed.
                 If DGWaypoint.IsSelected(i) And g = False Then
                     g = True
                     Dim x As MsgBoxResult = MsgBox("¿Desea eliminar los waypoints seleccionados? ", MsgBoxStyle.YesNo, "Zallalia ")
@@ -1334,42 +1305,16 @@ Public Class VisorDatosWp
                     End If
 
                 End If
-                If DGWaypoint.IsSelected(i) = False Then
-                    Dim dr As DataRow = dtmoviendo.NewRow
-
-                    dr.Item(0) = ds.Tables(latabla).DefaultView(i).Row.Item(0)
-                    dr.Item(1) = ds.Tables(latabla).DefaultView(i).Row.Item(1)
-                    dr.Item(2) = ds.Tables(latabla).DefaultView(i).Row.Item(2)
-                    dr.Item(3) = ds.Tables(latabla).DefaultView(i).Row.Item(3)
-                    dr.Item(4) = ds.Tables(latabla).DefaultView(i).Row.Item(4)
-                    dr.Item(5) = ds.Tables(latabla).DefaultView(i).Row.Item(5)
-                    dr.Item(6) = ds.Tables(latabla).DefaultView(i).Row.Item(6)
-
-                    dtmoviendo.Rows.Add(dr)
-
+                If DGWaypoint.IsSelected(i) Then
+                    borrar.Add(ds.Tables(latabla).DefaultView(i).Row)
                 End If
 
             Next
 
-            ' Deletion is done by keeping the unselected rows in dtmoviendo, clearing the table
-            ' and copying them back. The remaining rows keep their order.
-            ds.Tables(latabla).Rows.Clear()
-
-            For i = 0 To dtmoviendo.Rows.Count - 1
-                Dim dr As DataRow = ds.Tables(latabla).NewRow
-
-                dr.Item(0) = dtmoviendo.Rows(i).Item(0)
-                dr.Item(1) = dtmoviendo.Rows(i).Item(1)
-                dr.Item(2) = dtmoviendo.Rows(i).Item(2)
-                dr.Item(3) = dtmoviendo.Rows(i).Item(3)
-                dr.Item(4) = dtmoviendo.Rows(i).Item(4)
-                dr.Item(5) = dtmoviendo.Rows(i).Item(5)
-                dr.Item(6) = dtmoviendo.Rows(i).Item(6)
-
-                With ds.Tables(latabla)
-                    .Rows.Add(dr)
-                End With
-
+            ' Only the selected rows leave the table. Emptied and filled again, the table took its
+            ' first row back before Mono's DataGrid had built it, and the grid failed on leaving.
+            For Each dr As DataRow In borrar
+                ds.Tables(latabla).Rows.Remove(dr)
             Next
 
 
