@@ -1217,7 +1217,9 @@ Public Class VisorDatosTr
                 'dentro de la colección
                 For j = 0 To tb.Tables.Count - 1
 
-                    If tb.Tables(j).TableName.Equals(TreeView1.SelectedNode.Text) Then
+                    ' The points come from the track the grid shows, as for the point-delete button: a
+                    ' press on the tree where there is no node takes its selection away, not the grid's.
+                    If tb.Tables(j).TableName.Equals(DataGrid1.Text) Then
                         ' This replaces the table built in Load with a reference to the live track
                         ' table. The later drop removes rows from it by position.
                         tablaseleccinda = tb.Tables(j)
