@@ -1357,9 +1357,11 @@ Public Class VisorDatosRt
 
     Private Sub TreeView1_BeforeLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.NodeLabelEditEventArgs) Handles TreeView1.BeforeLabelEdit
         If e.Node Is TreeView1.TopNode Then
+            e.CancelEdit = True
             TreeView1.LabelEdit = False
             MessageBox.Show("No se está permitido editar la carpeta raiz")
         ElseIf e.Node.Text.Equals("Yauset") Then
+            e.CancelEdit = True
             TreeView1.LabelEdit = False
             MessageBox.Show("No se está permitido editar la carpeta del sistema")
         End If

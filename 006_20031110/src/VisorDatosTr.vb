@@ -762,9 +762,11 @@ Public Class VisorDatosTr
     Private Sub TreeView1_BeforeLabelEdit1(ByVal sender As Object, ByVal e As System.Windows.Forms.NodeLabelEditEventArgs) Handles TreeView1.BeforeLabelEdit
         If e.Node Is TreeView1.TopNode Then
             'No puede editar la carpeta raiz
+            e.CancelEdit = True
             TreeView1.LabelEdit = False
             MessageBox.Show("No se está permitido editar la carpeta raiz")
         ElseIf e.Node.Text.Equals("Zallalia") Then
+            e.CancelEdit = True
             TreeView1.LabelEdit = False
             MessageBox.Show("No se está permitido editar la carpeta del sistema")
         End If

@@ -481,9 +481,11 @@ Public Class VisorDatosWp
 
     Private Sub TreeView1_BeforeLabelEdit1(ByVal sender As Object, ByVal e As System.Windows.Forms.NodeLabelEditEventArgs) Handles TreeView1.BeforeLabelEdit
         If e.Node Is Me.TreeView1.TopNode Then
+            e.CancelEdit = True
             Me.TreeView1.LabelEdit = False
             MessageBox.Show("No se está permitido editar la carpeta raiz")
         ElseIf e.Node.Text.Equals("Zallalia") Then
+            e.CancelEdit = True
             Me.TreeView1.LabelEdit = False
             MessageBox.Show("No se está permitido editar la carpeta del sistema")
         End If
