@@ -537,6 +537,7 @@ Public Class VisorDatosRt
             .InitialDirectory = cf.ArchivoRts
             .FileName = cf.ArchivoRts.Substring(cf.ArchivoRts.LastIndexOf("\") + 1)
             .FilterIndex = 1
+            .DefaultExt = "rut"
         End With
         Dim ds As System.Data.DataSet
         Dim xmlw As System.Xml.XmlTextWriter

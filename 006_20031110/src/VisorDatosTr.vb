@@ -177,6 +177,7 @@ Public Class VisorDatosTr
             .InitialDirectory = confguarda.ArchivoTrks
             .FileName = confguarda.ArchivoTrks.Substring(confguarda.ArchivoTrks.LastIndexOf("\") + 1)
             .FilterIndex = 1
+            .DefaultExt = "trk"
         End With
         Dim nombrefichero As String
 
@@ -184,7 +185,7 @@ Public Class VisorDatosTr
             nombrefichero = gt.FileName
 
             ' The extension check is case-sensitive, so "A.TRK" is saved as "A.TRK.trk". The
-            ' configuration keeps gt.FileName as typed.
+            ' configuration keeps gt.FileName, which the dialog ends in .trk when typed with none.
             If Not nombrefichero.EndsWith(".trk") Then
                 nombrefichero = nombrefichero & ".trk"
             End If
