@@ -177,6 +177,7 @@ Public Class VisorDatosTr
             .InitialDirectory = confguarda.ArchivoTrks
             .FileName = confguarda.ArchivoTrks.Substring(confguarda.ArchivoTrks.LastIndexOf("\") + 1)
             .FilterIndex = 1
+            .DefaultExt = "trk"
         End With
         Dim nombrefichero As String
 
@@ -184,7 +185,7 @@ Public Class VisorDatosTr
             nombrefichero = gt.FileName
 
             ' The extension check is case-sensitive, so "A.TRK" is saved as "A.TRK.trk". The
-            ' configuration keeps gt.FileName as typed.
+            ' configuration keeps gt.FileName, which the dialog ends in .trk when typed with none.
             If Not nombrefichero.EndsWith(".trk") Then
                 nombrefichero = nombrefichero & ".trk"
             End If
@@ -762,9 +763,11 @@ Public Class VisorDatosTr
     Private Sub TreeView1_BeforeLabelEdit1(ByVal sender As Object, ByVal e As System.Windows.Forms.NodeLabelEditEventArgs) Handles TreeView1.BeforeLabelEdit
         If e.Node Is TreeView1.TopNode Then
             'No puede editar la carpeta raiz
+            e.CancelEdit = True
             TreeView1.LabelEdit = False
             MessageBox.Show("No se está permitido editar la carpeta raiz")
         ElseIf e.Node.Text.Equals("Zallalia") Then
+            e.CancelEdit = True
             TreeView1.LabelEdit = False
             MessageBox.Show("No se está permitido editar la carpeta del sistema")
         End If
@@ -1217,7 +1220,9 @@ Public Class VisorDatosTr
                 'dentro de la colección
                 For j = 0 To tb.Tables.Count - 1
 
-                    If tb.Tables(j).TableName.Equals(TreeView1.SelectedNode.Text) Then
+                    ' The points come from the track the grid shows, as for the point-delete button: a
+                    ' press on the tree where there is no node takes its selection away, not the grid's.
+                    If tb.Tables(j).TableName.Equals(DataGrid1.Text) Then
                         ' This replaces the table built in Load with a reference to the live track
                         ' table. The later drop removes rows from it by position.
                         tablaseleccinda = tb.Tables(j)
