@@ -160,6 +160,18 @@ Public Class MapasTests
         Return salida
     End Function
 
+    ' Behind the splash, the main window with a 4-point Lat/Lon map of a folder of its own, opened
+    ' as Archivo > "Cargar Archivo de mapa" opens it.
+    Private Shared Function ConMapa(ByVal nombre As String) As Form1
+        Detras()
+        Form1.vienedelozi = False
+        Dim f As New Form1
+        f.Show()
+        Application.DoEvents()
+        Llama(f, "abre_map_Zallalia", Calibra(Carpeta(nombre), nombre, 4, False, 0))
+        Return f
+    End Function
+
     Friend Shared Function Lee(ByVal fichero As String) As FicheroGPS
         Dim f As New FicheroGPS
         f.dameposrev(fichero)
@@ -226,13 +238,9 @@ Public Class MapasTests
 
     <Fact>
     Public Sub J09_ElUltimoGpsSeReabreTrasGuardarYLeerLaConfiguracion()
-        Detras()
-        Dim gps As String = Calibra(Carpeta("ultimo"), "ultimo", 4, False, 0)
-        Dim f As New Form1
-        f.Show()
-        Application.DoEvents()
         ' Archivo > "Cargar Archivo de mapa" with the file chosen: it saves the settings.
-        Llama(f, "abre_map_Zallalia", gps)
+        Dim f As Form1 = ConMapa("ultimo")
+        Dim gps As String = f.PathMapaActual
         f.Hide()
         f.Dispose()
         ' The next start reads them again from Propiedades.xml.
@@ -272,13 +280,7 @@ Public Class MapasTests
 
     <Fact>
     Public Sub J10_GuardarMapaCanceladoDejaUnMapaTempQueSeAbre()
-        Detras()
-        Dim gps As String = Calibra(Carpeta("temp"), "temp", 4, False, 0)
-        Form1.vienedelozi = False
-        Dim f As New Form1
-        f.Show()
-        Application.DoEvents()
-        f.Abre_mapa(gps)
+        Dim f As Form1 = ConMapa("temp")
         Dim temp As String = Path.Combine(Application.StartupPath, "mapa_temp.gps")
         File.Delete(temp)
         ' Cancel in the file dialog: GuardaMapa saves to mapa_temp.gps and opens it.
@@ -347,12 +349,7 @@ Public Class MapasTests
 
     <Fact>
     Public Sub J11_ModificarCalibracionDejaEditarLasCajasDeUnMapaLatLon()
-        Detras()
-        Dim gps As String = Calibra(Carpeta("cajas"), "cajas", 4, False, 0)
-        Dim f As New Form1
-        f.Show()
-        Application.DoEvents()
-        Llama(f, "abre_map_Zallalia", gps)
+        Dim f As Form1 = ConMapa("cajas")
         Dim editables As Boolean = False
         Using c As New Contestador()
             c.Otra = Sub(v As Form)
@@ -368,12 +365,7 @@ Public Class MapasTests
 
     <Fact>
     Public Sub J13_MapaEnBlancoDe600x300TieneLasEsquinasDelAreaVisible()
-        Detras()
-        Dim gps As String = Calibra(Carpeta("blanco"), "blanco", 4, False, 0)
-        Dim f As New Form1
-        f.Show()
-        Application.DoEvents()
-        f.Abre_mapa(gps)
+        Dim f As Form1 = ConMapa("blanco")
         ' The visible area in the scanned map's pixels.
         Dim mg As MapaGrande = Ctl(f, "MapaGrande"), vista As Panel = Ctl(f, "Panel4")
         Dim x0 As Integer = mg.srcx, y0 As Integer = mg.srcy
