@@ -485,6 +485,9 @@ Public Class MapasTests
         f.empiezaArea()
         Assert.True(ca.Visible)
         ca.Hide()
+        ' Its Dispose does nothing, and while it is in Application.OpenForms its Closing cancels a
+        ' later test's Application.Exit: the handle goes as a disposed form's would.
+        Llama(ca, "DestroyHandle")
         f.Hide()
         f.Dispose()
         Assert.Empty(avisos.Mensajes)
