@@ -55,23 +55,12 @@ Public Class ArchivosCompartidosTests
         Return o.GetType().GetProperty(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o, Nothing)
     End Function
 
-    ' Runs the call with a timer that closes each message box from inside its modal loop and keeps
-    ' its text.
+    ' Runs the call while each message box is closed from inside its modal loop; keeps its text.
     Private Sub CerrandoAvisos(ByVal llamada As Action)
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each o As Form In Application.OpenForms
-                                   Dim texto As FieldInfo = o.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                   If texto IsNot Nothing Then
-                                       avisos.Add(CStr(texto.GetValue(o)))
-                                       o.Close()
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        llamada()
-        t.Dispose()
+        Using c As New MapasTests.Contestador()
+            llamada()
+            avisos.AddRange(c.Mensajes)
+        End Using
     End Sub
 
     Private Function Envia(ByVal f As Form1, ByVal archivo As String) As SubeFTP

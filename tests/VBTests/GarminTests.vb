@@ -49,14 +49,6 @@ Public Class GarminTests
         Assert.Empty(mensajes)
     End Sub
 
-    Private Shared Function Punto(ByVal nombre As String, ByVal lat As Double, ByVal lon As Double, ByVal alt As Double) As Waypoint
-        Dim w As New Waypoint
-        w.Nombre = nombre : w.Descripcion = "" : w.HyperVinculo = ""
-        w.Latitud = lat : w.Longitud = lon : w.Altura = alt
-        w.Datum = New vitacora.datum("WGS 1984(Global Definition)", 0, 0, 0, 21)
-        Return w
-    End Function
-
     <Fact>
     Public Sub EnviaWaypoints()
         ArrancaStandin("garmin")

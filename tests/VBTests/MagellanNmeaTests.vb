@@ -12,14 +12,6 @@ Public Class MagellanNmeaTests
         MyBase.New(8, 2, 4800) ' MAGELLAN on COM 8
     End Sub
 
-    Private Shared Function Punto(ByVal nombre As String, ByVal lat As Double, ByVal lon As Double, ByVal alt As Double) As Waypoint
-        Dim w As New Waypoint
-        w.Nombre = nombre : w.Descripcion = "" : w.HyperVinculo = ""
-        w.Latitud = lat : w.Longitud = lon : w.Altura = alt
-        w.Datum = New vitacora.datum("WGS 1984(Global Definition)", 0, 0, 0, 21)
-        Return w
-    End Function
-
     Private Function Texto(ByVal control As String) As String
         Return fr.Controls.Find(control, True)(0).Text
     End Function

@@ -322,16 +322,8 @@ Public Class MapasTests
 
     <Fact>
     Public Sub J11_ModificarCalibracionGuardaLaMisma()
-        Detras()
-        Dim dir As String = Carpeta("modifica")
-        Dim gps As String = Calibra(dir, "original", 4, False, 0)
-        Dim f As New Form1
-        f.Show()
-        Application.DoEvents()
-        ' As Archivo > "Cargar Archivo de mapa" leaves it.
-        f.Abre_mapa(gps)
-        ConfTotalSingleton.GetInstance.ultimo_mapa = gps
-        Dim otra As String = Path.Combine(dir, "otra.gps")
+        Dim f As Form1 = ConMapa("modifica")
+        Dim otra As String = Path.Combine(Path.GetDirectoryName(f.PathMapaActual), "otra.gps")
         Using c As New Contestador(otra)
             c.Otra = Sub(v As Form)
                          Llama(v, "BtGuardar_Click", Nothing, EventArgs.Empty)
@@ -424,16 +416,11 @@ Public Class MapasTests
 
     <Fact>
     Public Sub J15_BuscarMapaTomaElPuntoEnPixelsDelMapa()
-        Detras()
-        Dim dir As String = Carpeta("buscar")
-        Dim gps As String = Calibra(dir, "latlon", 4, False, 0)
-        Dim f As New Form1
-        f.Show()
-        Application.DoEvents()
-        f.Abre_mapa(gps)
+        Dim f As Form1 = ConMapa("buscar")
+        Dim gps As String = f.PathMapaActual
         Dim conf As ConfTotalSingleton = ConfTotalSingleton.GetInstance
         Dim ruta As String = conf.ruta_map_indice
-        conf.ruta_map_indice = dir
+        conf.ruta_map_indice = Path.GetDirectoryName(gps)
         ' The map moved 500 and 400 pixels: pixel (100, 75) of the map is at (600, 475) on screen.
         Dim mg As MapaGrande = Ctl(f, "MapaGrande")
         mg.srcx = -500

@@ -80,6 +80,15 @@ Public MustInherit Class ReceptorTests
         Return CType(p.GetValue(fr), AxMSCommLib.AxMSComm).PortOpen
     End Function
 
+    ' A WGS84 waypoint to send.
+    Protected Shared Function Punto(ByVal nombre As String, ByVal lat As Double, ByVal lon As Double, ByVal alt As Double) As Waypoint
+        Dim w As New Waypoint
+        w.Nombre = nombre : w.Descripcion = "" : w.HyperVinculo = ""
+        w.Latitud = lat : w.Longitud = lon : w.Altura = alt
+        w.Datum = New vitacora.datum("WGS 1984(Global Definition)", 0, 0, 0, 21)
+        Return w
+    End Function
+
     Protected Shared Function Zallalia(ByVal carpetas As ArrayList) As Object
         For Each c As Object In carpetas
             If CStr(CallByName(c, "Nombre", CallType.Get)) = "Zallalia" Then Return c
