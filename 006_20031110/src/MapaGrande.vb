@@ -273,6 +273,16 @@ Public Class MapaGrande
                 MsgBox("El tiempo de prueba ha expirado, por favor registre su producto ", MsgBoxStyle.Information, Application.ProductName)
                 System.Diagnostics.Process.Start("xdg-open", "http://www.Zallalia.com/")
                 fr.Close()
+                ' Under Mono a window that a modal dialog has disabled ignores Close: the dialogs are
+                ' closed, and the window once they have returned.
+                Dim cierre As New Windows.Forms.Timer
+                AddHandler cierre.Tick, Sub()
+                                            For Each d As Form In New ArrayList(Application.OpenForms)
+                                                If d.Modal Then d.Close()
+                                            Next
+                                            If fr.Enabled Then cierre.Stop() : fr.Close()
+                                        End Sub
+                If Not fr.Enabled Then cierre.Start()
             End If
         End If
         '***RUTAS
