@@ -580,6 +580,10 @@ Public Class CreaWp
                 nr.Item(5) = w.Datum.nombre_datum
                 nr.Item(6) = w.HyperVinculo
                 VDW.ds.Tables(VDW.latabla).Rows.Add(nr) 'lo añadimos a la tabla
+                ' Under Mono a grid that is not editing fails on the first row of an empty table
+                ' (the DataView swallows the error) and shows no row: it is bound again.
+                VDW.DGWaypoint.DataSource = Nothing
+                VDW.DGWaypoint.DataSource = VDW.ds.Tables(VDW.latabla)
 
             Else 'es uno viejo que nos corrigen
                 VDW.DGWaypoint.Item(VDW.iMouseDownRow, 0) = w.Nombre

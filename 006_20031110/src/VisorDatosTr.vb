@@ -895,8 +895,6 @@ Public Class VisorDatosTr
 
             Dim tabla As DataSet
             Dim fila As DataRow
-            Dim fila2 As DataRow
-            Dim t As DataTable
 
             For i = 0 To tablas.Count - 1
                 'Recorremos todo
@@ -908,42 +906,15 @@ Public Class VisorDatosTr
                     If tabla.Tables(j).TableName.Equals(DataGrid1.Text) Then
                         'Esta es nuestra tabla
 
-                        dtmoviendo.Clear()
-                        ' Unselected rows are copied out, the table is cleared, and the kept rows
-                        ' are added back, which deletes the selected points. Row order is kept.
+                        ' The selected points are removed; the others stay in order.
+                        Dim borrar As New ArrayList
                         For k = 0 To tabla.Tables(j).Rows.Count - 1
-                            'Recorremos los puntos del track
-
-                            If Not DataGrid1.IsSelected(k) Then
-                                'Este punto no lo seleccionamos
-
-                                fila = dtmoviendo.NewRow()
-                                'Copiamos los valores
-
-                                fila.Item(0) = tabla.Tables(j).DefaultView(k).Row.Item(0)
-                                fila.Item(1) = tabla.Tables(j).DefaultView(k).Row.Item(1)
-                                fila.Item(2) = tabla.Tables(j).DefaultView(k).Row.Item(2)
-                                fila.Item(3) = tabla.Tables(j).DefaultView(k).Row.Item(3)
-
-                                dtmoviendo.Rows.Add(fila)
+                            If DataGrid1.IsSelected(k) Then
+                                borrar.Add(tabla.Tables(j).DefaultView(k).Row)
                             End If
-                            'Continuamos
                         Next
-
-                        'Eliminamos la tabla
-                        tabla.Tables(j).Rows.Clear()
-
-                        'Riamos la tabla
-                        For k = 0 To dtmoviendo.Rows.Count - 1
-                            fila2 = tabla.Tables(j).NewRow()
-
-                            fila2.Item(0) = dtmoviendo.Rows(k).Item(0)
-                            fila2.Item(1) = dtmoviendo.Rows(k).Item(1)
-                            fila2.Item(2) = dtmoviendo.Rows(k).Item(2)
-                            fila2.Item(3) = dtmoviendo.Rows(k).Item(3)
-
-                            t = tabla.Tables(j)
-                            t.Rows.Add(fila2)
+                        For Each fila In borrar
+                            tabla.Tables(j).Rows.Remove(fila)
                         Next
                     End If
                 Next
