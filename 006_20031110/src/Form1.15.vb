@@ -91,8 +91,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Conf_SacaNMEA() Handles Conf.SacaNMEA
-        ' Only the width changes, to 240. The height is kept.
-        Me.Panel2.Size = New System.Drawing.Size(240, Me.Panel2.Size.Height)
+        ' Only the width changes, to 240 scaled as the panel's content was (see BItemNavegac). The
+        ' height is kept.
+        Me.Panel2.Size = New System.Drawing.Size(240 * BtCerrarPanel2.Width / 120, Me.Panel2.Size.Height)
     End Sub
     Private Sub MBItemRegistra_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MBItemRegistra.Activate
         Dim ventRegistra As New VRegistra

@@ -5,6 +5,9 @@ Partial Public Class Lupa
         MyBase.New()
         fpral = f
         InitializeComponent()
+        ' jbinit sizes the picture in the map's proportion; under Mono the form's auto-scaling
+        ' stretched it wider when shown.
+        Me.AutoScale = False
         Try
             jbinit(400)
         Catch ex As Exception

@@ -76,7 +76,8 @@ Public Class ConfiguracionTests
             Assert.Equal(0, conf.TipoProtocolo)
             Assert.Equal(3, conf.puerto)
             Assert.Equal(Color.Red.ToArgb, MapaGrande.ColorRutas.ToArgb)
-            Assert.Equal(240, Campo(Of Panel)(f, "Panel2").Width)
+            ' The NMEA panel opens wide enough for its last satellite square.
+            Assert.InRange(Campo(Of Panel)(f, "PanelEstado12").Right, 1, Campo(Of Panel)(f, "Panel2").Width)
             Dim rutas As New List(Of String)
             For Each c As CarpetasRt In Form1.TodasCarpRt
                 rutas.Add(c.Nombre)
