@@ -45,9 +45,7 @@ Partial Public Class Form1
             VisorRt()
 
         ElseIf e.Item Is BItemNavegac Then
-            ' 240 is scaled as the form's auto-scaling scaled the panel's content (its buttons are
-            ' 120 wide in the designer), so that under Mono the content is not cut.
-            Panel2.Size = New Drawing.Size(240 * BtCerrarPanel2.Width / 120, Panel2.Size.Height)
+            Conf_SacaNMEA()
         ElseIf e.Item Is BItemPideMap Then
 
             Hiloaux = New System.Threading.Thread(AddressOf Me.pideMapa)

@@ -91,8 +91,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Conf_SacaNMEA() Handles Conf.SacaNMEA
-        ' Only the width changes, to 240 scaled as the panel's content was (see BItemNavegac). The
-        ' height is kept.
+        ' Only the width changes, to 240 scaled as the form's auto-scaling scaled the panel's content
+        ' (its buttons are 120 wide in the designer), so that under Mono the content is not cut. The
+        ' height is kept. The toolbar's BItemNavegac opens the panel here too.
         Me.Panel2.Size = New System.Drawing.Size(240 * BtCerrarPanel2.Width / 120, Me.Panel2.Size.Height)
     End Sub
     Private Sub MBItemRegistra_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MBItemRegistra.Activate
