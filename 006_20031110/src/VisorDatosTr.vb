@@ -906,7 +906,8 @@ Public Class VisorDatosTr
                     If tabla.Tables(j).TableName.Equals(DataGrid1.Text) Then
                         'Esta es nuestra tabla
 
-                        ' The selected points are removed; the others stay in order.
+                        ' The selected points are removed; the others stay in order. Bound again,
+                        ' the grid leaves its current row, which Mono's kept on a deleted last row.
                         Dim borrar As New ArrayList
                         For k = 0 To tabla.Tables(j).Rows.Count - 1
                             If DataGrid1.IsSelected(k) Then
@@ -916,6 +917,7 @@ Public Class VisorDatosTr
                         For Each fila In borrar
                             tabla.Tables(j).Rows.Remove(fila)
                         Next
+                        DataGrid1.DataSource = tabla.Tables(j)
                     End If
                 Next
             Next

@@ -475,6 +475,7 @@ Public Class VisorDatosWp
         For Each dr As DataRow In borrar
             ds.Tables(latabla).Rows.Remove(dr)
         Next
+        DGWaypoint.DataSource = ds.Tables(latabla)
 
 
     End Sub
@@ -1315,9 +1316,11 @@ Public Class VisorDatosWp
 
             ' Only the selected rows leave the table. Emptied and filled again, the table took its
             ' first row back before Mono's DataGrid had built it, and the grid failed on leaving.
+            ' Bound again, the grid leaves its current row, which Mono's kept on a deleted last row.
             For Each dr As DataRow In borrar
                 ds.Tables(latabla).Rows.Remove(dr)
             Next
+            DGWaypoint.DataSource = ds.Tables(latabla)
 
 
         ElseIf e.Item Is Me.ButtonItem3 Then
