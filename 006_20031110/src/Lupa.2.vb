@@ -167,9 +167,11 @@ Public Class LupaCuadrado
 
     ''' <summary>
     ''' Rebuilds the rectangle from the main map before dragging starts, so the drag begins from the
-    ''' current view even if the main map moved since the last paint.
+    ''' current view even if the main map moved since the last paint. Only the left button drags: the
+    ''' right one opens the size menu, and under Mono its release comes after the new size.
     ''' </summary>
     Private Sub LupaCuadrado_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
+        If e.Button <> MouseButtons.Left Then Exit Sub
         Me.Cursor = System.Windows.Forms.Cursors.Hand
         moviendoCuadr = True
         x = (fpral.MapaGrande.srcx / dimension)
@@ -187,6 +189,7 @@ Public Class LupaCuadrado
     ''' gives srcx 400. Zoom and the rectangle size are not written back.
     ''' </summary>
     Private Sub LupaCuadrado_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp
+        If e.Button <> MouseButtons.Left Then Exit Sub
         Dim y1, x1 As Int32
         moviendoCuadr = False
         Me.Cursor = System.Windows.Forms.Cursors.Arrow
