@@ -163,18 +163,18 @@ Partial Public Class Form1
             guardaArchivos(miConf.ArchivoWpts, miConf.ArchivoRts, miConf.ArchivoTrks)
         ElseIf mbresult = MsgBoxResult.Cancel Then
         End If
-        ' Application.Exit returns to the caller, so the lines after this block still run in this
-        ' case too, including closing the serial port.
+        ' SplashScreen.Termina returns to the caller (the exit comes from the main loop), so the lines
+        ' after this block still run in this case too, including closing the serial port.
         If SplashScreen.nodemo = False Then
             MsgBox("Esta utilizando una versión de prueba del producto Zallalia Map ", MsgBoxStyle.Information, Application.ProductName)
             System.Diagnostics.Process.Start("xdg-open", "http://www.mapsoft.example/")
-            Application.Exit()
+            SplashScreen.Termina()
         End If
         ok = True
         ' PortOpen is checked first so closing is only attempted on an open port, releasing it
         ' before the program ends.
         If Me.AxMSComm3.PortOpen = True Then Me.AxMSComm3.PortOpen = False
-        Application.Exit()
+        SplashScreen.Termina()
     End Sub
 
     ''' <summary>

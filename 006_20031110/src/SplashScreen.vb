@@ -229,15 +229,24 @@ Public Class SplashScreen
     End Sub
     Shared Sub actcierra(ByVal sender As Object, ByVal e As System.EventArgs)
         If sender.descargado Then
-            ' Application.Exit from the dialog's Closed would end only the dialog's loop under Mono: it
-            ' runs once the dialog has returned.
-            Dim salida As New Windows.Forms.Timer
-            AddHandler salida.Tick, Sub()
-                                        salida.Stop()
-                                        Application.Exit()
-                                    End Sub
-            salida.Start()
+            Termina()
         End If
+    End Sub
+
+    ' Application.Exit from the program's main loop. Under Mono, Application.Exit inside a nested loop
+    ' (a modal dialog, a message box, DoEvents) ends only that loop, and the main one goes on with no
+    ' window. Application.Idle, which DoEvents does not raise, with no modal dialog open, is the main
+    ' loop's.
+    Shared Sub Termina()
+        Dim salida As EventHandler = Nothing
+        salida = Sub()
+                     For Each f As Form In Application.OpenForms
+                         If f.Modal Then Return
+                     Next
+                     RemoveHandler Application.Idle, salida
+                     Application.Exit()
+                 End Sub
+        AddHandler Application.Idle, salida
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtonIniciar.Click
         iniciar()
