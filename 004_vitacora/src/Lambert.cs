@@ -81,12 +81,12 @@ namespace vitacora
 			double latrad=((Math.PI/2) - 2 * Math.Atan(t));
 			double lat;
 			// Fixed-point iteration for latitude, starting from the spherical value; it stops when
-			// the step is 1e-10 rad or less. A step that decreases the value also ends the loop.
+			// the size of the step is 1e-10 rad or less, whichever direction it moves.
 			do
 			{
 				lat=latrad;
 				latrad= ((Math.PI/2) - 2 * Math.Atan(t* Math.Pow((1-Math.Sqrt(e_squared)*Math.Sin(latrad))/(1+Math.Sqrt(e_squared)*Math.Sin(latrad)),Math.Sqrt(e_squared)/2)));
-			}while(latrad-lat>1e-10);
+			}while(Math.Abs(latrad-lat)>1e-10);
 			// One more iteration after the loop, applied to the last estimate.
 			g.latitud =((Math.PI/2) - 2*Math.Atan(t*Math.Pow((1-Math.Sqrt(e_squared)*Math.Sin(latrad))/(1+Math.Sqrt(e_squared)*Math.Sin(latrad)),Math.Sqrt(e_squared)/2)));
 			g.latitud = g.latitud * rad2deg;

@@ -84,6 +84,12 @@ public class VitacoraTests
 		lambert l = g.dame_lambert(-96, 23, 0, 0, 33, 45);
 		Assert.Equal(1894410.9, l.x, 0.2);
 		Assert.Equal(1564649.5, l.y, 0.2);
+		// A point south of the equator comes back to its latitude.
+		geografica s = new geografica(-35, -75, 0);
+		s.Datum = g.Datum;
+		l = s.dame_lambert(-96, 23, 0, 0, 33, 45);
+		l.Datum = g.Datum;
+		Assert.Equal(-35, l.dame_geografica().latitud, 1e-9);
 	}
 
 	[Fact]
