@@ -77,7 +77,7 @@ namespace vitacora
                 // Each pass applies the ellipsoidal correction using the previous estimate of the
                 // latitude, in radians.
                 Yy = PI / 2.0 - 2.0 * Math.Atan(A * Math.Pow((1 - Math.Sqrt(e2) * Math.Sin(Yy)) / (1 + Math.Sqrt(e2) * Math.Sin(Yy)), (Math.Sqrt(e2) / 2)));
-            } while ((Yy - latant) > 0.0000000001);
+            } while (Math.Abs(Yy - latant) > 0.0000000001);
             // One more correction pass is applied after the loop exits.
             GEO.latitud = PI / 2.0 - 2 * Math.Atan(A * Math.Pow((1.0 - Math.Sqrt(e2) * Math.Sin(Yy)) / (1.0 + Math.Sqrt(e2) * Math.Sin(Yy)), (Math.Sqrt(e2) / 2.0)));
             GEO.latitud = GEO.latitud * dpr;

@@ -102,6 +102,12 @@ public class VitacoraTests
 		mercator m = g.dame_mercator();
 		Assert.Equal(11688673.7, m.x, 0.2);
 		Assert.Equal(4139145.6, m.y, 0.2);
+		// A point south of the equator comes back to its latitude.
+		geografica s = new geografica(-35, 105, 0);
+		s.Datum = g.Datum;
+		m = s.dame_mercator();
+		m.Datum = g.Datum;
+		Assert.Equal(-35, m.dame_geografica().latitud, 1e-9);
 	}
 
 	[Fact]
