@@ -58,8 +58,11 @@ Public Class WebReq
             ' character takes more than one byte.
             req.ContentLength = enc_post.Length
             outStream = req.GetRequestStream()
-            outStream.Write(enc_post, 0, enc_post.Length)
-            outStream.Close()
+            Try
+                outStream.Write(enc_post, 0, enc_post.Length)
+            Finally
+                outStream.Close()
+            End Try
             Else
 
                 ' With no form data the POST is sent with an empty body.
@@ -85,6 +88,12 @@ Public Class WebReq
             ' A failure returns "-1", a space and the exception message instead of the server's
             ' reply.
             ret = "-1" & " " & exc.Message()
+            If TypeOf exc Is WebException Then
+                Dim wexc As WebException = CType(exc, WebException)
+                If wexc.Response IsNot Nothing Then
+                    wexc.Response.Close()
+                End If
+            End If
 
         Finally
             'Close the response object
