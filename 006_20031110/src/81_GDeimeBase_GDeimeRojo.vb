@@ -808,7 +808,7 @@ Public Class CuentasGarmin
 
     End Function
     ''' <summary>
-    ''' Packs a whole altitude into the 32-bit single-precision layout: sign bit 0, exponent 127
+    ''' Packs a whole altitude into the 32-bit single-precision layout: sign bit 1 when negative, exponent 127
     ''' plus the count of bits after the leading 1, then those bits left-aligned in the 23-bit
     ''' mantissa. For 100 (binary 1100100) the exponent is 127 + 6 = 133 and the pattern is
     ''' &amp;H42C80000, returned as 42, C8, 00, 00.
@@ -821,11 +821,11 @@ Public Class CuentasGarmin
         Dim mantisa As String
         Dim segundo As Long
 
-        ' The Long conversion rounds away any fraction. The layout only holds values from 1 to
+        ' The Long conversion rounds away any fraction. The layout only holds magnitudes from 1 to
         ' 2^24 - 1, where the bits after the leading 1 fit 23 mantissa bits; 0 yields the pattern
         ' of 1.0.
         segundo = CType(ss, Long)
-        ajuste = Convert.ToString(segundo, 2)
+        ajuste = Convert.ToString(Math.Abs(segundo), 2)
         ' Dropping the leading 1 leaves only the bits the format stores, since that 1 is implied.
         ajuste = ajuste.Substring(1, ajuste.Length - 1)
         exponencial = ajuste.Length
@@ -835,14 +835,14 @@ Public Class CuentasGarmin
             '' vamos cargando de derecha a izquierda
             antiguo = "0" + antiguo
         End While
-        mantisa = "0" + antiguo + ajuste
+        mantisa = CStr(IIf(segundo < 0, "1", "0")) + antiguo + ajuste
         While (mantisa.Length <> 32)
             mantisa = mantisa + "0"
         End While
         binario = CuentasGarmin.BintoDec(mantisa)
 
         Dim encoded As String
-        ' With the sign bit 0 and an exponent of at least 127 the top hex digit is never 0, so
+        ' With an exponent of at least 127 the top hex digit is never 0 whatever the sign, so
         ' this always has eight digits and needs no padding before the Substring calls.
         encoded = Convert.ToString(binario, 16)
         Dim resul() As Int32

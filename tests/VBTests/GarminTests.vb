@@ -54,10 +54,13 @@ Public Class GarminTests
         ArrancaStandin("garmin")
         Dim e As New EnviaWpGarmin(fr)
         e.LosWp.Add(Punto("CUENCA", 40.07, -2.134, 946))
+        ' Below sea level.
+        e.LosWp.Add(Punto("HUELVA", 37.26, -6.95, -12))
         e.EnviaWp()
-        Espera(Function() Recibido().Contains("CUENCA"))
+        Espera(Function() Recibido().Contains("HUELVA"))
         Assert.Contains("""lat"": 40.07", Recibido())
         Assert.Contains("""alt"": 946.0", Recibido())
+        Assert.Contains("""alt"": -12.0", Recibido())
         Assert.Empty(mensajes)
     End Sub
 
