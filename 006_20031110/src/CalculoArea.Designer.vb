@@ -3,7 +3,12 @@ Partial Public Class CalculoArea
 
     'Form reemplaza a Dispose para limpiar la lista de componentes.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
-
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
     'Requerido por el Diseñador de Windows Forms
