@@ -453,6 +453,9 @@ Public Class CreaPtoRutaPulsando
             punto.Latitud = Double.Parse(Me.TBLatGr.Text)
         End If
         punto.Altura = Double.Parse(Me.TBAltura.Text)
+        If Not Me.metros Then
+            punto.Altura = punto.Altura * 0.3048006096012192
+        End If
         punto.Descripcion = Me.TBDescripcion.Text
         punto.Fecha = CDate(Me.TBFecha.Text)
         punto.Datum = dat.Lista(Me.CBDatum.SelectedIndex)
