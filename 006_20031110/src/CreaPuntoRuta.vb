@@ -551,6 +551,9 @@ Public Class CreaPuntoRuta
             mywaypoint.Latitud = Double.Parse(Me.TBLatGr.Text)
         End If
         mywaypoint.Altura = Double.Parse(Me.TBAltura.Text)
+        If Not metros Then
+            mywaypoint.Altura *= 0.3048006096012192
+        End If
         mywaypoint.Descripcion = Me.TBDescripcion.Text
         mywaypoint.Fecha = CDate(Me.TBFecha.Text)
 
