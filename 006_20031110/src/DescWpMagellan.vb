@@ -21,6 +21,11 @@ Public Class DescWpMagellan
             MsgBox("Puerto no disponible en estos momentos. ", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, Application.ProductName())
             Exit Sub
         End If
+        ' The port is opened here, before the worker starts, so a second call sees it as busy.
+        Dim confSing As ConfTotalSingleton = ConfTotalSingleton.GetInstance
+        fr.AxMSComm3.CommPort = confSing.puerto
+        fr.AxMSComm3.Settings = CStr(confSing.Velocidad) & ",n,8,1"
+        fr.AxMSComm3.PortOpen = True
         'Instanciamo el thread y lo configuramos
         Dim thr As New Threading.Thread(AddressOf Me.DescargWp)
         'Utilizamos esta cultura para evitar problemas con los decimales.
@@ -47,16 +52,14 @@ Public Class DescWpMagellan
         ' Inicializa las variables
         Dim Respuesta As String
         Dim confSing As ConfTotalSingleton = ConfTotalSingleton.GetInstance
-        ' Abre el puerto usando la configuracion guardada en ConfSing
-        'Aqui seleccionamos el puerto el configurado y la velocida
+        ' El puerto ya lo abre DescarWaypoints con la configuracion guardada en ConfSing
+        'Aqui seleccionamos la velocidad configurada
         Dim config As String
-        fr.AxMSComm3.CommPort = confSing.puerto
         ' For example, a configured speed of 4800 gives "4800,n,8,1": no parity, 8 data bits, 1
         ' stop bit.
         config = CStr(confSing.Velocidad) & ",n,8,1"
 
         fr.AxMSComm3.Settings = config
-        fr.AxMSComm3.PortOpen = True
         fr.AxMSComm3.RTSEnable = True
         fr.AxMSComm3.DTREnable = True
         ' With InputLen 0 each Input read takes the whole receive buffer. A line can arrive split
@@ -138,10 +141,10 @@ Public Class DescWpMagellan
                                 'Si entra en un punto distinto al final es que es un punto waypoint
                                 palabras_pl = arr(posx)
                                 ultimos_campos = palabras_pl.Split(CChar(","))
-                                ' A line with fewer than ten comma fields is not acknowledged. It
-                                ' stays in Respuesta and is parsed again once more data is
-                                ' appended.
-                                If ultimos_campos.Length >= 10 Then
+                                ' A line with fewer than ten comma fields, or not yet ended by its
+                                ' LF, is not acknowledged. It stays in Respuesta and is parsed
+                                ' again once more data is appended.
+                                If ultimos_campos.Length >= 10 AndAlso posx < arr.Length - 1 Then
                                     'Aqui viene el wp
                                     puntoWp = New Waypoint
                                     puntoWp.HyperVinculo = ""
@@ -192,6 +195,8 @@ Public Class DescWpMagellan
                 End If
             Catch e As System.IndexOutOfRangeException
                 'Tratamos el error que nos salta 
+            Catch e As System.InvalidCastException
+                'Un campo numerico vacio o no valido cuenta igual para el tiempo de espera
             End Try
             ' A pass that ends in IndexOutOfRangeException, for example a line with no "*", still
             ' counts toward the timeout.
@@ -210,9 +215,9 @@ Public Class DescWpMagellan
         Dim res As Integer = 0
         Dim i As Integer
         For i = 0 To l.Length - 1
-            Dim sum As Object = Int(l.Chars(i))
+            Dim sum As Integer = Asc(l.Chars(i))
             Dim indice As Integer
-            indice = CInt(res ^ sum)
+            indice = res Xor sum
             res = indice
         Next
         Return res
