@@ -207,6 +207,7 @@ Public Class EnviaRtMagellan
                     fr.AxMSComm3.Output = textowp
                 End If
                 fr.AxMSComm3.Output = str
+                salida = ""
                 terminado = False
                 Dim auxi As Integer = 0
                 While terminado = False
@@ -214,8 +215,8 @@ Public Class EnviaRtMagellan
                     Application.DoEvents()
                     System.Threading.Thread.Sleep(70)
 
-                    ' salida is not cleared between waypoints, so these lines include every reply
-                    ' received since the port was opened.
+                    ' salida is cleared before each waypoint's wait, so these lines include only
+                    ' replies received since this waypoint was sent.
                     Dim Mensajes() As String = salida.Split(Chr(10))
 
                     For nparte = 0 To Mensajes.Length - 1
@@ -253,7 +254,7 @@ Public Class EnviaRtMagellan
 
             ' One modal dialog is shown per route, even for a route with no waypoints.
             Dim pr As New VEscogeRtMagellan("Escoja posicion de envío de ruta " + rt.Nombre + " para su receptor Magellan ", Me)
-            pr.ShowDialog(fr)
+            fr.Invoke(New MuestraDialogoDelegate(AddressOf MuestraDialogo), New Object() {pr})
             ' Each sentence carries two waypoint names, so the sentence count is the waypoint
             ' count divided by two, rounded up. For example, 5 waypoints give 3 sentences: (1,2),
             ' (3,4), (5). An empty route gives 0.
@@ -321,10 +322,19 @@ Public Class EnviaRtMagellan
         ' The port is closed and the popup shown only when every waypoint and route sentence has
         ' been acknowledged.
         fr.AxMSComm3.PortOpen = False
-        fr.StatusBarPanel1.Text = "Fin del envío de las Rutas"
+        fr.Invoke(New ChangeLabelDelegate(AddressOf PonFinEnvio))
         taskbarNotifier1.Invoke(New ChangeLabelDelegate(AddressOf Saca_Notificador))
     End Sub
     Public Delegate Sub ChangeLabelDelegate()
+    Private Delegate Sub MuestraDialogoDelegate(ByVal pr As VEscogeRtMagellan)
+
+    Private Sub MuestraDialogo(ByVal pr As VEscogeRtMagellan)
+        pr.ShowDialog(fr)
+    End Sub
+
+    Private Sub PonFinEnvio()
+        fr.StatusBarPanel1.Text = "Fin del envío de las Rutas"
+    End Sub
 
     ''' <summary>
     ''' This is the same rule as in EnviaTrMagellan: XOR of the characters after a leading "$", with
