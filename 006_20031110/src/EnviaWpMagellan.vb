@@ -36,15 +36,23 @@ Public Class EnviaWpMagellan
     Private Sub EnviaWpt()
         Dim confServer As ConfTotalSingleton
         confServer = ConfTotalSingleton.GetInstance()
-        fr.AxMSComm3.CommPort = confServer.puerto
-        Dim tope As String
-        ' MSComm settings text, e.g. speed 4800 gives "4800,n,8,1": no parity, 8 data bits, 1 stop
-        ' bit.
-        tope = confServer.Velocidad & ",n,8,1"
-        fr.AxMSComm3.Settings = tope
-        fr.AxMSComm3.PortOpen = True
-        fr.AxMSComm3.RTSEnable = True
-        fr.AxMSComm3.DTREnable = True
+        Try
+            fr.AxMSComm3.CommPort = confServer.puerto
+            Dim tope As String
+            ' MSComm settings text, e.g. speed 4800 gives "4800,n,8,1": no parity, 8 data bits, 1 stop
+            ' bit.
+            tope = confServer.Velocidad & ",n,8,1"
+            fr.AxMSComm3.Settings = tope
+            fr.AxMSComm3.PortOpen = True
+            fr.AxMSComm3.RTSEnable = True
+            fr.AxMSComm3.DTREnable = True
+        Catch ex As Exception
+            If fr.AxMSComm3.PortOpen = True Then
+                fr.AxMSComm3.PortOpen = False
+            End If
+            MsgBox("Puerto no disponible en estos momentos. ", MsgBoxStyle.Information, Application.ProductName)
+            Exit Sub
+        End Try
         ' InputLen 0 makes each Input read return the whole receive buffer.
         fr.AxMSComm3.InputLen = 0
         Dim P_Answer As Integer = 0
@@ -194,10 +202,11 @@ Public Class EnviaWpMagellan
             fr.AxMSComm3.Output = Rp
             paque = False
             P_Answer = 0
+            recep = ""
 
             ' Waits for a $PMGNCSM line carrying this sentence's checksum, polling every 70 ms;
-            ' after 11 polls it closes the port and stops. recep is never cleared, so an earlier
-            ' reply with the same checksum also matches.
+            ' after 11 polls it closes the port and stops. recep is cleared before each wait, so
+            ' only replies read after this sentence are searched.
             Do While 1 And paque = False
                 recep = recep & fr.AxMSComm3.Input
                 System.Windows.Forms.Application.DoEvents()
@@ -227,6 +236,7 @@ Public Class EnviaWpMagellan
         paque = False
 
         P_Answer = 0
+        recep = ""
 
         Do While 1 And paque = False
             recep = recep & fr.AxMSComm3.Input
@@ -235,8 +245,8 @@ Public Class EnviaWpMagellan
             System.Threading.Thread.Sleep(70)
             Wps = recep.Split(Chr(10))
             For i = LBound(Wps) To UBound(Wps)
-                ' "$PMGNCSM,3D*12" is 14 characters. This wait has no poll limit and ends only
-                ' when that reply arrives.
+                ' "$PMGNCSM,3D*12" is 14 characters. This wait gives up after 11 polls, like the
+                ' waypoint wait.
                 If Wps(i).Length > 13 Then
                     Dim limCaden As String = "$PMGNCSM,3D*12"
                     If Wps(i).Substring(0, limCaden.Length).Equals(limCaden) Then
@@ -244,16 +254,25 @@ Public Class EnviaWpMagellan
                     End If
                 End If
             Next
+            P_Answer = P_Answer + 1
+            If paque = False And P_Answer > 10 Then
+                fr.AxMSComm3.PortOpen = False
+                MsgBox("Error en el envio de información a su receptor GPS, compruebe los parámetros de conexión", MsgBoxStyle.Information, Application.ProductName)
+                Exit Sub
+            End If
         Loop
 
         fr.AxMSComm3.PortOpen = False
 
 
 
-        fr.StatusBarPanel1.Text = "Fin del envío de los Waypoints"
+        fr.Invoke(New ChangeLabelDelegate(AddressOf Pon_Estado))
         ' Runs on the worker thread, so the notifier is shown through Invoke.
         taskbarNotifier1.Invoke(New ChangeLabelDelegate(AddressOf Saca_Notificador))
 
+    End Sub
+    Private Sub Pon_Estado()
+        fr.StatusBarPanel1.Text = "Fin del envío de los Waypoints"
     End Sub
     ''' <summary>
     ''' XOR of every character after a leading "$", as uppercase hex padded to two digits, e.g. 10
