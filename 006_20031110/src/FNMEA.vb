@@ -156,12 +156,12 @@ Public Class FNMEA
         Dim sbrush1 As New System.Drawing.SolidBrush(System.Drawing.Color.Gray), sbrush2 As New System.Drawing.SolidBrush(System.Drawing.Color.Red), sbrush3 As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         For i = 0 To satellite.Length - 1
             ' Subtracting 90 turns azimuth 0 (north) into screen angle -90, which points up
-            ' because screen y grows downward. Elevation is used as the radius, so azimuth 90 and
-            ' elevation 30 give x1 = 210 and y1 = 180.
+            ' because screen y grows downward. The radius around the centre 50,50 goes from 46 at
+            ' elevation 0 to 0 at elevation 90; 44,45 is that centre less half the 12x10 box.
             alpha = (System.Convert.ToInt32(satellite(i).azimuth) - 90) Mod 360
 
-            x1 = 180 + System.Convert.ToInt32(satellite(i).elevation) * Cos(alpha * PI / 180)
-            y1 = 180 + System.Convert.ToInt32(satellite(i).elevation) * Sin(alpha * PI / 180)
+            x1 = 44 + (90 - System.Convert.ToInt32(satellite(i).elevation)) * 46 / 90 * Cos(alpha * PI / 180)
+            y1 = 45 + (90 - System.Convert.ToInt32(satellite(i).elevation)) * 46 / 90 * Sin(alpha * PI / 180)
 
             Dim pen As New System.Drawing.Pen(Color.Black)
             ' A satellite with no SNR is filled grey and one with SNR 3 or more is filled red.
@@ -275,32 +275,35 @@ Public Class FNMEA
 
             ElseIf (g.Substring(1, 5).Equals("GPGSV")) Then
                 'Vector de satélites disponibles
-                Dim pal() As String = g.Split(CType(",", Char))
+                Dim pal() As String = g.Split(CType("*", Char))(0).Split(CType(",", Char))
                 statview = System.Convert.ToInt16(pal(3))
                 Dim num As Short = System.Convert.ToInt16(pal(2)), corr As Short = System.Convert.ToInt16(pal(1))
-                ' Each GSV sentence carries four satellites in fields 4 to 19, so index advances
-                ' by four per sentence. All sixteen fields must be present, or the Catch drops the
-                ' rest of the sentence.
-                satellite(index).number = pal(4)
-                satellite(index).elevation = pal(5)
-                satellite(index).azimuth = pal(6)
-                satellite(index).SNR = pal(7)
-                index = index + 1
-                satellite(index).number = pal(8)
-                satellite(index).elevation = pal(9)
-                satellite(index).azimuth = pal(10)
-                satellite(index).SNR = pal(11)
-                index = index + 1
-                satellite(index).number = pal(12)
-                satellite(index).elevation = pal(13)
-                satellite(index).azimuth = pal(14)
-                satellite(index).SNR = pal(15)
-                index = index + 1
-                satellite(index).number = pal(16)
-                satellite(index).elevation = pal(17)
-                satellite(index).azimuth = pal(18)
-                satellite(index).SNR = pal(19)
-                index = index + 1
+                ' Each GSV sentence carries up to four satellites in fields 4 to 19, and index
+                ' advances by one per satellite present. A shorter sentence fills only the slots
+                ' it carries.
+                Try
+                    satellite(index).number = pal(4)
+                    satellite(index).elevation = pal(5)
+                    satellite(index).azimuth = pal(6)
+                    satellite(index).SNR = pal(7)
+                    index = index + 1
+                    satellite(index).number = pal(8)
+                    satellite(index).elevation = pal(9)
+                    satellite(index).azimuth = pal(10)
+                    satellite(index).SNR = pal(11)
+                    index = index + 1
+                    satellite(index).number = pal(12)
+                    satellite(index).elevation = pal(13)
+                    satellite(index).azimuth = pal(14)
+                    satellite(index).SNR = pal(15)
+                    index = index + 1
+                    satellite(index).number = pal(16)
+                    satellite(index).elevation = pal(17)
+                    satellite(index).azimuth = pal(18)
+                    satellite(index).SNR = pal(19)
+                    index = index + 1
+                Catch ex As Exception
+                End Try
                 ' Field 1 is the total sentence count and field 2 is this sentence's number. After
                 ' the last sentence the list restarts at slot 0 and the sky plot is redrawn.
                 If (num = corr) Then
