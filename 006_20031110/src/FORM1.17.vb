@@ -166,17 +166,19 @@ Partial Public Class Form1: Inherits System.Windows.Forms.Form
         Dim i As Integer
         For i = 0 To PtosArea.Count - 1
             Dim actual As PtoArea = PtosArea(i)
+            Dim anterior As PtoArea
             If i = 0 Then
+                anterior = PtosArea(PtosArea.Count - 1)
             Else
-                Dim anterior As PtoArea = PtosArea(i - 1)
-                ' Sums trapezoids between consecutive points only, and writes the result to the
-                ' status bar rather than the area panel.
-                area = area + ((actual.UTMx - anterior.UTMx) * (actual.UTMy + anterior.UTMy) / 2)
-                If area < 0 Then
-                    area = area * -1
-                End If
+                anterior = PtosArea(i - 1)
             End If
+            ' Sums trapezoids between consecutive points, with the last point joined back to the
+            ' first, and writes the result to the status bar rather than the area panel.
+            area = area + ((actual.UTMx - anterior.UTMx) * (actual.UTMy + anterior.UTMy) / 2)
         Next
+        If area < 0 Then
+            area = area * -1
+        End If
         StatusBarPanel1.Text = " El área es : " & area
 
     End Sub
