@@ -76,508 +76,511 @@ Public Class FicheroGPS
         Dim byteRead As Integer
         Dim metadatos As String
         vienedlozi = False
+        Try
 
-        metadatos = "datamap configuration"
+            metadatos = "datamap configuration"
 
-        ' Length - 2 is the CR of the final CR LF. Each backward pass starts on a CR and reads
-        ' back to the LF before it.
-        fich.Position = fich.Length - 2
-        control = 0
+            ' Length - 2 is the CR of the final CR LF. Each backward pass starts on a CR and reads
+            ' back to the LF before it.
+            fich.Position = fich.Length - 2
+            control = 0
 
-        aux = ""
-        ' If the marker line is missing, the scan runs past the start of the file, and setting
-        ' Position to a negative value throws.
-        While Not aux.Equals(metadatos)
             aux = ""
-            byteRead = fich.ReadByte
-            aux = Chr(byteRead) & aux
-
-            ' ReadByte moves forward by one, so stepping back 2 reaches the previous byte.
-            While byteRead <> 10
-                fich.Position = fich.Position - 2
+            ' If the marker line is missing, the scan runs past the start of the file, and setting
+            ' Position to a negative value throws.
+            While Not aux.Equals(metadatos)
+                aux = ""
                 byteRead = fich.ReadByte
                 aux = Chr(byteRead) & aux
+
+                ' ReadByte moves forward by one, so stepping back 2 reaches the previous byte.
+                While byteRead <> 10
+                    fich.Position = fich.Position - 2
+                    byteRead = fich.ReadByte
+                    aux = Chr(byteRead) & aux
+                End While
+                ' Drops the leading LF and the trailing CR, e.g. LF + "end file" + CR gives "end
+                ' file".
+                aux = aux.Substring(1, aux.Length - 2)
+                ' Lands on the CR that ends the previous line, ready for the next pass.
+                fich.Position = fich.Position - 2
             End While
-            ' Drops the leading LF and the trailing CR, e.g. LF + "end file" + CR gives "end
-            ' file".
-            aux = aux.Substring(1, aux.Length - 2)
-            ' Lands on the CR that ends the previous line, ready for the next pass.
-            fich.Position = fich.Position - 2
-        End While
 
-        '' La salida de 2 metadatos
+            '' La salida de 2 metadatos
 
-        aux = ""
-        ' After the match, Position is on the byte before the marker's LF. Adding 2 moves to the
-        ' marker's first byte, and that line is read again as the first forward line.
-        fich.Position = fich.Position + 2
-        byteRead = 1
+            aux = ""
+            ' After the match, Position is on the byte before the marker's LF. Adding 2 moves to the
+            ' marker's first byte, and that line is read again as the first forward line.
+            fich.Position = fich.Position + 2
+            byteRead = 1
 
-        ' Forward lines are built byte by byte with Chr and keep their CR LF. The fields below
-        ' either strip the last two chars or rely on Parse ignoring trailing white space. Only
-        ' ASCII text comes back unchanged, since the StreamWriter in creamapa writes UTF-8.
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
+            ' Forward lines are built byte by byte with Chr and keep their CR LF. The fields below
+            ' either strip the last two chars or rely on Parse ignoring trailing white space. Only
+            ' ASCII text comes back unchanged, since the StreamWriter in creamapa writes UTF-8.
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
 
-        ' The next two lines are nombre_archivo and nombre_imagen. Both are read only to skip
-        ' them.
-        aux = ""
-        byteRead = 1
+            ' The next two lines are nombre_archivo and nombre_imagen. Both are read only to skip
+            ' them.
+            aux = ""
+            byteRead = 1
 
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        datum = aux.Substring(0, aux.Length - 2)
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            datum = aux.Substring(0, aux.Length - 2)
 
 
-        aux = ""
-        byteRead = 1
+            aux = ""
+            byteRead = 1
 
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
 
-        proyc = aux.Substring(0, aux.Length - 2)
+            proyc = aux.Substring(0, aux.Length - 2)
 
 
 
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        ' This is the config line. Any value not ending in "north" counts as south.
-        Dim auxi As String = aux.Substring(0, aux.Length - 2)
-        If auxi.EndsWith("north") Then
-            Me.hemisferio_norte = True
-            Me.hemisferio_sur = False
-        Else
-            Me.hemisferio_sur = True
-            Me.hemisferio_norte = False
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            ' This is the config line. Any value not ending in "north" counts as south.
+            Dim auxi As String = aux.Substring(0, aux.Length - 2)
+            If auxi.EndsWith("north") Then
+                Me.hemisferio_norte = True
+                Me.hemisferio_sur = False
+            Else
+                Me.hemisferio_sur = True
+                Me.hemisferio_norte = False
 
-        End If
-
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        ' The file stores numbers with a dot. Turning the dot into a comma lets Double.Parse read
-        ' them only under a culture whose decimal separator is a comma, e.g. 12.5 becomes "12,5".
-        A = Double.Parse(aux.Substring(0, aux.Length - 2).Replace(".", ","))
-
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        B = Double.Parse(aux.Substring(0, aux.Length - 2).Replace(".", ","))
-
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        C = Double.Parse(aux.Substring(0, aux.Length - 2).Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        D = Double.Parse(aux.Substring(0, aux.Length - 2).Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        E = Double.Parse(aux.Substring(0, aux.Length - 2).Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        F = Double.Parse(aux.Substring(0, aux.Length - 2).Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        ' Integer.Parse accepts the trailing CR LF as white space.
-        num_ptos = Integer.Parse(aux)
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        zona = Double.Parse(aux.Replace(".", ",").Trim)
-
-        ' The ten zero lines that creamapa writes after zona start here: two are skipped, four are
-        ' read, one is skipped, then three more are read. Values read from a creamapa trailer are
-        ' therefore all 0.
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-
-        '' CURIOSO PERO FONDAMENTAL
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        longitud_origen = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        latitud_origen = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        paralelo1 = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        paralelo2 = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        factor_escala = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        falso_norte = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        falso_este = Double.Parse(aux.Replace(".", ","))
-
-        ' These are the "30,30,30,30,30,30" and "reservado para futuras versiones" lines, both
-        ' skipped.
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        ' Pixel coordinates are written as Integers, so no decimal separator handling is needed.
-        x1 = Double.Parse(aux)
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        y1 = Double.Parse(aux)
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        lat1 = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        lon1 = Double.Parse(aux.Replace(".", ","))
-
-        ' Proyecciony Lata y Lona
-
-        aux = ""
-       
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        x2 = Double.Parse(aux)
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        y2 = Double.Parse(aux)
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        lat2 = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        lon2 = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        x3 = Double.Parse(aux)
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        y3 = Double.Parse(aux)
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        lat3 = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        lon3 = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        x4 = Double.Parse(aux)
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        y4 = Double.Parse(aux)
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        lat4 = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        lon4 = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        x5 = Double.Parse(aux)
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        y5 = Double.Parse(aux)
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        lat5 = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        lon5 = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        x6 = Double.Parse(aux)
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        y6 = Double.Parse(aux)
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        lat6 = Double.Parse(aux.Replace(".", ","))
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        lon6 = Double.Parse(aux.Replace(".", ","))
-
-        ' These are the "Images" and "END OF GEO" lines, both skipped.
-        aux = ""
-
-        byteRead = 1
-
-
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-
-        aux = ""
-        byteRead = 1
-        While byteRead <> 10
-            byteRead = fich.ReadByte
-            aux = aux & Chr(byteRead)
-        End While
-        aux = ""
-
-
-        ' The StreamReader continues from the current position of fich.
-        st = New StreamReader(fich)
-
-        ' Any value other than Nothing makes the loop run. ReadLine returns Nothing at end of
-        ' file, so if there is no "......." line the loop ends and the _ozi fields keep their
-        ' values.
-        auxi = "yy"
-
-
-        While Not auxi = Nothing
-            '' Ozi
-
-            If auxi.Equals(".......") Then
-
-                ' With Option Strict Off each line is converted to Double in the current culture,
-                ' the same culture creamapa used to write these values.
-                Me.lat1_ozi = st.ReadLine
-                Me.lon1_ozi = st.ReadLine
-                Me.lat2_ozi = st.ReadLine
-                Me.lon2_ozi = st.ReadLine
-                Me.lat3_ozi = st.ReadLine
-                Me.lon3_ozi = st.ReadLine
-                Me.lat4_ozi = st.ReadLine
-                Me.lon4_ozi = st.ReadLine
-
-                Exit While
             End If
 
-            auxi = st.ReadLine
-        End While
-        st.Close()
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            ' The file stores numbers with a dot. Turning the dot into a comma lets Double.Parse read
+            ' them only under a culture whose decimal separator is a comma, e.g. 12.5 becomes "12,5".
+            A = Double.Parse(aux.Substring(0, aux.Length - 2).Replace(".", ","))
 
 
-        fich.Close()
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            B = Double.Parse(aux.Substring(0, aux.Length - 2).Replace(".", ","))
+
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            C = Double.Parse(aux.Substring(0, aux.Length - 2).Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            D = Double.Parse(aux.Substring(0, aux.Length - 2).Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            E = Double.Parse(aux.Substring(0, aux.Length - 2).Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            F = Double.Parse(aux.Substring(0, aux.Length - 2).Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            ' Integer.Parse accepts the trailing CR LF as white space.
+            num_ptos = Integer.Parse(aux)
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            zona = Double.Parse(aux.Replace(".", ",").Trim)
+
+            ' The ten zero lines that creamapa writes after zona start here: two are skipped, four are
+            ' read, one is skipped, then three more are read. Values read from a creamapa trailer are
+            ' therefore all 0.
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+
+            '' CURIOSO PERO FONDAMENTAL
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            longitud_origen = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            latitud_origen = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            paralelo1 = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            paralelo2 = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            factor_escala = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            falso_norte = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            falso_este = Double.Parse(aux.Replace(".", ","))
+
+            ' These are the "30,30,30,30,30,30" and "reservado para futuras versiones" lines, both
+            ' skipped.
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            ' Pixel coordinates are written as Integers, so no decimal separator handling is needed.
+            x1 = Double.Parse(aux)
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            y1 = Double.Parse(aux)
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            lat1 = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            lon1 = Double.Parse(aux.Replace(".", ","))
+
+            ' Proyecciony Lata y Lona
+
+            aux = ""
+       
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            x2 = Double.Parse(aux)
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            y2 = Double.Parse(aux)
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            lat2 = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            lon2 = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            x3 = Double.Parse(aux)
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            y3 = Double.Parse(aux)
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            lat3 = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            lon3 = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            x4 = Double.Parse(aux)
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            y4 = Double.Parse(aux)
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            lat4 = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            lon4 = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            x5 = Double.Parse(aux)
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            y5 = Double.Parse(aux)
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            lat5 = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            lon5 = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            x6 = Double.Parse(aux)
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            y6 = Double.Parse(aux)
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            lat6 = Double.Parse(aux.Replace(".", ","))
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            lon6 = Double.Parse(aux.Replace(".", ","))
+
+            ' These are the "Images" and "END OF GEO" lines, both skipped.
+            aux = ""
+
+            byteRead = 1
+
+
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+
+            aux = ""
+            byteRead = 1
+            While byteRead <> 10
+                byteRead = fich.ReadByte
+                aux = aux & Chr(byteRead)
+            End While
+            aux = ""
+
+
+            ' The StreamReader continues from the current position of fich.
+            st = New StreamReader(fich)
+
+            ' Any value other than Nothing makes the loop run. ReadLine returns Nothing at end of
+            ' file, so if there is no "......." line the loop ends and the _ozi fields keep their
+            ' values.
+            auxi = "yy"
+
+
+            While Not auxi = Nothing
+                '' Ozi
+
+                If auxi.Equals(".......") Then
+
+                    ' With Option Strict Off each line is converted to Double in the current culture,
+                    ' the same culture creamapa used to write these values.
+                    Me.lat1_ozi = st.ReadLine
+                    Me.lon1_ozi = st.ReadLine
+                    Me.lat2_ozi = st.ReadLine
+                    Me.lon2_ozi = st.ReadLine
+                    Me.lat3_ozi = st.ReadLine
+                    Me.lon3_ozi = st.ReadLine
+                    Me.lat4_ozi = st.ReadLine
+                    Me.lon4_ozi = st.ReadLine
+
+                    Exit While
+                End If
+
+                auxi = st.ReadLine
+            End While
+            st.Close()
+
+
+        Finally
+            fich.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -600,287 +603,291 @@ Public Class FicheroGPS
         Dim st As StreamReader
         Dim lin As Integer
         st = New StreamReader(fich)
-        aux = "T"
-        lin = 0
-        Dim isok As Boolean
-        isok = False
-        Dim rutaima As String
-        Dim protmp As String
-        While Not aux = Nothing
+        Try
+            aux = "T"
+            lin = 0
+            Dim isok As Boolean
+            isok = False
+            Dim rutaima As String
+            Dim protmp As String
+            While Not aux = Nothing
 
-            lin = lin + 1
-            If lin = 3 Then
-                rutaima = aux
-                If IO.File.Exists(rutaima) Then
-                    isok = True
-                End If
-            ElseIf lin = 4 And Not isok Then
-                ' The third file line is tried as the image path only when the second was not an
-                ' existing file.
-                rutaima = aux
-                If Not IO.File.Exists(rutaima) Then
-                    Dim mensa As String
-                    mensa = "No encuentra el archivo de imagen : " & rutaima & vbCrLf
-                    mensa = mensa & "Hay que buscar una nueva localización para el archivo "
-                    Dim r As MsgBoxResult
-                    ' YesNo returns only Yes or No, so every answer either ends the import or
-                    ' opens the dialog.
-                    r = MsgBox(mensa, MsgBoxStyle.YesNo, Application.ProductName)
+                lin = lin + 1
+                If lin = 3 Then
+                    rutaima = aux
+                    If IO.File.Exists(rutaima) Then
+                        isok = True
+                    End If
+                ElseIf lin = 4 And Not isok Then
+                    ' The third file line is tried as the image path only when the second was not an
+                    ' existing file.
+                    rutaima = aux
+                    If Not IO.File.Exists(rutaima) Then
+                        Dim mensa As String
+                        mensa = "No encuentra el archivo de imagen : " & rutaima & vbCrLf
+                        mensa = mensa & "Hay que buscar una nueva localización para el archivo "
+                        Dim r As MsgBoxResult
+                        ' YesNo returns only Yes or No, so every answer either ends the import or
+                        ' opens the dialog.
+                        r = MsgBox(mensa, MsgBoxStyle.YesNo, Application.ProductName)
 
-                    If r = MsgBoxResult.Yes Then
-                        Dim Dialog2 As New OpenFileDialog
-                        With Dialog2
-                            .Title = "Seleccione la ubicacion nueva de la imagen asociada al archivo"
-                            .InitialDirectory = rutaima
-                            .Filter = "Todas Imagenes (*.BMP;*.JPG;*.GIF;*.PNG;*.TIF)|*.BMP;*.JPG;*.GIF;*.PNG;*.TIF|Imagenes (*.jpg)|*.jpg|Imagenes (*.gif)|*.gif|Imagenes (*.bmp)|*.bmp|Imagenes (*.png)|*.png|Imagenes (*.tif)|*.tif|Todos archivos (*.*)|*.*"
-                            .FilterIndex = 1
-                        End With
-                        If Dialog2.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                            rutaima = Dialog2.FileName
-                        Else
+                        If r = MsgBoxResult.Yes Then
+                            Dim Dialog2 As New OpenFileDialog
+                            With Dialog2
+                                .Title = "Seleccione la ubicacion nueva de la imagen asociada al archivo"
+                                .InitialDirectory = rutaima
+                                .Filter = "Todas Imagenes (*.BMP;*.JPG;*.GIF;*.PNG;*.TIF)|*.BMP;*.JPG;*.GIF;*.PNG;*.TIF|Imagenes (*.jpg)|*.jpg|Imagenes (*.gif)|*.gif|Imagenes (*.bmp)|*.bmp|Imagenes (*.png)|*.png|Imagenes (*.tif)|*.tif|Todos archivos (*.*)|*.*"
+                                .FilterIndex = 1
+                            End With
+                            If Dialog2.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                                rutaima = Dialog2.FileName
+                            Else
+                                st.Close()
+                                fich.Close()
+                                Return Nothing
+                            End If
+
+                        ElseIf r = MsgBoxResult.No Then
                             st.Close()
                             fich.Close()
                             Return Nothing
                         End If
 
-                    ElseIf r = MsgBoxResult.No Then
-                        st.Close()
-                        fich.Close()
-                        Return Nothing
+                    Else
+                        isok = True
                     End If
 
-                Else
-                    isok = True
+                ElseIf lin = 6 Then
+
+                    Dim sdat() As String
+                    ' Only the first comma-separated field names the datum.
+                    sdat = aux.Split(",")
+
+                    If sdat(0).Equals("European 1950 (Spain and Portugal)") Then
+                        datum = "European 1950(Portugal, Spain)"
+                        datm = 75
+                    ElseIf sdat(0).Equals("WGS 84") Then
+                        ' datm is left as it is, which is 0 on a new instance.
+                        datum = "WGS 1984(Global Definition)"
+                    ElseIf sdat(0).Equals("WGS 72") Then
+                        datum = "WGS 1972(Global Definition)"
+                        datm = 235
+                    Else
+
+                        CogeDatum = New EscogeDatum
+                        CogeDatum.Label1.Text = "El datum del mapa que está intentando abrir es " & sdat(0) & " .Seleccione el que corresponda del siguiente desplegable."
+                        ' Shown modally, so datm is set through CogeDatum_Datum before the next lines
+                        ' read it.
+                        CogeDatum.ShowDialog()
+
+                        Dim frame As New vitacora.Lista_datum
+                        datum = frame.Lista(datm).nombre_datum
+                    End If
+
                 End If
 
-            ElseIf lin = 6 Then
-
-                Dim sdat() As String
-                ' Only the first comma-separated field names the datum.
-                sdat = aux.Split(",")
-
-                If sdat(0).Equals("European 1950 (Spain and Portugal)") Then
-                    datum = "European 1950(Portugal, Spain)"
-                    datm = 75
-                ElseIf sdat(0).Equals("WGS 84") Then
-                    ' datm is left as it is, which is 0 on a new instance.
-                    datum = "WGS 1984(Global Definition)"
-                ElseIf sdat(0).Equals("WGS 72") Then
-                    datum = "WGS 1972(Global Definition)"
-                    datm = 235
-                Else
-
-                    CogeDatum = New EscogeDatum
-                    CogeDatum.Label1.Text = "El datum del mapa que está intentando abrir es " & sdat(0) & " .Seleccione el que corresponda del siguiente desplegable."
-                    ' Shown modally, so datm is set through CogeDatum_Datum before the next lines
-                    ' read it.
-                    CogeDatum.ShowDialog()
-
-                    Dim frame As New vitacora.Lista_datum
-                    datum = frame.Lista(datm).nombre_datum
-                End If
-
-            End If
-
-            ' Substring(0, 7) needs at least seven chars. Lines of seven chars or fewer are never
-            ' matched.
-            If aux.Length > 7 Then
+                ' Substring(0, 7) needs at least seven chars. Lines of seven chars or fewer are never
+                ' matched.
+                If aux.Length > 7 Then
 
 
-                If aux.Substring(0, 7).Equals("Map Pro") Then
+                    If aux.Substring(0, 7).Equals("Map Pro") Then
 
-                    Dim a2() As String
-                    a2 = aux.Split(",")
-                    ' protmp must be set here before the MMPXY block, which calls Equals on it and
-                    ' would otherwise find Nothing.
-                    protmp = a2(1)
+                        Dim a2() As String
+                        a2 = aux.Split(",")
+                        ' protmp must be set here before the MMPXY block, which calls Equals on it and
+                        ' would otherwise find Nothing.
+                        protmp = a2(1)
 
-                ElseIf aux.Substring(0, 7).Equals("MMPXY,1") Then
+                    ElseIf aux.Substring(0, 7).Equals("MMPXY,1") Then
 
-                    Dim a2() As String
-                    a2 = aux.Split(",")
-                    ' Fields 2 and 3 are converted with Option Strict Off in the current culture.
-                    x1 = a2(2)
-                    y1 = a2(3)
-                    Dim ii As Integer
-                    ' The next three lines must be the remaining pixel points, followed by four
-                    ' lines with longitude in field 2 and latitude in field 3. Exactly four points
-                    ' are read. On a shorter file ReadLine returns Nothing and Split throws.
-                    For ii = 0 To 2
-                        aux = st.ReadLine
-                        Dim a3() As String
-                        a3 = aux.Split(",")
-                        If ii = 0 Then
-                            x2 = a3(2)
-                            y2 = a3(3)
-                        ElseIf ii = 1 Then
-                            x3 = a3(2)
-                            y3 = a3(3)
-                        ElseIf ii = 2 Then
-                            x4 = a3(2)
-                            y4 = a3(3)
+                        Dim a2() As String
+                        a2 = aux.Split(",")
+                        ' Fields 2 and 3 are converted with Option Strict Off in the current culture.
+                        x1 = a2(2)
+                        y1 = a2(3)
+                        Dim ii As Integer
+                        ' The next three lines must be the remaining pixel points, followed by four
+                        ' lines with longitude in field 2 and latitude in field 3. Exactly four points
+                        ' are read. On a shorter file ReadLine returns Nothing and Split throws.
+                        For ii = 0 To 2
+                            aux = st.ReadLine
+                            Dim a3() As String
+                            a3 = aux.Split(",")
+                            If ii = 0 Then
+                                x2 = a3(2)
+                                y2 = a3(3)
+                            ElseIf ii = 1 Then
+                                x3 = a3(2)
+                                y3 = a3(3)
+                            ElseIf ii = 2 Then
+                                x4 = a3(2)
+                                y4 = a3(3)
+                            End If
+
+                        Next ii
+
+                        For ii = 0 To 3
+                            aux = st.ReadLine
+                            Dim a3() As String
+                            a3 = aux.Split(",")
+                            If ii = 0 Then
+                                lat1 = CDbl(a3(3).Replace(".", ","))
+                                lon1 = CDbl(a3(2).Replace(".", ","))
+                                ' The _ozi copies keep the values as read, since lat1 to lon4 are
+                                ' replaced below with what guardatodo returns.
+                                lat1_ozi = lat1
+                                lon1_ozi = lon1
+
+                            ElseIf ii = 1 Then
+                                lat2 = CDbl(a3(3).Replace(".", ","))
+                                lon2 = CDbl(a3(2).Replace(".", ","))
+                                lat2_ozi = lat2
+                                lon2_ozi = lon2
+                            ElseIf ii = 2 Then
+                                lat3 = CDbl(a3(3).Replace(".", ","))
+                                lon3 = CDbl(a3(2).Replace(".", ","))
+                                lat3_ozi = lat3
+                                lon3_ozi = lon3
+                            ElseIf ii = 3 Then
+                                lat4 = CDbl(a3(3).Replace(".", ","))
+                                lon4 = CDbl(a3(2).Replace(".", ","))
+                                lat4_ozi = lat4
+                                lon4_ozi = lon4
+
+                            End If
+                        Next ii
+
+
+                        Dim Jguar As New FGeorrDelOzi(Me)
+
+                        Dim FIDuca As New FicheroGPS
+
+
+                        Jguar.TBX1.Text = x1
+                        Jguar.TBX2.Text = x2
+                        Jguar.TBX3.Text = x3
+                        Jguar.TBX4.Text = x4
+                        Jguar.TBY1.Text = y1
+                        Jguar.TBY2.Text = y2
+                        Jguar.TBY3.Text = y3
+                        Jguar.TBY4.Text = y4
+                        Dim jo2as As New Grados
+                        jo2as.grados = lat1
+                        ' GetDM gets the absolute value, and the sign goes into the combo as index 1.
+                        If jo2as.grados < 0 Then
+                            Jguar.CBLat1.SelectedIndex = 1
+                            jo2as.grados = -jo2as.grados
+                        End If
+                        Dim planets As New GM
+                        planets = jo2as.GetDM()
+                        Jguar.TBLatGr1.Text = planets.grados
+                        Jguar.TBLatMin1.Text = planets.minutos
+                        jo2as.grados = lat2
+                        If jo2as.grados < 0 Then
+                            Jguar.CBLat2.SelectedIndex = 1
+                            jo2as.grados = -jo2as.grados
+                        End If
+                        planets = jo2as.GetDM
+                        Jguar.TBLatGr2.Text = planets.grados
+                        Jguar.TBLatMin2.Text = planets.minutos
+                        jo2as.grados = lat3
+                        If jo2as.grados < 0 Then
+                            Jguar.CBLat3.SelectedIndex = 1
+                            jo2as.grados = -jo2as.grados
+                        End If
+                        planets = jo2as.GetDM
+                        Jguar.TBLatGr3.Text = planets.grados
+                        Jguar.TBLatMin3.Text = planets.minutos
+                        jo2as.grados = lat4
+                        If jo2as.grados < 0 Then
+                            Jguar.CBLat4.SelectedIndex = 1
+                            jo2as.grados = -jo2as.grados
+                        End If
+                        planets = jo2as.GetDM
+                        Jguar.TBLatGr4.Text = planets.grados
+                        Jguar.TBLatMin4.Text = planets.minutos
+                        jo2as.grados = lon1
+                        If jo2as.grados < 0 Then
+                            Jguar.CBLon1.SelectedIndex = 1
+                            jo2as.grados = -jo2as.grados
+                        End If
+                        planets = jo2as.GetDM
+                        Jguar.TBLonGr1.Text = planets.grados
+                        Jguar.TBLonMin1.Text = planets.minutos
+                        jo2as.grados = lon2
+                        If jo2as.grados < 0 Then
+                            Jguar.CBLon2.SelectedIndex = 1
+                            jo2as.grados = -jo2as.grados
+                        End If
+                        planets = jo2as.GetDM
+                        Jguar.TBLonGr2.Text = planets.grados
+                        Jguar.TBLonMin2.Text = planets.minutos
+                        jo2as.grados = lon3
+                        If jo2as.grados < 0 Then
+                            Jguar.CBLon3.SelectedIndex = 1
+                            jo2as.grados = -jo2as.grados
+                        End If
+                        planets = jo2as.GetDM
+                        Jguar.TBLonGr3.Text = planets.grados
+                        Jguar.TBLonMin3.Text = planets.minutos
+                        jo2as.grados = lon4
+                        If jo2as.grados < 0 Then
+                            Jguar.CBLon4.SelectedIndex = 1
+                            jo2as.grados = -jo2as.grados
+                        End If
+                        planets = jo2as.GetDM
+                        Jguar.TBLonGr4.Text = planets.grados
+                        Jguar.TBLonMin4.Text = planets.minutos
+                        ' datm comes from the datum step above.
+                        Jguar.Combo_Datum.SelectedIndex = datm
+                        If protmp.Equals("(UTM) Universal Transverse Mercator") Then
+                            Jguar.RBUTM.Checked = True
+                            Jguar.CambiadeLATLON()
                         End If
 
-                    Next ii
 
-                    For ii = 0 To 3
-                        aux = st.ReadLine
-                        Dim a3() As String
-                        a3 = aux.Split(",")
-                        If ii = 0 Then
-                            lat1 = CDbl(a3(3).Replace(".", ","))
-                            lon1 = CDbl(a3(2).Replace(".", ","))
-                            ' The _ozi copies keep the values as read, since lat1 to lon4 are
-                            ' replaced below with what guardatodo returns.
-                            lat1_ozi = lat1
-                            lon1_ozi = lon1
+                        ' The FicheroGPS that guardatodo returns replaces the coefficients, points,
+                        ' projection and zone on this instance.
+                        FIDuca = Jguar.guardatodo
 
-                        ElseIf ii = 1 Then
-                            lat2 = CDbl(a3(3).Replace(".", ","))
-                            lon2 = CDbl(a3(2).Replace(".", ","))
-                            lat2_ozi = lat2
-                            lon2_ozi = lon2
-                        ElseIf ii = 2 Then
-                            lat3 = CDbl(a3(3).Replace(".", ","))
-                            lon3 = CDbl(a3(2).Replace(".", ","))
-                            lat3_ozi = lat3
-                            lon3_ozi = lon3
-                        ElseIf ii = 3 Then
-                            lat4 = CDbl(a3(3).Replace(".", ","))
-                            lon4 = CDbl(a3(2).Replace(".", ","))
-                            lat4_ozi = lat4
-                            lon4_ozi = lon4
+                        Me.A = FIDuca.A
+                        Me.B = FIDuca.B
+                        Me.C = FIDuca.C
+                        Me.D = FIDuca.D
+                        Me.E = FIDuca.E
+                        Me.F = FIDuca.F
 
-                        End If
-                    Next ii
-
-
-                    Dim Jguar As New FGeorrDelOzi(Me)
-
-                    Dim FIDuca As New FicheroGPS
-
-
-                    Jguar.TBX1.Text = x1
-                    Jguar.TBX2.Text = x2
-                    Jguar.TBX3.Text = x3
-                    Jguar.TBX4.Text = x4
-                    Jguar.TBY1.Text = y1
-                    Jguar.TBY2.Text = y2
-                    Jguar.TBY3.Text = y3
-                    Jguar.TBY4.Text = y4
-                    Dim jo2as As New Grados
-                    jo2as.grados = lat1
-                    ' GetDM gets the absolute value, and the sign goes into the combo as index 1.
-                    If jo2as.grados < 0 Then
-                        Jguar.CBLat1.SelectedIndex = 1
-                        jo2as.grados = -jo2as.grados
+                        Me.num_ptos = FIDuca.num_ptos
+                        Me.lat1 = FIDuca.lat1
+                        Me.lat2 = FIDuca.lat2
+                        Me.lat3 = FIDuca.lat3
+                        Me.lat4 = FIDuca.lat4
+                        Me.lat5 = FIDuca.lat5
+                        Me.lat6 = FIDuca.lat6
+                        Me.lon1 = FIDuca.lon1
+                        Me.lon2 = FIDuca.lon2
+                        Me.lon3 = FIDuca.lon3
+                        Me.lon4 = FIDuca.lon4
+                        Me.lon5 = FIDuca.lon5
+                        Me.lon6 = FIDuca.lon6
+                        Me.proyc = FIDuca.proyc
+                        Me.zona = FIDuca.zona
+                        ' An import always marks the north hemisphere, and hemisferio_sur keeps its
+                        ' previous value.
+                        hemisferio_norte = True
+                        Jguar.Close()
                     End If
-                    Dim planets As New GM
-                    planets = jo2as.GetDM()
-                    Jguar.TBLatGr1.Text = planets.grados
-                    Jguar.TBLatMin1.Text = planets.minutos
-                    jo2as.grados = lat2
-                    If jo2as.grados < 0 Then
-                        Jguar.CBLat2.SelectedIndex = 1
-                        jo2as.grados = -jo2as.grados
-                    End If
-                    planets = jo2as.GetDM
-                    Jguar.TBLatGr2.Text = planets.grados
-                    Jguar.TBLatMin2.Text = planets.minutos
-                    jo2as.grados = lat3
-                    If jo2as.grados < 0 Then
-                        Jguar.CBLat3.SelectedIndex = 1
-                        jo2as.grados = -jo2as.grados
-                    End If
-                    planets = jo2as.GetDM
-                    Jguar.TBLatGr3.Text = planets.grados
-                    Jguar.TBLatMin3.Text = planets.minutos
-                    jo2as.grados = lat4
-                    If jo2as.grados < 0 Then
-                        Jguar.CBLat4.SelectedIndex = 1
-                        jo2as.grados = -jo2as.grados
-                    End If
-                    planets = jo2as.GetDM
-                    Jguar.TBLatGr4.Text = planets.grados
-                    Jguar.TBLatMin4.Text = planets.minutos
-                    jo2as.grados = lon1
-                    If jo2as.grados < 0 Then
-                        Jguar.CBLon1.SelectedIndex = 1
-                        jo2as.grados = -jo2as.grados
-                    End If
-                    planets = jo2as.GetDM
-                    Jguar.TBLonGr1.Text = planets.grados
-                    Jguar.TBLonMin1.Text = planets.minutos
-                    jo2as.grados = lon2
-                    If jo2as.grados < 0 Then
-                        Jguar.CBLon2.SelectedIndex = 1
-                        jo2as.grados = -jo2as.grados
-                    End If
-                    planets = jo2as.GetDM
-                    Jguar.TBLonGr2.Text = planets.grados
-                    Jguar.TBLonMin2.Text = planets.minutos
-                    jo2as.grados = lon3
-                    If jo2as.grados < 0 Then
-                        Jguar.CBLon3.SelectedIndex = 1
-                        jo2as.grados = -jo2as.grados
-                    End If
-                    planets = jo2as.GetDM
-                    Jguar.TBLonGr3.Text = planets.grados
-                    Jguar.TBLonMin3.Text = planets.minutos
-                    jo2as.grados = lon4
-                    If jo2as.grados < 0 Then
-                        Jguar.CBLon4.SelectedIndex = 1
-                        jo2as.grados = -jo2as.grados
-                    End If
-                    planets = jo2as.GetDM
-                    Jguar.TBLonGr4.Text = planets.grados
-                    Jguar.TBLonMin4.Text = planets.minutos
-                    ' datm comes from the datum step above.
-                    Jguar.Combo_Datum.SelectedIndex = datm
-                    If protmp.Equals("(UTM) Universal Transverse Mercator") Then
-                        Jguar.RBUTM.Checked = True
-                        Jguar.CambiadeLATLON()
-                    End If
-
-
-                    ' The FicheroGPS that guardatodo returns replaces the coefficients, points,
-                    ' projection and zone on this instance.
-                    FIDuca = Jguar.guardatodo
-
-                    Me.A = FIDuca.A
-                    Me.B = FIDuca.B
-                    Me.C = FIDuca.C
-                    Me.D = FIDuca.D
-                    Me.E = FIDuca.E
-                    Me.F = FIDuca.F
-
-                    Me.num_ptos = FIDuca.num_ptos
-                    Me.lat1 = FIDuca.lat1
-                    Me.lat2 = FIDuca.lat2
-                    Me.lat3 = FIDuca.lat3
-                    Me.lat4 = FIDuca.lat4
-                    Me.lat5 = FIDuca.lat5
-                    Me.lat6 = FIDuca.lat6
-                    Me.lon1 = FIDuca.lon1
-                    Me.lon2 = FIDuca.lon2
-                    Me.lon3 = FIDuca.lon3
-                    Me.lon4 = FIDuca.lon4
-                    Me.lon5 = FIDuca.lon5
-                    Me.lon6 = FIDuca.lon6
-                    Me.proyc = FIDuca.proyc
-                    Me.zona = FIDuca.zona
-                    ' An import always marks the north hemisphere, and hemisferio_sur keeps its
-                    ' previous value.
-                    hemisferio_norte = True
-                    Jguar.Close()
                 End If
-            End If
-            aux = st.ReadLine
+                aux = st.ReadLine
 
-        End While
-        st.Close()
-        fich.Close()
-        Return rutaima
+            End While
+            st.Close()
+            fich.Close()
+            Return rutaima
+        Finally
+            fich.Close()
+        End Try
     End Function
 
     ''' <summary>
