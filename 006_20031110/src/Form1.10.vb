@@ -299,16 +299,18 @@ Partial Public Class Form1
         'guarda el jpg
 
         If vienedelozi Then
-            Dim tmp As Image = Bitmap.FromFile(nombre)
-            tmp.Save(nomf.FileName)
+            Using tmp As Image = Bitmap.FromFile(nombre)
+                tmp.Save(nomf.FileName)
+            End Using
         Else
             ' If the in-memory bitmap cannot be saved, the image is reloaded from the last opened
             ' map file and written instead.
             Try
                 MapaGrande.bm.Save(nomf.FileName)
             Catch ex As Exception
-                Dim tmp As Image = Bitmap.FromFile(nombre_mapa)
-                tmp.Save(nomf.FileName)
+                Using tmp As Image = Bitmap.FromFile(nombre_mapa)
+                    tmp.Save(nomf.FileName)
+                End Using
             End Try
         End If
         'guardamos datamap
