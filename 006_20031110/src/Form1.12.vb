@@ -312,16 +312,19 @@ Partial Public Class Form1
             ' Accepted sizes run from 32 to 2000 inclusive on each axis.
             If conf_total.Tam_mapx > 2000 Or conf_total.Tam_mapx < 32 Then
                 MsgBox("Debe cambiar el tamaño de la petición de mapa ")
+                ventana.Close()
                 Exit Sub
             End If
 
             If conf_total.Tam_mapy > 2000 Or conf_total.Tam_mapy < 32 Then
                 MsgBox("Debe cambiar el tamaño de la petición de mapa ")
+                ventana.Close()
                 Exit Sub
             End If
 
-            If latmap1 > 90 Or latmap2 > 90 Or lonmap1 > 180 Or lonmap2 > 180 Then
+            If latmap1 > 90 Or latmap2 > 90 Or lonmap1 > 180 Or lonmap2 > 180 Or latmap1 < -90 Or latmap2 < -90 Or lonmap1 < -180 Or lonmap2 < -180 Then
                 MsgBox("Las coordenadas del mapa no se encuentran dentro de los límites terrestres", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, Application.ProductName)
+                ventana.Close()
                 Exit Sub
             End If
             ventana.ProgressBar1.Increment(35)
