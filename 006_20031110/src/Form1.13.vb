@@ -262,6 +262,7 @@ Partial Public Class Form1
         FrameGeorr.RadioButton2.Checked = True
         ' Shown modally with this form as owner. Nothing is read back from the dialog here.
         FrameGeorr.ShowDialog(Me)
+        FrameGeorr.Dispose()
     End Sub
 
     Private Sub MenuButtonItem1_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuButtonItem1.Activate
