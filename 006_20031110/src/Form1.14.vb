@@ -463,55 +463,58 @@ Partial Public Class Form1
             If ExtensionIndice = ".GPS" OrElse ExtensionIndice = ".gps" Then
                 ' para cada una leemos las coordenadas de los puntos gps
                 variable = archivo.OpenRead
-                ' Para quitar posibilidad de un posible final de linea
-                variable.Position = variable.Length - 10
-                ficIndice = New CarpetasIndices
-                ficIndice.Nombre = archivo.FullName
-                ' After the discarded pass, the eight lines before it are read last to first. In
-                ' forward order the file must therefore list Latitud1, Longitu1, Latitud2,
-                ' Longitu2, Latitud3, Longitu3, Latitud4, Longitu4, each line ending in a carriage
-                ' return.
-                For tra As Integer = 0 To 8
-                    ' Para cada fichero tenemos 9 puntos para extraerse con el gps
-                    veramais = True
-                    While veramais = True
-                        ' Each byte is prepended, so the line comes out in forward order with its
-                        ' leading CR, and any LF after it, included. Double.Parse accepts that
-                        ' surrounding white space and uses the current culture's decimal
-                        ' separator.
-                        leecar = variable.ReadByte
-                        cadena = Chr(leecar) + cadena
-                        If leecar = 13 Then
-                            veramais = False
+                Try
+                    ' Para quitar posibilidad de un posible final de linea
+                    variable.Position = variable.Length - 10
+                    ficIndice = New CarpetasIndices
+                    ficIndice.Nombre = archivo.FullName
+                    ' After the discarded pass, the eight lines before it are read last to first. In
+                    ' forward order the file must therefore list Latitud1, Longitu1, Latitud2,
+                    ' Longitu2, Latitud3, Longitu3, Latitud4, Longitu4, each line ending in a carriage
+                    ' return.
+                    For tra As Integer = 0 To 8
+                        ' Para cada fichero tenemos 9 puntos para extraerse con el gps
+                        veramais = True
+                        While veramais = True
+                            ' Each byte is prepended, so the line comes out in forward order with its
+                            ' leading CR, and any LF after it, included. Double.Parse accepts that
+                            ' surrounding white space and uses the current culture's decimal
+                            ' separator.
+                            leecar = variable.ReadByte
+                            cadena = Chr(leecar) + cadena
+                            If leecar = 13 Then
+                                veramais = False
+                            End If
+                            ' ReadByte moved one byte forward, so stepping back two lands on the byte
+                            ' before the one just read. Once the CR has been read, this leaves the
+                            ' position on the last character of the line above.
+                            variable.Position = variable.Position - 2
+                        End While
+                        '' si el cadena.longitu es el primer Gps 
+                        If tra = 1 Then
+                            ficIndice.Longitu4 = Double.Parse(cadena)
+                        ElseIf tra = 2 Then
+                            ficIndice.Latitud4 = Double.Parse(cadena)
+                        ElseIf tra = 3 Then
+                            ficIndice.Longitu3 = Double.Parse(cadena)
+                        ElseIf tra = 4 Then
+                            ficIndice.Latitud3 = Double.Parse(cadena)
+                        ElseIf tra = 5 Then
+                            ficIndice.Longitu2 = Double.Parse(cadena)
+                        ElseIf tra = 6 Then
+                            ficIndice.Latitud2 = Double.Parse(cadena)
+                        ElseIf tra = 7 Then
+                            ficIndice.Longitu1 = Double.Parse(cadena)
+                        ElseIf tra = 8 Then
+                            ficIndice.Latitud1 = Double.Parse(cadena)
                         End If
-                        ' ReadByte moved one byte forward, so stepping back two lands on the byte
-                        ' before the one just read. Once the CR has been read, this leaves the
-                        ' position on the last character of the line above.
-                        variable.Position = variable.Position - 2
-                    End While
-                    '' si el cadena.longitu es el primer Gps 
-                    If tra = 1 Then
-                        ficIndice.Longitu4 = Double.Parse(cadena)
-                    ElseIf tra = 2 Then
-                        ficIndice.Latitud4 = Double.Parse(cadena)
-                    ElseIf tra = 3 Then
-                        ficIndice.Longitu3 = Double.Parse(cadena)
-                    ElseIf tra = 4 Then
-                        ficIndice.Latitud3 = Double.Parse(cadena)
-                    ElseIf tra = 5 Then
-                        ficIndice.Longitu2 = Double.Parse(cadena)
-                    ElseIf tra = 6 Then
-                        ficIndice.Latitud2 = Double.Parse(cadena)
-                    ElseIf tra = 7 Then
-                        ficIndice.Longitu1 = Double.Parse(cadena)
-                    ElseIf tra = 8 Then
-                        ficIndice.Latitud1 = Double.Parse(cadena)
-                    End If
-                    ' Cleared after every pass, including the discarded first one, so each value
-                    ' is parsed from its own line only.
-                    cadena = ""
-                Next
-                variable.Close()
+                        ' Cleared after every pass, including the discarded first one, so each value
+                        ' is parsed from its own line only.
+                        cadena = ""
+                    Next
+                Finally
+                    variable.Close()
+                End Try
                 lista.Add(ficIndice)
 
             End If
