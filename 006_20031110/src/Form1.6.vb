@@ -27,8 +27,12 @@ Partial Public Class Form1
         Dim objXPathNav As XPath.XPathNavigator
         Dim objXPNI As XPath.XPathNodeIterator
         ' XPathDocument reads the whole settings file here, and the later Select calls work on
-        ' that copy.
-        objXPathDoc = New XPath.XPathDocument(objXReader, XmlSpace.Default)
+        ' that copy, so the reader is closed once it is read, whether or not that succeeds.
+        Try
+            objXPathDoc = New XPath.XPathDocument(objXReader, XmlSpace.Default)
+        Finally
+            objXReader.Close()
+        End Try
         objXPathNav = objXPathDoc.CreateNavigator()
         objXPathNav.MoveToRoot()
         objXPNI = objXPathNav.Select("/raiz/archivo_wayp")
@@ -54,10 +58,11 @@ Partial Public Class Form1
         ' The loop ends only after a successful load. Cancelling the dialog falls back to the
         ' default path and tries again.
         While salir = False
+            Dim numCarpetas As Integer = TodasCarpetas.Count
             Try
                 ' Any exception here leads to the not-found prompt, including a parse error raised
-                ' inside GetXMLDocFragmentWP. Folders and waypoints added before the failure stay
-                ' in TodasCarpetas when the load is retried.
+                ' inside GetXMLDocFragmentWP. Folders and waypoints added before the failure are
+                ' removed from TodasCarpetas before the load is retried.
                 documento.Load(obfch.ArchivoWpts)
                 Dim objXPathNav_w As XPath.XPathNavigator
                 objXPathNav_w = documento.CreateNavigator()
@@ -68,6 +73,7 @@ Partial Public Class Form1
                 GetXMLDocFragmentWP(objXPathNav_w, 0)
                 salir = True
             Catch ex As Exception
+                TodasCarpetas.RemoveRange(numCarpetas, TodasCarpetas.Count - numCarpetas)
                 ' 64 is MsgBoxStyle.Information.
                 MsgBox("No se ha encontrado el archivo por defecto de waypoints, por favor especifique su nueva localización.", 64, Application.ProductName)
                 Dim fd As New OpenFileDialog
@@ -102,11 +108,17 @@ Partial Public Class Form1
             End If
         End If
         While salir = False
-            ' Only existence is checked here. A routes file that exists but does not parse throws
-            ' from Cargart_paraPocket below, outside this loop.
+            ' A routes file that is missing or does not parse leads to the not-found prompt.
             If IO.File.Exists(obfch.ArchivoRts) Then
-                salir = True
-            Else
+                Dim numCarpRt As Integer = TodasCarpRt.Count
+                Try
+                    Cargart_paraPocket(obfch.ArchivoRts)
+                    salir = True
+                Catch ex As Exception
+                    TodasCarpRt.RemoveRange(numCarpRt, TodasCarpRt.Count - numCarpRt)
+                End Try
+            End If
+            If Not salir Then
                 MsgBox("No se ha encontrado el archivo por defecto de rutas, por favor especifique su nueva localización.", 64, Application.ProductName)
                 Dim fd As New OpenFileDialog
                 With fd
@@ -122,8 +134,6 @@ Partial Public Class Form1
                 End If
             End If
         End While
-
-        Cargart_paraPocket(obfch.ArchivoRts)
 
         'obtenemos cuantos nmea tiene guardados
         objXPathNav.MoveToRoot()
@@ -454,10 +464,12 @@ Partial Public Class Form1
         ' Same retry rule as for waypoints: any exception from Cargatr_paraPocket asks for a file,
         ' and cancelling retries the default path.
         While salir = False
+            Dim numCarpTr As Integer = TodasCarpTr.Count
             Try
                 Cargatr_paraPocket(obfch.ArchivoTrks)
                 salir = True
             Catch ex As Exception
+                TodasCarpTr.RemoveRange(numCarpTr, TodasCarpTr.Count - numCarpTr)
                 MsgBox("No se ha encontrado el archivo por defecto de tracks, por favor especifique su nueva localización.", 64, Application.ProductName)
                 Dim fd As New OpenFileDialog
                 With fd
@@ -473,8 +485,6 @@ Partial Public Class Form1
                 End If
             End Try
         End While
-        ' The reader is closed only after every step above has completed.
-        objXReader.Close()
     End Sub 'CargaArchivosXML
 
     ''' <summary>
