@@ -91,12 +91,14 @@ Partial Public Class Form1
             Me.Cursor = Cursors.WaitCursor
             ' Files ending in ".map" take the OziExplorer path. All other files are read as the
             ' program's own format.
-            If opendlg.FileName.EndsWith(".map") Then
+            If opendlg.FileName.EndsWith(".map", StringComparison.OrdinalIgnoreCase) Then
                 nombre = FixGPS.abreOzi(opendlg.FileName)
                 ' abreOzi returns the image path. Nothing stops loading here, and "fallo" stops it
                 ' after the datum lookup.
-                If nombre Is Nothing Then Exit Sub
-                PathMapaActual = nombre
+                If nombre Is Nothing Then
+                    Me.Cursor = Cursors.Default
+                    Exit Sub
+                End If
                 Me.LbDatum.Text = FixGPS.datum
                 Dim i As Integer = 0
                 Dim listatr As Lista_datum = New Lista_datum
@@ -111,10 +113,13 @@ Partial Public Class Form1
                 Next
                 datum_mapa = listatr.Lista(i)
 
-                If nombre.Equals("fallo") Then Exit Sub
-                Dim fs As New FileStream(nombre, FileMode.Open, FileAccess.ReadWrite)
-                MapaGrande.bm = System.Drawing.Bitmap.FromStream(fs)
-                fs.Close()
+                If nombre.Equals("fallo") Then
+                    Me.Cursor = Cursors.Default
+                    Exit Sub
+                End If
+                PathMapaActual = nombre
+                ' Read from a copy in memory, which stays open for as long as the image needs it.
+                MapaGrande.bm = System.Drawing.Bitmap.FromStream(New MemoryStream(File.ReadAllBytes(nombre)))
                 Me.LBProyeccion.Text = FixGPS.proyc
                 MapaGrande.Zoom = 1.0#
 
@@ -157,9 +162,8 @@ Partial Public Class Form1
         ' from the previous one.
         FixGPS = New FicheroGPS
         FixGPS.dameposrev(nombre)
-        Dim fs As New FileStream(nombre, FileMode.Open, FileAccess.Read)
-        MapaGrande.bm = System.Drawing.Bitmap.FromStream(fs)
-        fs.Close()
+        ' Read from a copy in memory, which stays open for as long as the image needs it.
+        MapaGrande.bm = System.Drawing.Bitmap.FromStream(New MemoryStream(File.ReadAllBytes(nombre)))
         PathMapaActual = nombre
         Me.LbDatum.Text = FixGPS.datum
         Dim i As Integer = 0
@@ -484,7 +488,7 @@ Partial Public Class Form1
 
         With opendlg
             .InitialDirectory = "C:\"
-            .Filter = "Todas Imagenes (*.BMP;*.JPG;*.GIF;*.PNG;*.TIF)|*.BMP;*.JPG;*.GIF;*.PNG|Imagenes (*.jpg)|*.jpg|Imagenes (*.gif)|*.gif|Imagenes (*.bmp)|*.bmp|Imagenes (*.png)|*.png|Imagenes (*.tif)|*.tif|Todos archivos (*.*)|*.*"
+            .Filter = "Todas Imagenes (*.BMP;*.JPG;*.GIF;*.PNG;*.TIF)|*.BMP;*.JPG;*.GIF;*.PNG;*.TIF|Imagenes (*.jpg)|*.jpg|Imagenes (*.gif)|*.gif|Imagenes (*.bmp)|*.bmp|Imagenes (*.png)|*.png|Imagenes (*.tif)|*.tif|Todos archivos (*.*)|*.*"
             .FilterIndex = 1
         End With
 
