@@ -597,7 +597,9 @@ Partial Public Class Form1
             PtoAreaN.UTMx = PtoAreaN.posx * FixGPS.D + PtoAreaN.posy * FixGPS.E + FixGPS.F
             ' This removes the 10,000,000 offset carried by the calibration, bringing UTMy back to
             ' the value range that dame_utm returns.
-            PtoAreaN.UTMy = PtoAreaN.UTMy - 1000000 * 10
+            If (FixGPS.hemisferio_norte) Then
+                PtoAreaN.UTMy = PtoAreaN.UTMy - 1000000 * 10
+            End If
 
         ElseIf FixGPS.proyc.Equals("Lat/Lon") Then
             ' In this branch the UTM values come straight from dame_utm, not from the rounded
