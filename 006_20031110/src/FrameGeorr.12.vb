@@ -18,7 +18,7 @@ Partial Public Class FrameGeorr
         If Me.TabControl1.SelectedIndex = 0 Then
         ElseIf Me.TabControl1.SelectedIndex = 1 Then
             '1
-            If Not (Me.TBX1.Text.Equals("") Or Me.TBY1.Text.Equals("")) Then
+            If EsEntero(Me.TBX1.Text) AndAlso EsEntero(Me.TBY1.Text) Then
 
 
                 ' Width / 2 is floating division. The Double result is rounded to the nearest even
@@ -32,35 +32,35 @@ Partial Public Class FrameGeorr
             End If
         ElseIf Me.TabControl1.SelectedIndex = 2 Then
             '2
-            If Not (Me.TBX2.Text.Equals("") Or Me.TBY2.Text.Equals("")) Then
+            If EsEntero(Me.TBX2.Text) AndAlso EsEntero(Me.TBY2.Text) Then
 
                 posicion = New Point(Integer.Parse(Me.TBX2.Text) - Me.PanelScrlls.Width / 2, Integer.Parse(Me.TBY2.Text) - Me.PanelScrlls.Height / 2)
                 PanelScrlls.AutoScrollPosition = posicion
             End If
         ElseIf Me.TabControl1.SelectedIndex = 3 Then
             '3
-            If Not (Me.TBX3.Text.Equals("") Or Me.TBY3.Text.Equals("")) Then
+            If EsEntero(Me.TBX3.Text) AndAlso EsEntero(Me.TBY3.Text) Then
 
                 posicion = New Point(Integer.Parse(Me.TBX3.Text) - Me.PanelScrlls.Width / 2, Integer.Parse(Me.TBY3.Text) - Me.PanelScrlls.Height / 2)
                 PanelScrlls.AutoScrollPosition = posicion
             End If
         ElseIf Me.TabControl1.SelectedIndex = 4 Then
             '4
-            If Not (Me.TBX4.Text.Equals("") Or Me.TBY4.Text.Equals("")) Then
+            If EsEntero(Me.TBX4.Text) AndAlso EsEntero(Me.TBY4.Text) Then
 
                 posicion = New Point(Integer.Parse(Me.TBX4.Text) - Me.PanelScrlls.Width / 2, Integer.Parse(Me.TBY4.Text) - Me.PanelScrlls.Height / 2)
                 PanelScrlls.AutoScrollPosition = posicion
             End If
         ElseIf Me.TabControl1.SelectedIndex = 5 Then
             '5
-            If Not (Me.TBX5.Text.Equals("") Or Me.TBY5.Text.Equals("")) Then
+            If EsEntero(Me.TBX5.Text) AndAlso EsEntero(Me.TBY5.Text) Then
 
                 posicion = New Point(Integer.Parse(Me.TBX5.Text) - Me.PanelScrlls.Width / 2, Integer.Parse(Me.TBY5.Text) - Me.PanelScrlls.Height / 2)
                 PanelScrlls.AutoScrollPosition = posicion
             End If
         ElseIf Me.TabControl1.SelectedIndex = 6 Then
             '6
-            If Not (Me.TBX6.Text.Equals("") Or Me.TBY6.Text.Equals("")) Then
+            If EsEntero(Me.TBX6.Text) AndAlso EsEntero(Me.TBY6.Text) Then
 
                 posicion = New Point(Integer.Parse(Me.TBX6.Text) - Me.PanelScrlls.Width / 2, Integer.Parse(Me.TBY6.Text) - Me.PanelScrlls.Height / 2)
                 PanelScrlls.AutoScrollPosition = posicion
@@ -74,11 +74,11 @@ Partial Public Class FrameGeorr
 
 #Region "Variables lost focus "
     ''' <summary>
-    ''' Point 1's marker is moved only when the Y box also has text. Both boxes must hold integers,
+    ''' Point 1's marker is moved only when both boxes hold integers,
     ''' since both are parsed here.
     ''' </summary>
     Private Sub TBX1_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TBX1.LostFocus
-        If Not Me.TBY1.Text.Equals("") Then
+        If EsEntero(Me.TBX1.Text) AndAlso EsEntero(Me.TBY1.Text) Then
             ' The position is stored as Object. Setting pinta1 then makes the marker draw, and
             ' Refresh repaints at once so the marker follows the typed value.
             Me.PBMapa.Posicion1 = CType(New Point(Integer.Parse(Me.TBX1.Text), Integer.Parse(Me.TBY1.Text)), Object)
@@ -91,7 +91,7 @@ Partial Public Class FrameGeorr
     ''' Same rule as point 1, applied to point 2's boxes and marker.
     ''' </summary>
     Private Sub TBX2_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TBX2.LostFocus
-        If Not Me.TBY2.Text.Equals("") Then
+        If EsEntero(Me.TBX2.Text) AndAlso EsEntero(Me.TBY2.Text) Then
             Me.PBMapa.Posicion2 = CType(New Point(Integer.Parse(Me.TBX2.Text), Integer.Parse(Me.TBY2.Text)), Object)
             Me.PBMapa.pinta2 = True
             Me.PBMapa.Refresh()
@@ -102,7 +102,7 @@ Partial Public Class FrameGeorr
     ''' Same rule as point 1, applied to point 3's boxes and marker.
     ''' </summary>
     Private Sub TBX3_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TBX3.LostFocus
-        If Not Me.TBY3.Text.Equals("") Then
+        If EsEntero(Me.TBX3.Text) AndAlso EsEntero(Me.TBY3.Text) Then
             Me.PBMapa.Posicion3 = CType(New Point(Integer.Parse(Me.TBX3.Text), Integer.Parse(Me.TBY3.Text)), Object)
             Me.PBMapa.pinta3 = True
             Me.PBMapa.Refresh()
@@ -113,7 +113,7 @@ Partial Public Class FrameGeorr
     ''' Same rule as point 1, applied to point 4's boxes and marker.
     ''' </summary>
     Private Sub TBX4_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TBX4.LostFocus
-        If Not Me.TBY4.Text.Equals("") Then
+        If EsEntero(Me.TBX4.Text) AndAlso EsEntero(Me.TBY4.Text) Then
             Me.PBMapa.Posicion4 = CType(New Point(Integer.Parse(Me.TBX4.Text), Integer.Parse(Me.TBY4.Text)), Object)
             Me.PBMapa.pinta4 = True
             Me.PBMapa.Refresh()
@@ -124,7 +124,7 @@ Partial Public Class FrameGeorr
     ''' Same rule as point 1, applied to point 5's boxes and marker.
     ''' </summary>
     Private Sub TBX5_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TBX5.LostFocus
-        If Not Me.TBY5.Text.Equals("") Then
+        If EsEntero(Me.TBX5.Text) AndAlso EsEntero(Me.TBY5.Text) Then
             Me.PBMapa.Posicion5 = CType(New Point(Integer.Parse(Me.TBX5.Text), Integer.Parse(Me.TBY5.Text)), Object)
             Me.PBMapa.pinta5 = True
             Me.PBMapa.Refresh()
@@ -135,7 +135,7 @@ Partial Public Class FrameGeorr
     ''' Same rule as point 1, applied to point 6's boxes and marker.
     ''' </summary>
     Private Sub TBX6_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TBX6.LostFocus
-        If Not Me.TBY6.Text.Equals("") Then
+        If EsEntero(Me.TBX6.Text) AndAlso EsEntero(Me.TBY6.Text) Then
             Me.PBMapa.Posicion6 = CType(New Point(Integer.Parse(Me.TBX6.Text), Integer.Parse(Me.TBY6.Text)), Object)
             Me.PBMapa.pinta6 = True
             Me.PBMapa.Refresh()
@@ -143,11 +143,11 @@ Partial Public Class FrameGeorr
     End Sub
 
     ''' <summary>
-    ''' This mirrors the X handler: whichever box loses focus last places the marker, once the other
-    ''' box holds text.
+    ''' This mirrors the X handler: whichever box loses focus last places the marker, once both
+    ''' boxes hold integers.
     ''' </summary>
     Private Sub TBY1_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TBY1.LostFocus
-        If Not Me.TBX1.Text.Equals("") Then
+        If EsEntero(Me.TBX1.Text) AndAlso EsEntero(Me.TBY1.Text) Then
             Me.PBMapa.Posicion1 = CType(New Point(Integer.Parse(Me.TBX1.Text), Integer.Parse(Me.TBY1.Text)), Object)
             Me.PBMapa.pinta1 = True
             Me.PBMapa.Refresh()
@@ -155,7 +155,7 @@ Partial Public Class FrameGeorr
     End Sub
 
     Private Sub TBY2_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TBY2.LostFocus
-        If Not Me.TBX2.Text.Equals("") Then
+        If EsEntero(Me.TBX2.Text) AndAlso EsEntero(Me.TBY2.Text) Then
             Me.PBMapa.Posicion2 = CType(New Point(Integer.Parse(Me.TBX2.Text), Integer.Parse(Me.TBY2.Text)), Object)
             Me.PBMapa.pinta2 = True
             Me.PBMapa.Refresh()
@@ -163,7 +163,7 @@ Partial Public Class FrameGeorr
     End Sub
 
     Private Sub TBY3_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TBY3.LostFocus
-        If Not Me.TBX3.Text.Equals("") Then
+        If EsEntero(Me.TBX3.Text) AndAlso EsEntero(Me.TBY3.Text) Then
             Me.PBMapa.Posicion3 = CType(New Point(Integer.Parse(Me.TBX3.Text), Integer.Parse(Me.TBY3.Text)), Object)
             Me.PBMapa.pinta3 = True
             Me.PBMapa.Refresh()
@@ -171,7 +171,7 @@ Partial Public Class FrameGeorr
     End Sub
 
     Private Sub TBY4_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TBY4.LostFocus
-        If Not Me.TBX4.Text.Equals("") Then
+        If EsEntero(Me.TBX4.Text) AndAlso EsEntero(Me.TBY4.Text) Then
             Me.PBMapa.Posicion4 = CType(New Point(Integer.Parse(Me.TBX4.Text), Integer.Parse(Me.TBY4.Text)), Object)
             Me.PBMapa.pinta4 = True
             Me.PBMapa.Refresh()
@@ -179,7 +179,7 @@ Partial Public Class FrameGeorr
     End Sub
 
     Private Sub TBY5_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TBY5.LostFocus
-        If Not Me.TBX5.Text.Equals("") Then
+        If EsEntero(Me.TBX5.Text) AndAlso EsEntero(Me.TBY5.Text) Then
             Me.PBMapa.Posicion5 = CType(New Point(Integer.Parse(Me.TBX5.Text), Integer.Parse(Me.TBY5.Text)), Object)
             Me.PBMapa.pinta5 = True
             Me.PBMapa.Refresh()
@@ -191,7 +191,7 @@ Partial Public Class FrameGeorr
     ''' Handles clause, not the name.
     ''' </summary>
     Private Sub TBY6_LostFocus1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TBY6.LostFocus
-        If Not Me.TBX6.Text.Equals("") Then
+        If EsEntero(Me.TBX6.Text) AndAlso EsEntero(Me.TBY6.Text) Then
             Me.PBMapa.Posicion6 = CType(New Point(Integer.Parse(Me.TBX6.Text), Integer.Parse(Me.TBY6.Text)), Object)
             Me.PBMapa.pinta6 = True
             Me.PBMapa.Refresh()
@@ -199,6 +199,11 @@ Partial Public Class FrameGeorr
     End Sub
 
 #End Region
+
+    Private Function EsEntero(ByVal texto As String) As Boolean
+        Dim valor As Integer
+        Return Integer.TryParse(texto, valor)
+    End Function
 
     ''' <summary>
     ''' Opens the coordinate converter for the datum currently shown in Combo_Datum, passing the
