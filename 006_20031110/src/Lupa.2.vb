@@ -92,6 +92,8 @@ Public Class LupaCuadrado
                 ' px to its right.
                 g.DrawImage(icowp, CInt(coorde2.X - 7), coorde2.Y - 7, 21, 21)
                 g.DrawString(wp.Nombre, cadena, interiorTexto, CInt(coorde2.X + 10), coorde2.Y - 4)
+                interiorTexto.Dispose()
+                cadena.Dispose()
 
 
             Next
@@ -163,6 +165,7 @@ Public Class LupaCuadrado
 
         Next j
 
+        p.Dispose()
     End Sub
 
     ''' <summary>
@@ -300,7 +303,9 @@ Public Class DataGridButtonColumn
             If _buttonFacePressed Is bm Then
                 textLeft += 1
             End If
-            g.DrawString(cellText, dataGrid.Font, New SolidBrush(dataGrid.ForeColor), textLeft, textTop)
+            Dim textBrush As New SolidBrush(dataGrid.ForeColor)
+            g.DrawString(cellText, dataGrid.Font, textBrush, textLeft, textTop)
+            textBrush.Dispose()
         End If
     End Sub
 
@@ -409,7 +414,9 @@ Public Class DataGridButtonColumn
             _foreColor = dataGrid.ForeColor
         End If
 
-        g.FillRectangle(New SolidBrush(_backColor), bounds)
+        Dim cellBackBrush As New SolidBrush(_backColor)
+        g.FillRectangle(cellBackBrush, bounds)
+        cellBackBrush.Dispose()
 
         Dim cellText As String = Me.GetColumnValueAtRow(source, rowNum).ToString()
 
