@@ -1,6 +1,7 @@
 Partial Public Class Lupa
 
     Private fpral As Form1
+    Private errorInicio As Boolean = False
     Public Sub New(ByVal f As Form1)
         MyBase.New()
         fpral = f
@@ -12,7 +13,15 @@ Partial Public Class Lupa
             jbinit(400)
         Catch ex As Exception
             MsgBox("Ha ocurrido un error desconocido, se cerrará la lupa ", MsgBoxStyle.Information, Application.ProductName)
+            errorInicio = True
         End Try
+    End Sub
+
+    Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+        MyBase.OnLoad(e)
+        If errorInicio Then
+            Me.Close()
+        End If
     End Sub
 
     Private Sub jbinit(ByVal dmns As Integer)
