@@ -56,60 +56,64 @@ Public Class MapasIndice
         Dim dir As New IO.DirectoryInfo(directorio)
         Dim Ficheros As IO.FileInfo() = dir.GetFiles
         mapas.Clear()
+        Me.MapaIndice1.Mapas.Clear()
         Dim fich As IO.FileInfo
         For Each fich In Ficheros
             Dim extension As String = fich.Extension
             ' Only these two spellings are accepted, so a file ending in ".Gps" is skipped.
             If (extension = ".GPS" Or extension = ".gps") Then
                 Dim sr As IO.FileStream = fich.OpenRead
-                ' The file is read backwards from 10 bytes before its end, one line per pass, each
-                ' pass ending at a CR.
-                sr.Position = sr.Length - 10
-                Dim carp As New CarpetasIndices
-                carp.Nombre = fich.FullName
-                Dim line As String
-                Dim i, aux As Integer
-                Dim bFin As Boolean
+                Try
+                    ' The file is read backwards from 10 bytes before its end, one line per pass, each
+                    ' pass ending at a CR.
+                    sr.Position = sr.Length - 10
+                    Dim carp As New CarpetasIndices
+                    carp.Nombre = fich.FullName
+                    Dim line As String
+                    Dim i, aux As Integer
+                    Dim bFin As Boolean
 
-                ' Pass 0 only skips the tail. Passes 1 to 8 take the lines above it, so the file
-                ' must list Latitud1, Longitu1, ... Latitud4, Longitu4 in that order, one per
-                ' line.
-                For i = 0 To 8
-                    bFin = True
-                    line = ""
-                    While bFin
-                        aux = sr.ReadByte
-                        line = Chr(aux) & line
-                        If aux = 13 Then
-                            bFin = False
+                    ' Pass 0 only skips the tail. Passes 1 to 8 take the lines above it, so the file
+                    ' must list Latitud1, Longitu1, ... Latitud4, Longitu4 in that order, one per
+                    ' line.
+                    For i = 0 To 8
+                        bFin = True
+                        line = ""
+                        While bFin
+                            aux = sr.ReadByte
+                            line = Chr(aux) & line
+                            If aux = 13 Then
+                                bFin = False
+                            End If
+                            ' ReadByte moved forward one byte, so stepping back two leaves the stream
+                            ' one byte before the byte just read.
+                            sr.Position = sr.Position - 2
+                        End While
+                        If i = 1 Then
+                            ' The CR and LF kept in line are whitespace to Double.Parse. The decimal
+                            ' separator must match the current culture.
+                            carp.Longitu4 = Double.Parse(line)
+                        ElseIf i = 2 Then
+                            carp.Latitud4 = Double.Parse(line)
+                        ElseIf i = 3 Then
+                            carp.Longitu3 = Double.Parse(line)
+                        ElseIf i = 4 Then
+                            carp.Latitud3 = Double.Parse(line)
+                        ElseIf i = 5 Then
+                            carp.Longitu2 = Double.Parse(line)
+                        ElseIf i = 6 Then
+                            carp.Latitud2 = Double.Parse(line)
+                        ElseIf i = 7 Then
+                            carp.Longitu1 = Double.Parse(line)
+                        ElseIf i = 8 Then
+                            carp.Latitud1 = Double.Parse(line)
                         End If
-                        ' ReadByte moved forward one byte, so stepping back two leaves the stream
-                        ' one byte before the byte just read.
-                        sr.Position = sr.Position - 2
-                    End While
-                    If i = 1 Then
-                        ' The CR and LF kept in line are whitespace to Double.Parse. The decimal
-                        ' separator must match the current culture.
-                        carp.Longitu4 = Double.Parse(line)
-                    ElseIf i = 2 Then
-                        carp.Latitud4 = Double.Parse(line)
-                    ElseIf i = 3 Then
-                        carp.Longitu3 = Double.Parse(line)
-                    ElseIf i = 4 Then
-                        carp.Latitud3 = Double.Parse(line)
-                    ElseIf i = 5 Then
-                        carp.Longitu2 = Double.Parse(line)
-                    ElseIf i = 6 Then
-                        carp.Latitud2 = Double.Parse(line)
-                    ElseIf i = 7 Then
-                        carp.Longitu1 = Double.Parse(line)
-                    ElseIf i = 8 Then
-                        carp.Latitud1 = Double.Parse(line)
-                    End If
-                Next
+                    Next
 
-                sr.Close()
-                mapas.Add(carp)
+                    mapas.Add(carp)
+                Finally
+                    sr.Close()
+                End Try
             End If
         Next
         Me.MapaIndice1.Mapas.Clear()
@@ -225,13 +229,17 @@ Public Class MapasIndice
         Dim conftot As ConfTotalSingleton
         conftot = ConfTotalSingleton.GetInstance
         ' An empty or blank stored path means no folder was chosen before.
-        If Not (conftot.ruta_map_indice.Trim.Equals("")) Then
-            Me.TextBox1.Text = conftot.ruta_map_indice
-            abre_Directorio(Me.TextBox1.Text)
-        End If
-        If Not (conftot.map_indice.Trim.Equals("")) Then
-            abre_map_indice(conftot.map_indice.Trim)
-        End If
+        Try
+            If Not (conftot.ruta_map_indice.Trim.Equals("")) Then
+                Me.TextBox1.Text = conftot.ruta_map_indice
+                abre_Directorio(Me.TextBox1.Text)
+            End If
+            If Not (conftot.map_indice.Trim.Equals("")) Then
+                abre_map_indice(conftot.map_indice.Trim)
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, Application.ProductName)
+        End Try
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
@@ -260,7 +268,13 @@ Public Class MapasIndice
         fgp.dameposrev(fixero)
         Dim im As System.IO.FileStream
         im = New System.IO.FileStream(fixero, IO.FileMode.Open, IO.FileAccess.Read)
-        Me.MapaIndice1.mapa = Image.FromStream(im)
+        Try
+            Using img As Image = Image.FromStream(im)
+                Me.MapaIndice1.mapa = New Bitmap(img)
+            End Using
+        Finally
+            im.Close()
+        End Try
         Me.MapaIndice1.Size = Me.MapaIndice1.mapa.Size
         Me.MapaIndice1.Height = Me.MapaIndice1.mapa.Height
         Me.MapaIndice1.Width = Me.MapaIndice1.mapa.Width
