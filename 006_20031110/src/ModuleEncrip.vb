@@ -128,11 +128,11 @@ Module ModuleEncrip
 
         ' Instansiate our stream writer object with the stream
         ' object that will hold the decrypted data.
-        swOut = New StreamWriter(msOut)
+        swOut = New StreamWriter(msOut, New UnicodeEncoding(False, False))
 
         ' Instansiate our result reader with the stream object
         ' that will be READING the decrypted data.
-        srdResults = New StreamReader(csEncrypted)
+        srdResults = New StreamReader(csEncrypted, unicode)
 
         ' Write the ReadToEnd of our result to our StreamWriter
         ' object.
@@ -198,35 +198,36 @@ Module ModuleEncrip
                          ByVal sKey As String)
 
         'Create a file stream To read the file that needs to be encrypted.
-        Dim fsread As New FileStream(sInputFilename, FileMode.Open, FileAccess.Read)
+        Using fsread As New FileStream(sInputFilename, FileMode.Open, FileAccess.Read)
 
-        'Create a file stream To create the encrypted file based on the file stream that will read the file.
-        Dim sOutPutFileName As String
+            'Create a file stream To create the encrypted file based on the file stream that will read the file.
+            Dim sOutPutFileName As String
 
-        Dim sOutPutStream As New FileStream(sOutPutFileName, FileMode.Create, FileAccess.Write)
+            Dim sOutPutStream As New FileStream(sOutPutFileName, FileMode.Create, FileAccess.Write)
 
-        Dim DES As New DESCryptoServiceProvider()
+            Dim DES As New DESCryptoServiceProvider()
 
-        'A 64 bit key and IV are required For this provider.
-        'Set secret key For DES algorithm.
-        DES.Key = ASCIIEncoding.ASCII.GetBytes(sKey)
-        'Set initialization vector.
-        DES.IV = ASCIIEncoding.ASCII.GetBytes(sKey)
+            'A 64 bit key and IV are required For this provider.
+            'Set secret key For DES algorithm.
+            DES.Key = ASCIIEncoding.ASCII.GetBytes(sKey)
+            'Set initialization vector.
+            DES.IV = ASCIIEncoding.ASCII.GetBytes(sKey)
 
-        'Create a DES encryptor from the DES instance.
-        Dim desencrypt As ICryptoTransform = DES.CreateEncryptor()
-        'Create crypto stream set to read and do a DES encryption transform on incoming bytes.
-        Dim cryptostream As New CryptoStream(sOutPutStream, desencrypt, CryptoStreamMode.Write)
+            'Create a DES encryptor from the DES instance.
+            Dim desencrypt As ICryptoTransform = DES.CreateEncryptor()
+            'Create crypto stream set to read and do a DES encryption transform on incoming bytes.
+            Dim cryptostream As New CryptoStream(sOutPutStream, desencrypt, CryptoStreamMode.Write)
 
-        'Read contents of the specified file.
-        Dim Bytearrayinput(fsread.Length - 1) As Byte
+            'Read contents of the specified file.
+            Dim Bytearrayinput(fsread.Length - 1) As Byte
 
-        fsread.Read(Bytearrayinput, 0, Bytearrayinput.Length)
-        'Write the contents into the crypto stream.
-        cryptostream.Write(Bytearrayinput, 0, Bytearrayinput.Length)
-        cryptostream.Close()
+            fsread.Read(Bytearrayinput, 0, Bytearrayinput.Length)
+            'Write the contents into the crypto stream.
+            cryptostream.Write(Bytearrayinput, 0, Bytearrayinput.Length)
+            cryptostream.Close()
 
-        Return sOutPutFileName
+            Return sOutPutFileName
+        End Using
 
     End Function
 
