@@ -28,9 +28,11 @@ Public Class SplashScreen
 
         If Not File.Exists(ruta1) Then
             salida = New FileStream(Application.StartupPath + "\Propiedades.xml", FileMode.Create)
-            Dim tam_info2(Assembly.GetExecutingAssembly.GetManifestResourceStream("_20031110.Propiedades.xml").Length) As Byte
+            Dim recurso As Stream = Assembly.GetExecutingAssembly.GetManifestResourceStream("_20031110.Propiedades.xml")
+            Dim tam_info2(recurso.Length) As Byte
             Dim longitud2 As Integer = 0
-            longitud2 = Assembly.GetExecutingAssembly.GetManifestResourceStream("_20031110.Propiedades.xml").Read(tam_info2, 0, Assembly.GetExecutingAssembly().GetManifestResourceStream("_20031110.Propiedades.xml").Length)
+            longitud2 = recurso.Read(tam_info2, 0, recurso.Length)
+            recurso.Close()
             salida.Write(tam_info2, 0, longitud2)
             salida.Flush()
             salida.Close()
@@ -40,9 +42,11 @@ Public Class SplashScreen
         ruta1 = Application.StartupPath + "\Waypoints.wyp"
         If Not File.Exists(ruta1) Then
             salida = New FileStream(Application.StartupPath + "\Waypoints.wyp", FileMode.Create)
-            Dim tam_info2(Assembly.GetExecutingAssembly.GetManifestResourceStream("_20031110.Waypoints.wyp").Length) As Byte
+            Dim recurso As Stream = Assembly.GetExecutingAssembly.GetManifestResourceStream("_20031110.Waypoints.wyp")
+            Dim tam_info2(recurso.Length) As Byte
             Dim longitud2 As Integer = 0
-            longitud2 = Assembly.GetExecutingAssembly.GetManifestResourceStream("_20031110.Waypoints.wyp").Read(tam_info2, 0, Assembly.GetExecutingAssembly().GetManifestResourceStream("_20031110.Waypoints.wyp").Length)
+            longitud2 = recurso.Read(tam_info2, 0, recurso.Length)
+            recurso.Close()
             salida.Write(tam_info2, 0, longitud2)
             salida.Flush()
             salida.Close()
@@ -51,9 +55,11 @@ Public Class SplashScreen
         ruta1 = Application.StartupPath + "\Rutas.rut"
         If Not File.Exists(ruta1) Then
             salida = New FileStream(Application.StartupPath + "\Rutas.rut", FileMode.Create)
-            Dim tam_info2(Assembly.GetExecutingAssembly.GetManifestResourceStream("_20031110.Rutas.rut").Length) As Byte
+            Dim recurso As Stream = Assembly.GetExecutingAssembly.GetManifestResourceStream("_20031110.Rutas.rut")
+            Dim tam_info2(recurso.Length) As Byte
             Dim longitud2 As Integer = 0
-            longitud2 = Assembly.GetExecutingAssembly.GetManifestResourceStream("_20031110.Rutas.rut").Read(tam_info2, 0, Assembly.GetExecutingAssembly().GetManifestResourceStream("_20031110.Rutas.rut").Length)
+            longitud2 = recurso.Read(tam_info2, 0, recurso.Length)
+            recurso.Close()
             salida.Write(tam_info2, 0, longitud2)
             salida.Close()
         End If
@@ -61,9 +67,11 @@ Public Class SplashScreen
         ruta1 = Application.StartupPath + "\Tracks.trk"
         If Not File.Exists(ruta1) Then
             salida = New FileStream(Application.StartupPath + "\Tracks.trk", FileMode.Create)
-            Dim tam_info2(Assembly.GetExecutingAssembly.GetManifestResourceStream("_20031110.Tracks.trk").Length) As Byte
+            Dim recurso As Stream = Assembly.GetExecutingAssembly.GetManifestResourceStream("_20031110.Tracks.trk")
+            Dim tam_info2(recurso.Length) As Byte
             Dim longitud2 As Integer = 0
-            longitud2 = Assembly.GetExecutingAssembly.GetManifestResourceStream("_20031110.Tracks.trk").Read(tam_info2, 0, Assembly.GetExecutingAssembly().GetManifestResourceStream("_20031110.Tracks.trk").Length)
+            longitud2 = recurso.Read(tam_info2, 0, recurso.Length)
+            recurso.Close()
             salida.Write(tam_info2, 0, longitud2)
             salida.Close()
         End If
@@ -123,7 +131,13 @@ Public Class SplashScreen
 
         Try
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\Explorer\FileExts\.RUT")
+        Catch ex As Exception
+        End Try
+        Try
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\Explorer\FileExts\.TRK")
+        Catch ex As Exception
+        End Try
+        Try
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\Explorer\FileExts\.GPS")
 
         Catch ex As Exception
