@@ -45,6 +45,7 @@ Public Class VCiudades
         If haelegio <> ListBox1.SelectedIndex Then
             haelegio = ListBox1.SelectedIndex
             elige()
+            If haelegio <> ListBox1.SelectedIndex Then Exit Sub
         End If
         Me.Close()
     End Sub
@@ -59,21 +60,19 @@ Public Class VCiudades
         SplashForm1.Label1.Text = "Obteniendo mapa"
         SplashForm1.Label1.Refresh()
 
+        Dim vistaAnterior As Object = Nothing
+        Dim vistaCambiada As Boolean = False
         Try
             Dim confServer As ConfTotalSingleton
             confServer = ConfTotalSingleton.GetInstance()
             Dim pos As Integer = ListBox1.SelectedIndex
-            frutas.BtPOIS.Enabled = True
-            frutas.CheckedListBox1.Enabled = True
-            frutas.tbLugar.Text = ListBox1.SelectedItem
-            frutas.BtAddR.Enabled = True
             Dim lugar As New MPNet.LatLong
             ' pos indexes fResults.Results directly, which holds because Load filled the list in
             ' that same order.
             lugar = fResults.Results(pos).FoundLocation.LatLong
-            frutas.latlon = lugar
-            frutas.latlon2 = lugar
 
+            vistaAnterior = frutas.VistaCentral(0)
+            vistaCambiada = True
             frutas.VistaCentral(0) = New MPNet.ViewByScale
             frutas.VistaCentral(0).CenterPoint = lugar
             frutas.VistaCentral(0).MapScale = eskala
@@ -102,9 +101,17 @@ Public Class VCiudades
             frutas.frPral.MapaGrande.DibujaBM = False
             ' Only the first returned image is shown, built from the raw bytes in MimeData.Bits.
             frutas.frPral.MapaGrande.Image = New System.Drawing.Bitmap(New System.IO.MemoryStream(mapImages(0).MimeData.Bits))
+            frutas.BtPOIS.Enabled = True
+            frutas.CheckedListBox1.Enabled = True
+            frutas.tbLugar.Text = ListBox1.SelectedItem
+            frutas.BtAddR.Enabled = True
+            frutas.latlon = lugar
+            frutas.latlon2 = lugar
         Catch ex As Exception
             ' Every failure here, the service call included, gets this one message; Finally still
             ' closes the splash form.
+            If vistaCambiada Then frutas.VistaCentral(0) = vistaAnterior
+            haelegio = -2
             MsgBox("Error en la petición de mapa", MsgBoxStyle.Information, Application.ProductName)
         Finally
             SplashForm1.Close()
