@@ -147,7 +147,7 @@ Public Class VisorAlturas
                                 c = carte0.x * carte1.x + carte0.y * carte1.y + carte0.z * carte1.z
                                 a = Math.Sqrt(carte0.x * carte0.x + carte0.y * carte0.y + carte0.z * carte0.z)
                                 b = Math.Sqrt(carte1.x * carte1.x + carte1.y * carte1.y + carte1.z * carte1.z)
-                                coseno = c / (a * b)
+                                coseno = Math.Max(-1.0, Math.Min(1.0, c / (a * b)))
                                 acos = Math.Acos(coseno)
                                 distan = acos * 6378137
                                 ' domX is cumulative, so it never decreases along the track.
