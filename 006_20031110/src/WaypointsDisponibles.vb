@@ -11,9 +11,8 @@ Public Class WaypointsDisponibles
     End Sub
 
     Private Sub WaypointsDisponibles_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' With several items selected, SelectedIndex gives the lowest one, so Accept takes only
-        ' that waypoint.
-        ListBox1.SelectionMode = SelectionMode.MultiSimple
+        ' Only one item can be selected, so SelectedIndex names the waypoint Accept takes.
+        ListBox1.SelectionMode = SelectionMode.One
 
         Dim Caja23 As CarpetasWp
         Dim Caja24 As Integer
