@@ -37,6 +37,7 @@ Public Class MapaIndice
             ' DrawPolygon closes the outline from the fourth corner back to the first.
             gr.DrawPolygon(p, arr)
         Next
+        p.Dispose()
     End Sub
 
 End Class
