@@ -562,6 +562,9 @@ Public Class CreaWp
             w.Latitud = Double.Parse(TBLatGr.Text)
         End If
         w.Altura = Double.Parse(TBAltura.Text)
+        If Not metros Then
+            w.Altura *= 0.3048006096012192
+        End If
         w.Descripcion = TBDescripcion.Text
         w.Fecha = TBFecha.Text
         w.Datum = dateo.Lista(CBDatum.SelectedIndex())

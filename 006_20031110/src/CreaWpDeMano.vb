@@ -457,9 +457,10 @@ Partial Public Class CreaWpDeMano
             Me.elwp.Latitud = Double.Parse(TBLatGr.Text)
         End If
 
-        ' TBAltura is stored in whichever unit ComboBox3 currently shows; no conversion happens
-        ' here.
         Me.elwp.Altura = Double.Parse(TBAltura.Text)
+        If Not metros Then
+            Me.elwp.Altura *= 0.3048006096012192
+        End If
         Me.elwp.Descripcion = Me.TBDescripcion.Text
         Me.elwp.Fecha = Me.TBFecha.Text
         Me.elwp.Datum = listado.Lista(CBDatum.SelectedIndex)
