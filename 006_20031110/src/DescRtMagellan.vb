@@ -125,9 +125,10 @@ Public Class DescRtMagellan
 
             ' A sentence that stops short of a field or of "*" raises
             ' IndexOutOfRangeException, which ends this pass. Unless it was cleared, the
-            ' buffer is kept and scanned again once more input arrives.
+            ' buffer is kept and scanned again once more input arrives. Only lines already ended
+            ' by their LF are read, so a line still arriving is not handled twice.
             Try
-                For Each themes In strInput.Split(vbLf)
+                For Each themes In strInput.Substring(0, strInput.LastIndexOf(vbLf) + 1).Split(vbLf)
 
                     ' Lines of 15 characters or fewer are skipped. This also guarantees the
                     ' Substring(1, 11) below has the 12 characters it needs.

@@ -155,10 +155,10 @@ Public Class DescTrMagellan
                                 'Si entra en un punto distinto al final es que es un punto track
                                 palabras_pl = arr(posx)
                                 ultimos_campos = palabras_pl.Split(CChar(","))
-                                ' A line with fewer than nine comma fields is not acknowledged.
-                                ' It stays in Respuesta and is parsed again once more data is
-                                ' appended.
-                                If ultimos_campos.Length >= 9 Then
+                                ' A line with fewer than nine comma fields, or not yet ended by
+                                ' its LF, is not acknowledged. It stays in Respuesta and is parsed
+                                ' again once more data is appended.
+                                If ultimos_campos.Length >= 9 AndAlso posx < arr.Length - 1 Then
                                     Track = New Track
                                     Track.Altura = CDbl(ultimos_campos(5).Replace(".", ","))
                                     gmt = New GM
@@ -226,6 +226,8 @@ Public Class DescTrMagellan
                 End If
             Catch e As System.IndexOutOfRangeException
                 ' Tratamos el error que no se a os que entre en condiciones dificiles
+            Catch e As System.InvalidCastException
+                'Un campo numerico vacio o no valido cuenta igual para el tiempo de espera
             End Try
             ' A pass that ends in IndexOutOfRangeException, for example a line with no "*", still
             ' counts toward the timeout.
