@@ -13,9 +13,9 @@ Partial Public Class Form1
         'Modifica la calibración de los mapas abiertos
         Dim conr As ConfTotalSingleton = ConfTotalSingleton.GetInstance
         Dim FrameGeorr As FrameGeorr
-        ' String.EndsWith is case-sensitive here, so ".MAP" takes the else branch. For a .map file
-        ' the dialog is built from nombre rather than from the last map path.
-        If conr.ultimo_mapa.EndsWith(".map") Then
+        ' For a .map file, in any case, the dialog is built from nombre rather than from the last
+        ' map path.
+        If conr.ultimo_mapa.EndsWith(".map", StringComparison.OrdinalIgnoreCase) Then
             FrameGeorr = New FrameGeorr(nombre)
         Else
             FrameGeorr = New FrameGeorr(conr.ultimo_mapa)
@@ -273,7 +273,7 @@ Partial Public Class Form1
         Dim Conf As ConfTotalSingleton = ConfTotalSingleton.GetInstance
         ' Reopens the map path stored as the last one in the shared configuration; a .map is
         ' imported again.
-        If Conf.ultimo_mapa.EndsWith(".map") Then
+        If Conf.ultimo_mapa.EndsWith(".map", StringComparison.OrdinalIgnoreCase) Then
             abre_map_Zallalia(Conf.ultimo_mapa)
         Else
             Abre_mapa(Conf.ultimo_mapa)
