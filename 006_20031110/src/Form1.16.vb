@@ -154,36 +154,40 @@ Partial Public Class Form1
 
 
 
-                ' Each sentence adds exactly four entries. A sentence with fewer satellites has
-                ' fewer fields and throws partway through, after index has already moved.
-                satellite(index).number = info(4)
-                satellite(index).elevation = info(5)
-                satellite(index).azimuth = info(6)
-                satellite(index).SNR = info(7)
+                ' Each sentence adds up to four entries. A sentence with fewer satellites has
+                ' fewer fields and throws partway through, after index has moved past the ones it
+                ' carries; the Catch lets the last sentence of a cycle still rewind index.
+                Try
+                    satellite(index).number = info(4)
+                    satellite(index).elevation = info(5)
+                    satellite(index).azimuth = info(6)
+                    satellite(index).SNR = info(7)
 
-                index = index + 1
+                    index = index + 1
 
-                satellite(index).number = info(8)
-                satellite(index).elevation = info(9)
-                satellite(index).azimuth = info(10)
-                satellite(index).SNR = info(11)
+                    satellite(index).number = info(8)
+                    satellite(index).elevation = info(9)
+                    satellite(index).azimuth = info(10)
+                    satellite(index).SNR = info(11)
 
-                index = index + 1
+                    index = index + 1
 
-                satellite(index).number = info(12)
-                satellite(index).elevation = info(13)
-                satellite(index).azimuth = info(14)
-                satellite(index).SNR = info(15)
+                    satellite(index).number = info(12)
+                    satellite(index).elevation = info(13)
+                    satellite(index).azimuth = info(14)
+                    satellite(index).SNR = info(15)
 
-                index = index + 1
+                    index = index + 1
 
-                satellite(index).number = info(16)
-                satellite(index).elevation = info(17)
-                satellite(index).azimuth = info(18)
-                satellite(index).SNR = info(19)
+                    satellite(index).number = info(16)
+                    satellite(index).elevation = info(17)
+                    satellite(index).azimuth = info(18)
+                    satellite(index).SNR = info(19)
 
 
-                index = index + 1
+                    index = index + 1
+                Catch ex As Exception
+                End Try
 
                 ' The last sentence of a cycle rewinds index and redraws the sky plot.
                 If msgCurrent = msgNumber Then
@@ -398,10 +402,11 @@ Partial Public Class Form1
         For j = 0 To satellite.Length - 1
             sats = Convert.ToInt32(satellite(j).number)
             elev = Convert.ToInt32(satellite(j).elevation)
-            ' The radius is elevation minus 15. For example, elevation 45 and azimuth 0 give a
-            ' radius of 30, so x = 74 and y = 45.
-            elev = elev - 15
-            azim = Convert.ToInt32(satellite(j).azimuth)
+            ' The radius around the rings' centre 50,50 goes from 46 at elevation 0 to 0 at elevation
+            ' 90, and subtracting 90 puts azimuth 0 (north) up; 44,45 is that centre less half the
+            ' 12x10 box. For example, elevation 45 and azimuth 90 give x = 67 and y = 45.
+            elev = (90 - elev) * 46 / 90
+            azim = Convert.ToInt32(satellite(j).azimuth) - 90
 
             'coordinate conversion
 
