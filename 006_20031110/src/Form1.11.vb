@@ -767,10 +767,12 @@ Partial Public Class Form1
         ' only after the corners have been converted.
         If confs.Tam_mapx > 2000 Or confs.Tam_mapx < 32 Then
             MsgBox("Debe cambiar el tamaño de la petición de mapa ")
+            ventEmerg.Close()
             Return
         End If
         If confs.Tam_mapy > 2000 Or confs.Tam_mapy < 32 Then
             MsgBox("Debe cambiar el tamaño de la petición de mapa ")
+            ventEmerg.Close()
             Return
         End If
         Dim pasasegundoprin As Boolean
