@@ -498,6 +498,7 @@ Partial Public Class Form1
             fg = New FrameGeorr(opendlg.FileName)
             Me.Cursor = Cursors.Arrow
             fg.ShowDialog(Me)
+            fg.Dispose()
         End If
 
     End Sub
