@@ -123,10 +123,10 @@ Partial Public Class Form1
                     primerRad = longigrados * Math.PI / 180
                     latit1 = WpElegido.Latitud * Math.PI / 180
                     longi1 = WpElegido.Longitud * Math.PI / 180
-                    ' Spherical law of cosines. If rounding pushes the value past 1, Acos returns
-                    ' NaN.
+                    ' Spherical law of cosines. The value is kept within -1 and 1, since rounding can
+                    ' push it past 1 at the waypoint itself and Acos would return NaN.
                     numerito = Math.Sin(segundoRad) * Math.Sin(latit1) + Math.Cos(segundoRad) * Math.Cos(latit1) * Math.Cos(longi1 - primerRad)
-                    numerito = Math.Acos(numerito)
+                    numerito = Math.Acos(Math.Max(-1.0, Math.Min(1.0, numerito)))
                     ' Radians to degrees, then to minutes of arc. For example 0.5 degrees gives
                     ' 30.
                     numerito = numerito * 180 / Math.PI
