@@ -33,6 +33,9 @@ Public Class DescRtGarmin
         Dim th As New System.Threading.Thread(AddressOf DescargRt)
         th.CurrentCulture = cimp
         th.Priority = Threading.ThreadPriority.Lowest
+        ' The port is opened here, before the worker starts, so a second call sees it as busy.
+        fr.AxMSComm3.CommPort = ConfTotalSingleton.GetInstance.puerto
+        fr.AxMSComm3.PortOpen = True
         th.Start()
 
     End Sub
@@ -53,10 +56,8 @@ Public Class DescRtGarmin
         Dim carp As CarpetasRt
         Dim elem As Integer = 0
 
-        fr.AxMSComm3.CommPort = CShort(conftot.puerto)
         ParamC = conftot.Velocidad & ",n,8,1"
         fr.AxMSComm3.Settings = ParamC
-        fr.AxMSComm3.PortOpen = True
         fr.AxMSComm3.RTSEnable = True
         fr.AxMSComm3.DTREnable = True
         fr.AxMSComm3.InputLen = 0

@@ -59,6 +59,9 @@ Public Class DescRtMagellan
         ' separator; that is why the NMEA fields below swap "." for "," before converting.
         thr.CurrentCulture = instanciadeCultura
         thr.Priority = ThreadPriority.Lowest
+        ' The port is opened here, before the worker starts, so a second call sees it as busy.
+        fr.AxMSComm3.CommPort = ConfTotalSingleton.GetInstance.puerto
+        fr.AxMSComm3.PortOpen = True
         thr.Start()
     End Sub
 #End Region
@@ -72,12 +75,10 @@ Public Class DescRtMagellan
         Dim conector As ConfTotalSingleton = ConfTotalSingleton.GetInstance()
         Dim contadorDeIntentos As Integer = 0
 
-        fr.AxMSComm3.CommPort = conector.puerto
         ' Velocidad supplies the baud rate. If it is 4800, the string is "4800,n,8,1": no
         ' parity, 8 data bits, 1 stop bit.
         Config = conector.Velocidad & ",n,8,1"
         fr.AxMSComm3.Settings = Config
-        fr.AxMSComm3.PortOpen = True
         fr.AxMSComm3.RTSEnable = True
         fr.AxMSComm3.DTREnable = True
         fr.AxMSComm3.InputLen = 0

@@ -28,6 +28,9 @@ Public Class DescTrGarmin
 
         lt.CurrentCulture = ReglonalSettings
         lt.Priority = System.Threading.ThreadPriority.Lowest
+        ' The port is opened here, before the worker starts, so a second call sees it as busy.
+        fr.AxMSComm3.CommPort = ConfTotalSingleton.GetInstance.puerto
+        fr.AxMSComm3.PortOpen = True
         lt.Start()
 
 
@@ -36,11 +39,9 @@ Public Class DescTrGarmin
         Dim trm As ConfTotalSingleton = Conftotalsingleton.GetInstance()
         Dim strParam As String
         Dim fin As Boolean
-        fr.AxMSComm3.CommPort = trm.puerto
         strParam = trm.Velocidad & ",n,8,1"
         fr.AxMSComm3.Settings = strParam
 
-        fr.AxMSComm3.PortOpen = True
         fr.AxMSComm3.RTSEnable = True
         fr.AxMSComm3.DTREnable = True
         fr.AxMSComm3.InputLen = 0

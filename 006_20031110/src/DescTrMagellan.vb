@@ -41,6 +41,9 @@ Public Class DescTrMagellan
         thr.Priority = System.Threading.ThreadPriority.Lowest
         ' DescargTr blocks in a polling loop until END or timeout, so it runs on its own thread
         ' and this method returns at once.
+        ' The port is opened here, before the worker starts, so a second call sees it as busy.
+        fr.AxMSComm3.CommPort = ConfTotalSingleton.GetInstance.puerto
+        fr.AxMSComm3.PortOpen = True
         thr.Start()
     End Sub
 
@@ -48,16 +51,14 @@ Public Class DescTrMagellan
         'Inicializamos las variables que van a ser usadas en la descarga del track por linea
         Dim Respuesta As String
         Dim confSing As ConfTotalSingleton = ConfTotalSingleton.GetInstance
-        ' Abre el puerto usando la configuracion guardada en ConfSing
-        'Aqui seleccionamos el puerto el configurado y la velocida
+        ' El puerto ya lo abre DescarTracks con la configuracion guardada en ConfSing
+        'Aqui seleccionamos la velocidad configurada
         Dim config As String
-        fr.AxMSComm3.CommPort = confSing.puerto
         ' For example, a configured speed of 9600 gives "9600,n,8,1": no parity, 8 data bits, 1
         ' stop bit.
         config = CStr(confSing.Velocidad) & ",n,8,1"
 
         fr.AxMSComm3.Settings = config
-        fr.AxMSComm3.PortOpen = True
         fr.AxMSComm3.RTSEnable = True
         fr.AxMSComm3.DTREnable = True
         ' With InputLen 0 each Input read takes the whole receive buffer. A line can arrive split

@@ -27,6 +27,9 @@ Public Class DescWpGarmin
         Dim Thread1 As New Thread(AddressOf DescargWp)
         Thread1.CurrentCulture = MyInfo
         Thread1.Priority = ThreadPriority.Lowest
+        ' The port is opened here, before the worker starts, so a second call sees it as busy.
+        fr.AxMSComm3.CommPort = ConfTotalSingleton.GetInstance.puerto
+        fr.AxMSComm3.PortOpen = True
         Thread1.Start()
 
     End Sub
@@ -39,10 +42,8 @@ Public Class DescWpGarmin
         Dim tramas() As String, waypoints As String, x As Integer, k As Integer, Posicio As Integer
 
         i = 0
-        fr.AxMSComm3.CommPort = conf.puerto
         configuracion = CStr(conf.Velocidad) + ",n,8,1"
         fr.AxMSComm3.Settings = configuracion
-        fr.AxMSComm3.PortOpen = True
         fr.AxMSComm3.RTSEnable = True
         fr.AxMSComm3.DTREnable = True
         fr.AxMSComm3.InputLen = 0

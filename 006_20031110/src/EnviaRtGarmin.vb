@@ -28,6 +28,9 @@ Public Class EnviaRtGarmin
         Dim rt As New Threading.Thread(AddressOf EnviaRts)
         rt.CurrentCulture = us
         rt.Priority = Threading.ThreadPriority.Lowest
+        ' The port is opened here, before the worker starts, so a second call sees it as busy.
+        fr.AxMSComm3.CommPort = ConfTotalSingleton.GetInstance.puerto
+        fr.AxMSComm3.PortOpen = True
         rt.Start()
     End Sub
 
@@ -37,11 +40,9 @@ Public Class EnviaRtGarmin
         Dim sdff As Boolean
         Dim t As Integer = 0
 
-        fr.AxMSComm3.CommPort = confi.puerto
         DatCom = confi.Velocidad & ",n,8,1"
         fr.AxMSComm3.Settings = DatCom
 
-        fr.AxMSComm3.PortOpen = True
 
         fr.AxMSComm3.RTSEnable = True
         fr.AxMSComm3.DTREnable = True

@@ -36,6 +36,9 @@ Public Class EnviaRtMagellan
         cultureinforeverse.NumberFormat.PercentGroupSeparator = "."
         ThreadRt.CurrentCulture = cultureinforeverse
         ThreadRt.Priority = System.Threading.ThreadPriority.Lowest
+        ' The port is opened here, before the worker starts, so a second call sees it as busy.
+        fr.AxMSComm3.CommPort = ConfTotalSingleton.GetInstance.puerto
+        fr.AxMSComm3.PortOpen = True
         ThreadRt.Start()
 
     End Sub
@@ -52,10 +55,8 @@ Public Class EnviaRtMagellan
         Dim nparte As Integer
         Dim terminado As Boolean
         Dim timer As Integer = 0
-        fr.AxMSComm3.CommPort = CType(cnf.puerto, Short)
         estado = CStr(cnf.Velocidad) & ",n,8,1"
         fr.AxMSComm3.Settings = estado
-        fr.AxMSComm3.PortOpen = True
         fr.AxMSComm3.RTSEnable = True
         fr.AxMSComm3.DTREnable = True
         fr.AxMSComm3.InputLen = 0

@@ -35,6 +35,9 @@ Public Class EnviaTrGarmin
         a.NumberFormat.PercentGroupSeparator = "."
         hilete.CurrentCulture = a
         hilete.Priority = Threading.ThreadPriority.Lowest
+        ' The port is opened here, before the worker starts, so a second call sees it as busy.
+        fr.AxMSComm3.CommPort = ConfTotalSingleton.GetInstance.puerto
+        fr.AxMSComm3.PortOpen = True
         hilete.Start()
     End Sub
 
@@ -56,12 +59,10 @@ Public Class EnviaTrGarmin
         Dim i As Integer = 0
 
 
-        fr.AxMSComm3.CommPort = C.puerto
 
         Dim sett As String
         sett = C.Velocidad & ",n,8,1"
         fr.AxMSComm3.Settings = sett
-        fr.AxMSComm3.PortOpen = True
 
 
         fr.AxMSComm3.RTSEnable = True
