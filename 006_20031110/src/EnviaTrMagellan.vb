@@ -14,8 +14,8 @@ Public Class EnviaTrMagellan
         fr = f
     End Sub
     Public Sub EnviaTr()
-        ' The worker opens the port itself, so an already open port means another transfer is
-        ' using it. Refusing here keeps two workers from sharing AxMSComm3.
+        ' An open port means another transfer is using it. Refusing here keeps two workers from
+        ' sharing AxMSComm3.
         If fr.AxMSComm3.PortOpen Then
             MsgBox("Puerto no disponible en estos momentos. ", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, Application.ProductName)
             Exit Sub
@@ -35,6 +35,9 @@ Public Class EnviaTrMagellan
         ' The worker spends most of its time polling the port and sleeping, so it runs at the
         ' lowest priority.
         ThreadRt.Priority = System.Threading.ThreadPriority.Lowest
+        ' The port is opened here, before the worker starts, so a second call sees it as busy.
+        fr.AxMSComm3.CommPort = ConfTotalSingleton.GetInstance.puerto
+        fr.AxMSComm3.PortOpen = True
         ThreadRt.Start()
 
     End Sub
@@ -46,12 +49,10 @@ Public Class EnviaTrMagellan
         Dim estado As String
         Dim terminado As Boolean
         Dim timer As Integer = 0
-        fr.AxMSComm3.CommPort = CType(cnf.puerto, Short)
         ' This builds the MSComm settings string, for example 4800 gives "4800,n,8,1" (no parity,
         ' 8 data bits, 1 stop bit).
         estado = CStr(cnf.Velocidad) & ",n,8,1"
         fr.AxMSComm3.Settings = estado
-        fr.AxMSComm3.PortOpen = True
         fr.AxMSComm3.RTSEnable = True
         fr.AxMSComm3.DTREnable = True
         ' With InputLen 0, each read of Input returns everything buffered so far, not a fixed
@@ -213,12 +214,14 @@ Public Class EnviaTrMagellan
                 fr.AxMSComm3.Output = postrack
             End If
             fr.AxMSComm3.Output = str
+            salida = ""
             fr.StatusBarPanel1.Text = "Envío de punto de track con latitud :" + CStr(trackrecibido.Latitud) + " y longitud: " + CStr(trackrecibido.Longitud)
             terminado = False
             Dim auxi As Integer = 0
             While terminado = False
-                ' Replies build up in salida and are split on line feeds. A point counts as
-                ' delivered once a line starts with "$PMGNCSM," followed by that point's checksum.
+                ' Replies since this point was sent build up in salida and are split on line feeds.
+                ' A point counts as delivered once a line starts with "$PMGNCSM," followed by that
+                ' point's checksum.
                 salida = salida + fr.AxMSComm3.Input
                 Application.DoEvents()
                 System.Threading.Thread.Sleep(70)
@@ -252,7 +255,8 @@ Public Class EnviaTrMagellan
         fr.AxMSComm3.Output = "$PMGNCMD,END*3D" + Chr(13) + Chr(10)
         terminado = False
         timer = 0
-        ' This wait has no poll counter, so it ends only when that acknowledgement arrives.
+        salida = ""
+        ' This wait gives up after 11 polls, like the wait for each point.
         While terminado = False
             salida = salida + fr.AxMSComm3.Input
             Application.DoEvents()
@@ -268,6 +272,12 @@ Public Class EnviaTrMagellan
                     End If
                 End If
             Next
+            timer = timer + 1
+            If terminado = False And timer > 10 Then
+                fr.AxMSComm3.PortOpen = False
+                MsgBox("Error en el envio de información a su receptor GPS, compruebe los parámetros de conexión", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, Application.ProductName)
+                Exit Sub
+            End If
         End While
         fr.StatusBarPanel1.Text = "Envío terminado de los puntos de track"
 
