@@ -22,9 +22,7 @@ Public Class DescWpMagellan
             Exit Sub
         End If
         ' The port is opened here, before the worker starts, so a second call sees it as busy.
-        Dim confSing As ConfTotalSingleton = ConfTotalSingleton.GetInstance
-        fr.AxMSComm3.CommPort = confSing.puerto
-        fr.AxMSComm3.Settings = CStr(confSing.Velocidad) & ",n,8,1"
+        fr.AxMSComm3.CommPort = ConfTotalSingleton.GetInstance.puerto
         fr.AxMSComm3.PortOpen = True
         'Instanciamo el thread y lo configuramos
         Dim thr As New Threading.Thread(AddressOf Me.DescargWp)

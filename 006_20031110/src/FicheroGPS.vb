@@ -883,7 +883,6 @@ Public Class FicheroGPS
 
             End While
             st.Close()
-            fich.Close()
             Return rutaima
         Finally
             fich.Close()

@@ -116,7 +116,6 @@ Public Class MapasIndice
                 End Try
             End If
         Next
-        Me.MapaIndice1.Mapas.Clear()
         Dim p As PuntosCuadrado
         For Each ci As CarpetasIndices In mapas
             p = New PuntosCuadrado
@@ -384,7 +383,6 @@ Public Class MapasIndice
         petitas.map_indice = fixero
 
         Me.MapaIndice1.Refresh()
-        im.Close()
     End Sub
 
     Private Sub MapaIndice1_MouseDown1(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MapaIndice1.MouseDown
