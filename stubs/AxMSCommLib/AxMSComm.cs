@@ -39,7 +39,14 @@ namespace AxMSCommLib
         public ContainerControl ContainingControl { get; set; }
         public AxHost.State OcxState { get; set; }
         public short CommPort { get; set; } = 1;
-        public string Settings { get; set; } = "9600,n,8,1";
+        string settings = "9600,n,8,1";
+
+        // As with MSComm, a change while the port is open applies at once.
+        public string Settings
+        {
+            get { return settings; }
+            set { settings = value; if (serie != null) Configura(serie); }
+        }
         public short InputLen { get; set; }
 
         public bool RTSEnable
@@ -94,12 +101,10 @@ namespace AxMSCommLib
         {
             string ruta = Environment.GetEnvironmentVariable("AXMSCOMM_PORT" + CommPort)
                 ?? (Path.DirectorySeparatorChar == '\\' ? "COM" + CommPort : "/dev/ttyS" + (CommPort - 1));
-            string[] s = Settings.Split(',');
             recibido.Length = 0;
             try
             {
-                serie = new SerialPort(ruta, int.Parse(s[0]), (Parity)"noems".IndexOf(char.ToLowerInvariant(s[1][0])),
-                    int.Parse(s[2]), s[3] == "2" ? StopBits.Two : s[3] == "1" ? StopBits.One : StopBits.OnePointFive);
+                serie = Configura(new SerialPort(ruta));
                 serie.Encoding = Ansi;
                 serie.RtsEnable = rts;
                 serie.DtrEnable = dtr;
@@ -114,6 +119,16 @@ namespace AxMSCommLib
             }
             abierto = true;
             if (lector != null) lector.Start();
+        }
+
+        SerialPort Configura(SerialPort puerto)
+        {
+            string[] s = Settings.Split(',');
+            puerto.BaudRate = int.Parse(s[0]);
+            puerto.Parity = (Parity)"noems".IndexOf(char.ToLowerInvariant(s[1][0]));
+            puerto.DataBits = int.Parse(s[2]);
+            puerto.StopBits = s[3] == "2" ? StopBits.Two : s[3] == "1" ? StopBits.One : StopBits.OnePointFive;
+            return puerto;
         }
 
         void Cerrar()
