@@ -137,7 +137,8 @@ class Garmin:
         d = self.datos
         if cod == 0xF9:  # ACK of Product_Data: the Protocol_Array alone
             protos = [(b"P", 0), (b"L", 1), (b"A", 10), (b"A", 100), (b"D", 108), (b"A", 200),
-                      (b"D", 202), (b"D", 108), (b"D", 210), (b"A", 301), (b"D", 310), (b"D", 301)]
+                      (b"D", 202), (b"D", 108), (b"D", 210), (b"A", 301), (b"D", 310), (b"D", 301),
+                      (b"A", 400), (b"D", 400)]
             self.manda(self.paquete(0xFD, b"".join(t + struct.pack("<H", n) for t, n in protos)))
         elif cod == 0xFB:  # ACK of Protocol_Array: nothing
             pass

@@ -100,9 +100,9 @@ Public Class DescRtGarmin
             wp = RTras.Split(CChar(ParamC))
             If wp.Length > 2 Then
 
-                For i = 0 To RTras.Length - 1
+                For i = 0 To RTras.Length - 3
                     If Asc(RTras.Chars(i)) = 68 Then
-                        p = Asc(RTras.Chars(i + 2)) + Asc(RTras.Chars(i + 1))
+                        p = Asc(RTras.Chars(i + 2)) * 256 + Asc(RTras.Chars(i + 1))
                         If p > 99 And p < 160 Then
                             TipoWp = p
                         End If

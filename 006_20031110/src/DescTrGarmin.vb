@@ -96,7 +96,7 @@ Public Class DescTrGarmin
             Dim arrF() As String = strbF.Split(CChar(c1))
 
             If arrF.Length > 2 Then
-                For i = 0 To strbF.Length - 1
+                For i = 0 To strbF.Length - 3
 
                     If Asc(strbF.Chars(i)) = 68 Then
 

@@ -99,9 +99,9 @@ Public Class DescWpGarmin
             ' QUITA LO PARÁSITO, sólo se lee lo útil
             tramas = (salida).Split(waypoint)
             If UBound(tramas) > 1 Then
-                For k = 0 To salida.Length - 1
+                For k = 0 To salida.Length - 3
                     If Asc(salida.Chars(k)) = 68 Then
-                        Posicio = Asc(salida.Chars(k + 2)) + Asc(salida.Chars(k + 1))
+                        Posicio = Asc(salida.Chars(k + 2)) * 256 + Asc(salida.Chars(k + 1))
                         If Posicio > 99 And Posicio < 160 Then
                             Me.TipoWp = Posicio
                         End If

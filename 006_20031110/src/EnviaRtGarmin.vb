@@ -77,10 +77,10 @@ Public Class EnviaRtGarmin
                 Dim t1, t2 As Integer
                 t1 = 0
                 Dim t7 As Integer = 0
-                For t1 = t7 To Tit.Length - 1
+                For t1 = t7 To Tit.Length - 3
                     Select Case Asc(Tit(t1))
                         Case 68
-                            t2 = Asc(Tit(t1 + 2)) + Asc(Tit(t1 + 1))
+                            t2 = Asc(Tit(t1 + 2)) * 256 + Asc(Tit(t1 + 1))
                             If t2 > 99 And t2 < 160 Then
                                 TipoWp = t2
                             End If

@@ -113,10 +113,10 @@ Public Class EnviaTrGarmin
             If inp.Length > 2 Then
                 Dim j As Integer
                 Dim k As Integer
-                For j = 0 To (letra.Length - 1)
+                For j = 0 To (letra.Length - 3)
                     If Asc(letra.Chars(j)) = 68 Then
 
-                        k = (Asc(letra.Chars(j + 2))) + Asc(letra.Chars(j + 1))
+                        k = (Asc(letra.Chars(j + 2))) * 256 + Asc(letra.Chars(j + 1))
 
                         If k > 299 And k < 305 Then
                             TipoTrackA = k

@@ -79,9 +79,9 @@ Public Class EnviaWpGarmin
             datos = nmea.Split(str)
             If datos.Length > 2 Then
                 i = 0
-                For j = 0 To nmea.Length - 1
+                For j = 0 To nmea.Length - 3
                     If Asc(nmea(j)) = 68 Then
-                        Dim prom As Integer = Asc(nmea(j + 2)) + Asc(nmea(j + 1))
+                        Dim prom As Integer = Asc(nmea(j + 2)) * 256 + Asc(nmea(j + 1))
                         If prom > 99 And prom < 160 Then
                             TipoWp = prom
                         End If
