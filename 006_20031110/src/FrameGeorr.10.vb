@@ -352,12 +352,17 @@ Partial Public Class FrameGeorr
         ' them.
         CambiaGRMINTODO()
         ' Uses And, not AndAlso, so both radio buttons are always read. The result only depends on
-        ' both being checked.
-        If (RBLatLon.Checked = True And RBMeteUTM.Checked = True) Then
-            CambideUTM()
-        ElseIf (RBUTM.Checked = True And RBMeteLatLon.Checked = True) Then
-            CambiadeLATLON()
-        End If
+        ' both being checked. A number that does not parse gives the message guardatodo gives.
+        Try
+            If (RBLatLon.Checked = True And RBMeteUTM.Checked = True) Then
+                CambideUTM()
+            ElseIf (RBUTM.Checked = True And RBMeteLatLon.Checked = True) Then
+                CambiadeLATLON()
+            End If
+        Catch ex As FormatException
+            MsgBox("Error en la escritura de algún número, por favor compruebe todos los puntos ", MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, Application.ProductName)
+            Exit Sub
+        End Try
         guardatodo()
     End Sub
     ''' <summary>
@@ -396,8 +401,8 @@ Partial Public Class FrameGeorr
             End If
             u.Datum = lista.Lista(Me.Combo_Datum.SelectedIndex)
             ' Double.Parse and Integer.Parse throw on empty or malformed text. The exception
-            ' leaves earlier points already overwritten, and guardatodo in BtGuardar_Click is not
-            ' reached.
+            ' leaves earlier points already converted, and BtGuardar_Click gives its message
+            ' instead of calling guardatodo.
             u.x = Double.Parse(TBUTMX1.Text)
             u.y = Double.Parse(TBUTMY1.Text)
             u.zona = Integer.Parse(TBZona1.Text)
