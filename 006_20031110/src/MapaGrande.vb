@@ -736,6 +736,9 @@ Public Class MapaGrande
             ElseIf mueveizda = 2 Then
                 srcx = srcx - loquemuevex
             End If
+            ' The paint shows the step and clears the direction flags, so a move along one axis
+            ' does not repeat the last step along the other.
+            Me.Refresh()
         ElseIf iMouseDownRow And TipoMovimiento = 4 Then
             anxo = e.X - ptoxanterior
             alto = e.Y - ptoyanterior
