@@ -142,6 +142,11 @@ Public Class ftp
         EnviarByte = System.Text.Encoding.ASCII.GetBytes(comand.ToCharArray())
         NetStrm.Write(EnviarByte, 0, EnviarByte.Length)
         resp = s.ReadLine()
+        ' A refused STOR gets no second reply.
+        If Not (resp Like "1*") Then
+            tcpd.Close()
+            Throw (New Exception("El servidor no ha aceptado el archivo: " + resp))
+        End If
 
         Dim fs As New FileStream(origen, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
         Dim aByte As Byte = CType(fs.ReadByte(), Byte)
@@ -189,6 +194,11 @@ Public Class ftp
         EnviarByte = System.Text.Encoding.ASCII.GetBytes(comand.ToCharArray())
         NetStrm.Write(EnviarByte, 0, EnviarByte.Length)
         resp = s.ReadLine()
+        ' A refused STOR gets no second reply, and the local file must stay.
+        If Not (resp Like "1*") Then
+            tcpd.Close()
+            Throw (New Exception("El servidor no ha aceptado el archivo: " + resp))
+        End If
 
         Dim fs As New FileStream(origen, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
         Dim lector As New StreamReader(fs)
@@ -200,9 +210,9 @@ Public Class ftp
         lector.Close()
         fs.Close()
 
-        File.Delete(origen)
-
         resp = s.ReadLine()
+        ' Only a stored file (226 or 250) is deleted here.
+        If resp Like "2*" Then File.Delete(origen)
 
         tcpd.Close()
     End Sub

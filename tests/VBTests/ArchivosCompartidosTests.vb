@@ -123,4 +123,23 @@ Public Class ArchivosCompartidosTests
             File.WriteAllText(store, original)
         End Try
     End Sub
+
+    ' A STOR the server refuses (a folder of that name there; a folder that is not there) is an
+    ' error, in subir and in subir_y_borrar, and the local file stays.
+    <Fact>
+    Public Sub UnEnvioRechazadoEsUnErrorYElArchivoSeQueda()
+        Dim archivo As String = Path.Combine(Path.GetTempPath(), "Rechazado" & Guid.NewGuid().ToString("N") & ".wyp")
+        File.WriteAllText(archivo, "<raiz/>")
+        Directory.CreateDirectory(Path.Combine(servidores.Dir, "ftp", Path.GetFileName(archivo)))
+        Dim envios As New List(Of Action(Of ftp)) From {Sub(c) c.subir(archivo, Path.GetFileName(archivo)), Sub(c) c.subir_y_borrar(archivo, "noexiste/" & Path.GetFileName(archivo))}
+        For Each envio As Action(Of ftp) In envios
+            Dim conexion As New ftp()
+            GetType(SubeFTP).GetMethod("AbreFTP", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {conexion, New _20031110.ServicioFTP.Service1()})
+            Dim t As Threading.Tasks.Task = Threading.Tasks.Task.Run(Sub() envio(conexion))
+            Assert.Throws(Of AggregateException)(Function() t.Wait(10000))
+            Assert.StartsWith("El servidor no ha aceptado el archivo: 550", t.Exception.InnerException.Message)
+            conexion.close()
+            Assert.True(File.Exists(archivo))
+        Next
+    End Sub
 End Class
