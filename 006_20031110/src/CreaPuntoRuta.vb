@@ -660,7 +660,8 @@ Public Class CreaPuntoRuta
     ''' <summary>
     ''' Copies the chosen waypoint's position. In GM and GMS modes it switches to RBG first, so
     ''' the current minutes and seconds are folded in and zeroed. It then writes the decimal
-    ''' degrees and switches back, so that mode's handler splits them.
+    ''' degrees and switches back, so that mode's handler splits them; in UTM mode it also
+    ''' writes the UTM boxes.
     ''' </summary>
     Private Sub ComboWp_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboWp.SelectedIndexChanged
         Dim waypoint As Waypoint = CType(Me.ListaWp.Item(Me.ComboWp.SelectedIndex), Waypoint)
@@ -701,6 +702,18 @@ Public Class CreaPuntoRuta
             Me.TBLatGr.Text = CType(latitud, String)
             Me.TBLonGr.Text = CType(longitud, String)
             Me.RBUTM.Checked = True
+            ' UTM mode derives nothing from the degree boxes, and Aceptar reads the UTM ones.
+            Dim geo As New vitacora.geografica(waypoint.Latitud, waypoint.Longitud, 0)
+            geo.Datum = New vitacora.Lista_datum().Lista(Me.CBDatum.SelectedIndex)
+            Dim u As vitacora.utm = geo.dame_utm()
+            Me.TBUTMX.Text = CType(u.x, String)
+            Me.TBUTMY.Text = CType(u.y, String)
+            Me.TBUTMZona.Text = CType(u.zona, String)
+            If u.norte Then
+                Me.CBNSUTM.SelectedIndex = 0
+            Else
+                Me.CBNSUTM.SelectedIndex = 1
+            End If
         End If
 
         Me.TBNombre.Text = waypoint.Nombre
