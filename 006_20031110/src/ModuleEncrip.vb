@@ -201,7 +201,8 @@ Module ModuleEncrip
         Using fsread As New FileStream(sInputFilename, FileMode.Open, FileAccess.Read)
 
             'Create a file stream To create the encrypted file based on the file stream that will read the file.
-            Dim sOutPutFileName As String
+            ' It is named after the input, and the function returns its name.
+            Dim sOutPutFileName As String = sInputFilename & ".des"
 
             Dim sOutPutStream As New FileStream(sOutPutFileName, FileMode.Create, FileAccess.Write)
 
