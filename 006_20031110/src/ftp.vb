@@ -201,9 +201,9 @@ Public Class ftp
         End If
 
         Dim fs As New FileStream(origen, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-        Dim lector As New StreamReader(fs)
-        Dim contenido As String = lector.ReadToEnd
-        Dim bytesDeContenido As Byte() = System.Text.Encoding.Default.GetBytes(contenido.ToCharArray())
+        ' The file goes as its bytes, as subir sends it.
+        Dim lector As New BinaryReader(fs)
+        Dim bytesDeContenido As Byte() = lector.ReadBytes(CInt(fs.Length))
         netw.Write(bytesDeContenido, 0, bytesDeContenido.Length)
 
         netw.Close()

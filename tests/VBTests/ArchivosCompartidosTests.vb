@@ -142,4 +142,18 @@ Public Class ArchivosCompartidosTests
             Assert.True(File.Exists(archivo))
         Next
     End Sub
+
+    ' subir_y_borrar sends the file's bytes as they are (not text that UTF-8 reads), then deletes it.
+    <Fact>
+    Public Sub UnEnvioYBorradoLlegaIgualYBorraElArchivo()
+        Dim archivo As String = Path.Combine(Path.GetTempPath(), "Binario" & Guid.NewGuid().ToString("N") & ".gps")
+        Dim bytes As Byte() = Enumerable.Range(0, 256).Select(Function(b) CByte(b)).ToArray()
+        File.WriteAllBytes(archivo, bytes)
+        Dim conexion As New ftp()
+        GetType(SubeFTP).GetMethod("AbreFTP", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {conexion, New _20031110.ServicioFTP.Service1()})
+        conexion.subir_y_borrar(archivo, Path.GetFileName(archivo))
+        conexion.close()
+        Assert.Equal(bytes, File.ReadAllBytes(Path.Combine(servidores.Dir, "ftp", Path.GetFileName(archivo))))
+        Assert.False(File.Exists(archivo))
+    End Sub
 End Class
