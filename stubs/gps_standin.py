@@ -58,7 +58,8 @@ class Garmin:
                 bytes(8) + b"  " + b"  " + w["nombre"].encode("cp1252") + b"\0" + b"\0\0")
 
     def d301(self, p, nuevo):
-        return struct.pack("<iiIffB", self.semi(p["lat"]), self.semi(p["lon"]), 0,
+        # time: seconds since 1989-12-31 00:00 UTC
+        return struct.pack("<iiIffB", self.semi(p["lat"]), self.semi(p["lon"]), p.get("hora", 0),
                            float(p["alt"]), 0.0, 1 if nuevo else 0)
 
     # --- reading the program's messages ---

@@ -304,7 +304,13 @@ Public Class DescTrGarmin
                         fr.AxMSComm3.Output = "" & Chr(&H95) & Chr(16) & Chr(3)
                         strbF = ""
                     Catch ex As IndexOutOfRangeException
-                        trataTr(arrF(1))
+                        Try
+                            trataTr(arrF(1))
+                        Catch corto As IndexOutOfRangeException
+                            ' A packet still arriving waits for its end; one that has ended
+                            ' short is skipped.
+                            If Not strbF.EndsWith(Chr(16) & Chr(3)) Then Continue While
+                        End Try
                         fr.AxMSComm3.Output = "" & Chr(&H95) & Chr(16) & Chr(3)
                         strbF = ""
                     End Try
@@ -378,6 +384,10 @@ Public Class DescTrGarmin
             suma += 1
         End If
         Dim longitud As Double = CuentasGarmin.SacaLongitud(suma2)
+        ' The time (bytes 10 to 13) is not read, but an escaped 0x10 in it moves the altitude too.
+        For t As Integer = 10 To 13
+            If Asc(frase.Chars(t + suma)) = &H10 Then suma += 1
+        Next
 
         'altura
         Dim sbit(4) As Integer

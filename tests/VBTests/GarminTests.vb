@@ -45,6 +45,7 @@ Public Class GarminTests
         Espera(Function() c.lostr.Cast(Of LosTracks)().Any(Function(t) t.Nombre = "PASEO" AndAlso t.ListaTrack.Count = 3))
         Dim tr As LosTracks = c.lostr.Cast(Of LosTracks)().Last(Function(t) t.Nombre = "PASEO")
         Assert.Equal(-3.69, CType(tr.ListaTrack(2), Track).Longitud, 3)
+        ' Its time holds a 0x10 byte, sent doubled.
         Assert.Equal(661.0, CType(tr.ListaTrack(2), Track).Altura, 0)
         Assert.Empty(mensajes)
     End Sub
