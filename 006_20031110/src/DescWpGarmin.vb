@@ -166,7 +166,8 @@ Public Class DescWpGarmin
             ' QUITA LO PARÁSITO, sólo se lee lo útil
             tramas = salida.Split(Chr(3))
             If UBound(tramas) > 0 Then
-                If Asc(tramas(UBound(tramas) - 1).Chars(tramas(UBound(tramas) - 1).Length - 1)) = 16 Then
+                ' An empty piece (two 0x03 bytes in a row) does not end in DLE either.
+                If tramas(UBound(tramas) - 1).EndsWith(Chr(16)) Then
                     For x = 0 To UBound(tramas) - 1
                         If x > 0 Then
                             waypoints = waypoints & Chr(3) & tramas(x)
@@ -225,7 +226,8 @@ Public Class DescWpGarmin
             ' QUITA LO PARÁSITO, sólo se lee lo útil
             tramas = salida.Split(Chr(3))
             If UBound(tramas) > 0 Then
-                If Asc(tramas(UBound(tramas) - 1).Chars(tramas(UBound(tramas) - 1).Length - 1)) = 16 Then
+                ' An empty piece (two 0x03 bytes in a row) does not end in DLE either.
+                If tramas(UBound(tramas) - 1).EndsWith(Chr(16)) Then
                     waypoint = String.Empty
                     For x = 0 To UBound(tramas) - 1
                         waypoint = tramas(x) & Chr(3) & waypoint
