@@ -768,11 +768,17 @@ Partial Public Class Form1
         If confs.Tam_mapx > 2000 Or confs.Tam_mapx < 32 Then
             MsgBox("Debe cambiar el tamaño de la petición de mapa ")
             ventEmerg.Close()
+            Me.MapaGrande.Mostrar_Wpts = MLayer1b
+            Me.MapaGrande.Mostrar_Rts = MLayer2b
+            Me.MapaGrande.Mostrar_Trks = MLayer3b
             Return
         End If
         If confs.Tam_mapy > 2000 Or confs.Tam_mapy < 32 Then
             MsgBox("Debe cambiar el tamaño de la petición de mapa ")
             ventEmerg.Close()
+            Me.MapaGrande.Mostrar_Wpts = MLayer1b
+            Me.MapaGrande.Mostrar_Rts = MLayer2b
+            Me.MapaGrande.Mostrar_Trks = MLayer3b
             Return
         End If
         Dim pasasegundoprin As Boolean

@@ -97,6 +97,30 @@ Public Class MapasInternetTests
                    End Sub)
     End Sub
 
+    ' J41 for a marked part of the map (Form1.pideMapa): a size outside 32 to 2000 pixels is refused
+    ' before the request, and the hidden layers show again.
+    <Fact>
+    Public Sub UnTamanoFueraDeLimitesSeRehusaYLasCapasVuelven()
+        ArranqueTests.DetrasDelSplash()
+        Dim conf As ConfTotalSingleton = ConfTotalSingleton.GetInstance()
+        Dim x As Integer = conf.Tam_mapx
+        Dim f As New Form1
+        f.FixGPS.proyc = "Lat/Lon"
+        Dim mapa As MapaGrande = CType(f.Controls.Find("MapaGrande", True)(0), MapaGrande)
+        mapa.Mostrar_Wpts = True : mapa.Mostrar_Rts = True : mapa.Mostrar_Trks = True
+        conf.Tam_mapx = 10
+        Try
+            Using c As New MapasTests.Contestador()
+                f.pideMapa(0, 0, 100, 100)
+                Assert.Equal({"Debe cambiar el tamaño de la petición de mapa "}, c.Mensajes.ToArray())
+            End Using
+        Finally
+            conf.Tam_mapx = x
+        End Try
+        Assert.True(mapa.Mostrar_Wpts AndAlso mapa.Mostrar_Rts AndAlso mapa.Mostrar_Trks)
+        f.Dispose()
+    End Sub
+
     <Fact>
     Public Sub ElLocalizadorEncuentraUnLugarYGuardaSuMapaCalibrado()
         ArranqueTests.DetrasDelSplash()
