@@ -531,7 +531,7 @@ Public Class CreaPtoRutaPulsando
         End If
         ' For other formats the code checks RBG first, which zeroes minutes and seconds, and then
         ' writes the decimal degrees. It then checks the original format again so that format's
-        ' handler takes over the values.
+        ' handler takes over the values; in UTM it also writes the UTM boxes.
         If RBG.Checked Then
 
             TBLatGr.Text = lat
@@ -553,6 +553,18 @@ Public Class CreaPtoRutaPulsando
             TBLatGr.Text = lat
             TBLonGr.Text = lon
             RBUTM.Checked = True
+            ' UTM mode derives nothing from the degree boxes, and Aceptar reads the UTM ones.
+            Dim geo As New vitacora.geografica(wp.Latitud, wp.Longitud, 0)
+            geo.Datum = New vitacora.Lista_datum().Lista(Me.CBDatum.SelectedIndex)
+            Dim u As vitacora.utm = geo.dame_utm()
+            TBUTMX.Text = u.x
+            TBUTMY.Text = u.y
+            TBUTMZona.Text = u.zona
+            If u.norte Then
+                CBNSUTM.SelectedIndex = 0
+            Else
+                CBNSUTM.SelectedIndex = 1
+            End If
 
         End If
         Me.TBNombre.Text = wp.Nombre
