@@ -382,7 +382,8 @@ Public Class CreaPtoRutaPulsando
 
         ' The text must match r2 before CDate reads it in the current culture.
         m2 = Me.r2.Match(Me.TBFecha.Text)
-        If Not m2.Success Then
+        ' The pattern also matches an empty box, which is no date.
+        If Not m2.Success OrElse Me.TBFecha.Text = "" Then
             MsgBox("Por favor verifique la fecha correctamente dia-mes-año Hora:Minutos:Segundos")
             Exit Sub
         Else

@@ -482,7 +482,8 @@ Public Class CreaPuntoRuta
         ' Checked with r2 first, so a bad date gives a message instead of an exception from
         ' CType, which then reads the text with the current culture.
         Dim dam As Match = r2.Match(TBFecha.Text)
-        If (Not dam.Success) Then
+        ' The pattern also matches an empty box, which is no date.
+        If (Not dam.Success) OrElse TBFecha.Text = "" Then
             MsgBox("Por favor verifique la fecha correctamente dia-mes-año Hora:Minutos:Segundos")
             Exit Sub
         Else

@@ -495,7 +495,8 @@ Public Class CreaWp
         Dim dateo As New vitacora.Lista_datum
         'queremos que que compruebe que la fecha sea correcta:dia-mes-año. hora:minutos:segundos
         Dim m2 As System.Text.RegularExpressions.Match = r2.Match(TBFecha.Text)
-        If Not m2.Success Then
+        ' The pattern also matches an empty box, which is no date.
+        If Not m2.Success OrElse TBFecha.Text = "" Then
             MsgBox("Por favor verifique la fecha correctamente dia-mes-año Hora:Minutos:Segundos")
             Exit Sub
         End If

@@ -386,7 +386,8 @@ Partial Public Class CreaWpDeMano
         ' Note that fecha below is converted with the current culture and throws if that culture
         ' cannot read the text.
         m2 = r2.Match(Me.TBFecha.Text)
-        If Not m2.Success Then
+        ' The pattern also matches an empty box, which is no date.
+        If Not m2.Success OrElse Me.TBFecha.Text = "" Then
             MsgBox("Por favor verifique la fecha correctamente " + "dia-mes-año " + "Hora:Minutos:Segundos")
             Exit Sub
         End If
