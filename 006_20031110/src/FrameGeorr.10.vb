@@ -352,18 +352,19 @@ Partial Public Class FrameGeorr
         ' them.
         CambiaGRMINTODO()
         ' Uses And, not AndAlso, so both radio buttons are always read. The result only depends on
-        ' both being checked. A number that does not parse gives the message guardatodo gives.
+        ' both being checked. A number that does not parse, here or in guardatodo, gives the
+        ' message guardatodo gives for its range checks.
         Try
             If (RBLatLon.Checked = True And RBMeteUTM.Checked = True) Then
                 CambideUTM()
             ElseIf (RBUTM.Checked = True And RBMeteLatLon.Checked = True) Then
                 CambiadeLATLON()
             End If
+            guardatodo()
         Catch ex As FormatException
             MsgBox("Error en la escritura de algún número, por favor compruebe todos los puntos ", MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, Application.ProductName)
             Exit Sub
         End Try
-        guardatodo()
     End Sub
     ''' <summary>
     ''' Converts the UTM entries of points 1 to 6 into degrees, minutes and hemisphere. It uses the

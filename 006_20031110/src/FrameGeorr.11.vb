@@ -38,7 +38,7 @@ Partial Public Class FrameGeorr
             Exit Sub
         End If
         ' These parses run outside any Try, so a non-numeric pixel entry raises FormatException
-        ' out of this method.
+        ' out of this method, and BtGuardar_Click gives the number message.
         Dim punto_x1 As Integer = Integer.Parse(TBX1.Text)
         Dim punto_y1 As Integer = Integer.Parse(TBY1.Text)
         Dim punto_x2 As Integer = Integer.Parse(TBX2.Text)

@@ -318,27 +318,36 @@ Public Class MapasTests
         Assert.Equal(-0.5, u.lon1_ozi, 1)
         Assert.Equal(40, u.lat3_ozi, 1)
         Assert.Equal(0.5, u.lon3_ozi, 1)
-        ' Two points typed in UTM, the zone prompt cancelled: the number message, nothing saved.
-        Dim fg As New FrameGeorr(Path.Combine(dir, "utm.png"))
-        fg.Show()
-        Ctl(fg, "RadioButton2").Checked = True
-        Ctl(fg, "RBLatLon").Checked = True
-        Using c As New Contestador()
-            c.Otra = Sub(o) o.DialogResult = DialogResult.Cancel
-            Ctl(fg, "RBMeteUTM").Checked = True
-        End Using
-        For i As Integer = 1 To 2
-            Ctl(fg, "TBX" & i).Text = i * 100
-            Ctl(fg, "TBY" & i).Text = i * 100
-            Ctl(fg, "TBUTMX" & i).Text = 240000 + i * 1000
-            Ctl(fg, "TBUTMY" & i).Text = 4500000
+        ' Two points typed in UTM with the zone prompt cancelled, then two in degrees and minutes
+        ' with the first one's degrees left empty: the number message, nothing saved.
+        For Each enUTM As Boolean In {True, False}
+            Dim fg As New FrameGeorr(Path.Combine(dir, "utm.png"))
+            fg.Show()
+            Ctl(fg, "RadioButton2").Checked = True
+            Ctl(fg, "RBLatLon").Checked = True
+            Using c As New Contestador()
+                c.Otra = Sub(o) o.DialogResult = DialogResult.Cancel
+                Ctl(fg, If(enUTM, "RBMeteUTM", "RBMeteLatLon")).Checked = True
+            End Using
+            For i As Integer = 1 To 2
+                Ctl(fg, "TBX" & i).Text = i * 100
+                Ctl(fg, "TBY" & i).Text = i * 100
+                If enUTM Then
+                    Ctl(fg, "TBUTMX" & i).Text = 240000 + i * 1000
+                    Ctl(fg, "TBUTMY" & i).Text = 4500000
+                Else
+                    For Each caja As String In {"TBLatGr", "TBLatMin", "TBLonGr", "TBLonMin"}
+                        Ctl(fg, caja & i).Text = If(caja = "TBLatGr" And i = 1, "", "10")
+                    Next
+                End If
+            Next
+            Using c As New Contestador(Path.Combine(dir, "sinzona.gps"))
+                Llama(fg, "BtGuardar_Click", Nothing, EventArgs.Empty)
+                Assert.Equal({"Error en la escritura de algún número, por favor compruebe todos los puntos "}, c.Mensajes)
+            End Using
+            Assert.False(File.Exists(Path.Combine(dir, "sinzona.gps")))
+            fg.Dispose()
         Next
-        Using c As New Contestador(Path.Combine(dir, "sinzona.gps"))
-            Llama(fg, "BtGuardar_Click", Nothing, EventArgs.Empty)
-            Assert.Equal({"Error en la escritura de algún número, por favor compruebe todos los puntos "}, c.Mensajes)
-        End Using
-        Assert.False(File.Exists(Path.Combine(dir, "sinzona.gps")))
-        fg.Dispose()
     End Sub
 
     <Fact>
