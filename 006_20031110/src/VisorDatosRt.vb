@@ -1097,10 +1097,10 @@ Public Class VisorDatosRt
 
                         Next
                         ds.Tables.Item(j).Rows.Clear()
-                        For k = 0 To ti.Rows.Count - 1
+                        For k = 0 To ti.Rows.Count
                             ' hi.Row is compared with positions in ti, not with the original row
-                            ' numbers.
-                            If k = hi.Row Then
+                            ' numbers; a drop at or past the end of ti puts the points last.
+                            If k = Math.Min(hi.Row, ti.Rows.Count) Then
                                 For m As Integer = 0 To tp.Rows.Count - 1
                                     Dim drip As DataRow
                                     drip = ds.Tables.Item(j).NewRow
@@ -1115,6 +1115,7 @@ Public Class VisorDatosRt
 
                                 Next
                             End If
+                            If k = ti.Rows.Count Then Exit For
                             Dim drr As DataRow
                             drr = ds.Tables.Item(j).NewRow
                             drr(0) = ti.Rows(k)(0)

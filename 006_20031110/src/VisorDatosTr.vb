@@ -618,7 +618,8 @@ Public Class VisorDatosTr
                             'Borramos el track del directorio donde
                             'nos hemos dejado el directorio pasado
                             'Borramos ese track
-                            tabla.Tables.Remove(tablaseleccinda2)
+                            ' From its own folder's DataSet, which need not be the destination's.
+                            tablaseleccinda2.DataSet.Tables.Remove(tablaseleccinda2)
 
                             'Realizamos la eliminación de tracks
                             TreeView1.Nodes.Remove(TreeView1.SelectedNode)
