@@ -350,16 +350,17 @@ Partial Public Class Form1
             MapaGrande.Refresh()
             ventana.Close()
 
-            ' The new calibration is two points taken straight from the requested corners.
+            ' The new calibration is two points: the image's top-left and bottom-right corners, with
+            ' the coordinates MapaGeorre found for them.
             FixGPS.num_ptos = 2
             FixGPS.x1 = 0
             FixGPS.y1 = 0
-            FixGPS.lat1 = latmap1
-            FixGPS.lon1 = lonmap1
-            FixGPS.x2 = 0
-            FixGPS.y2 = 0
-            FixGPS.lat2 = latmap2
-            FixGPS.lon2 = lonmap2
+            FixGPS.lat1 = PideMapas.latitud1
+            FixGPS.lon1 = PideMapas.longitud1
+            FixGPS.x2 = conf_total.Tam_mapx
+            FixGPS.y2 = conf_total.Tam_mapy
+            FixGPS.lat2 = PideMapas.latitud2
+            FixGPS.lon2 = PideMapas.longitud2
             ' Points 3 to 6 are zeroed so that no values from the previous calibration remain.
             FixGPS.x3 = 0
             FixGPS.y3 = 0
