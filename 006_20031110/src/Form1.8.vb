@@ -497,8 +497,8 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Converts a picked point to pixel and UTM coordinates, appends it to PtosArea and recomputes
-    ''' the area. Only UTM and Lat/Lon maps set the point's fields. For any other proyc, the point
-    ''' is added exactly as constructed.
+    ''' the area. UTM and Lat/Lon maps work the fields out here; on any other proyc the pixel comes
+    ''' from desgeoRUTS and the UTM from the map's datum, in zonaArea.
     ''' </summary>
     Public Sub desgeoPtoArea(ByVal lat As Double, ByVal lon As Double)
         Dim PtoAreaN As PtoArea
@@ -640,6 +640,20 @@ Partial Public Class Form1
             PtoAreaN.UTMx = utm.x
             PtoAreaN.UTMy = utm.y
 
+        Else
+            Dim wpArea As New Waypoint
+            wpArea.Latitud = lat
+            wpArea.Longitud = lon
+            wpArea = desgeoRUTS(wpArea, False)
+            PtoAreaN.posx = wpArea.pixeles.X
+            PtoAreaN.posy = wpArea.pixeles.Y
+            Dim geoArea As New geografica
+            geoArea.Datum = dame_datum()
+            geoArea.latitud = lat
+            geoArea.longitud = lon
+            Dim utmArea As utm = geoArea.dame_utm(zonaArea)
+            PtoAreaN.UTMx = utmArea.x
+            PtoAreaN.UTMy = utmArea.y
         End If
 
         MsgBox("el utmx " & CStr(PtoAreaN.UTMx) & " el utmy " & CStr(PtoAreaN.UTMy))
