@@ -54,6 +54,12 @@ Public Class ftp
             Throw (New Exception("Falló la conexión: Usuario/Contraseña no autenticados"))
         End If
 
+        ' Files go as their bytes (type I): in the default ASCII type a server rewrites line ends.
+        comand = "TYPE I" + vbCr + vbLf
+        EnviarByte = System.Text.Encoding.ASCII.GetBytes(comand.ToCharArray())
+        NetStrm.Write(EnviarByte, 0, EnviarByte.Length)
+        resp = s.ReadLine()
+
         server = host
 
     End Sub
@@ -235,27 +241,25 @@ Public Class ftp
 
         'nos conectamos
         tcpd.Connect(server, p)
-        s2 = New StreamReader(tcpd.GetStream, System.Text.Encoding.GetEncoding(0))
+        Dim netw As NetworkStream = tcpd.GetStream
 
         comand = "RETR " + origen + vbCr + vbLf
         EnviarByte = System.Text.Encoding.UTF8.GetBytes(comand.ToCharArray())
         NetStrm.Write(EnviarByte, 0, EnviarByte.Length)
         resp = s.ReadLine()
-
-        resp = s2.ReadToEnd()
-
-        Dim fs As New FileStream(destino, FileMode.Create, FileAccess.Write, FileShare.Read)
-        Dim lector As New StreamWriter(fs)
-        If resp <> Nothing Then
-            lector.Write(resp)
+        ' A refused RETR sends no data and gets no second reply.
+        If Not (resp Like "1*") Then
+            tcpd.Close()
+            Throw (New Exception("El servidor no ha enviado el archivo: " + resp))
         End If
 
-        s2.Close()
+        Dim fs As New FileStream(destino, FileMode.Create, FileAccess.Write, FileShare.Read)
+        ' The file is written as the bytes that arrive, as subir sends them.
+        netw.CopyTo(fs)
+
+        netw.Close()
         tcpd.Close()
 
-        lector.Flush()
-
-        lector.Close()
         fs.Close()
 
 
@@ -282,35 +286,36 @@ Public Class ftp
 
         'nos conectamos
         tcpd.Connect(server, p)
-        s2 = New StreamReader(tcpd.GetStream, System.Text.Encoding.GetEncoding(0))
+        Dim netw As NetworkStream = tcpd.GetStream
 
         comand = "RETR " + origen + vbCr + vbLf
         EnviarByte = System.Text.Encoding.ASCII.GetBytes(comand.ToCharArray())
         NetStrm.Write(EnviarByte, 0, EnviarByte.Length)
         resp = s.ReadLine()
-
-        resp = s2.ReadToEnd()
-
-        Dim fs As New FileStream(destino, FileMode.Create, FileAccess.Write, FileShare.Read)
-        Dim lector As New StreamWriter(fs)
-        If resp <> Nothing Then
-            lector.Write(resp)
+        ' A refused RETR sends no data and gets no second reply.
+        If Not (resp Like "1*") Then
+            tcpd.Close()
+            Throw (New Exception("El servidor no ha enviado el archivo: " + resp))
         End If
 
-        s2.Close()
+        Dim fs As New FileStream(destino, FileMode.Create, FileAccess.Write, FileShare.Read)
+        ' The file is written as the bytes that arrive, as subir sends them.
+        netw.CopyTo(fs)
+
+        netw.Close()
 
 
-        lector.Flush()
-
-        lector.Close()
         fs.Close()
 
         resp = s.ReadLine()
 
-        comand = "DELE " + origen + vbCr + vbLf
-        EnviarByte = System.Text.Encoding.ASCII.GetBytes(comand.ToCharArray())
-        NetStrm.Write(EnviarByte, 0, EnviarByte.Length)
-        resp = s.ReadLine()
+        ' Only a file sent whole (226 or 250) is deleted on the server.
+        If resp Like "2*" Then
+            comand = "DELE " + origen + vbCr + vbLf
+            EnviarByte = System.Text.Encoding.ASCII.GetBytes(comand.ToCharArray())
+            NetStrm.Write(EnviarByte, 0, EnviarByte.Length)
+            resp = s.ReadLine()
+        End If
     End Sub
 
     Public Sub mover(ByVal origen As String, ByVal destino As String)

@@ -143,17 +143,28 @@ Public Class ArchivosCompartidosTests
         Next
     End Sub
 
-    ' subir_y_borrar sends the file's bytes as they are (not text that UTF-8 reads), then deletes it.
+    ' subir_y_borrar sends the file's bytes as they are (not text that UTF-8 reads), then deletes it;
+    ' bajar and bajar_y_borrar write the bytes that arrive, and the second deletes the server's copy.
+    ' A file the server does not have is an error, not a wait for data that never comes.
     <Fact>
-    Public Sub UnEnvioYBorradoLlegaIgualYBorraElArchivo()
+    Public Sub UnEnvioYUnaDescargaLleganIgualesYBorranElArchivo()
         Dim archivo As String = Path.Combine(Path.GetTempPath(), "Binario" & Guid.NewGuid().ToString("N") & ".gps")
+        Dim nombre As String = Path.GetFileName(archivo)
         Dim bytes As Byte() = Enumerable.Range(0, 256).Select(Function(b) CByte(b)).ToArray()
         File.WriteAllBytes(archivo, bytes)
         Dim conexion As New ftp()
         GetType(SubeFTP).GetMethod("AbreFTP", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {conexion, New _20031110.ServicioFTP.Service1()})
-        conexion.subir_y_borrar(archivo, Path.GetFileName(archivo))
-        conexion.close()
-        Assert.Equal(bytes, File.ReadAllBytes(Path.Combine(servidores.Dir, "ftp", Path.GetFileName(archivo))))
+        conexion.subir_y_borrar(archivo, nombre)
+        Assert.Equal(bytes, File.ReadAllBytes(Path.Combine(servidores.Dir, "ftp", nombre)))
         Assert.False(File.Exists(archivo))
+        conexion.bajar(nombre, archivo)
+        Assert.Equal(bytes, File.ReadAllBytes(archivo))
+        conexion.bajar_y_borrar(nombre, archivo & "2")
+        Assert.Equal(bytes, File.ReadAllBytes(archivo & "2"))
+        Assert.False(File.Exists(Path.Combine(servidores.Dir, "ftp", nombre)))
+        Dim t As Threading.Tasks.Task = Threading.Tasks.Task.Run(Sub() conexion.bajar(nombre, archivo))
+        Assert.Throws(Of AggregateException)(Function() t.Wait(10000))
+        Assert.StartsWith("El servidor no ha enviado el archivo: 550", t.Exception.InnerException.Message)
+        conexion.close()
     End Sub
 End Class
