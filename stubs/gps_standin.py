@@ -105,12 +105,8 @@ class Garmin:
         self.escribe(b"".join(paquetes))
 
     def paquete_recibido(self, pid, data):
-        if pid == 0xFE:  # Product request: ACK and Product_Data (no 0x10 byte in either)
-            desc = b"eTrex Zallalia Software Version 2.10\0"
-            pd = struct.pack("<hh", 130, 210) + desc
-            while 0x10 in self.paquete(0xFF, pd)[1:-2]:
-                desc = b" " + desc
-                pd = struct.pack("<hh", 130, 210) + desc
+        if pid == 0xFE:  # Product request: ACK and Product_Data (version 272 is 10 01, sent doubled)
+            pd = struct.pack("<hh", 130, 272) + b"eTrex Zallalia Software Version 2.72\0"
             self.manda(self.ack(0xFE), self.paquete(0xFF, pd))
             return
         item = None

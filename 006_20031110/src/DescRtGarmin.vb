@@ -75,7 +75,7 @@ Public Class DescRtGarmin
             Application.DoEvents()
             Thread.Sleep(70)
             wp = RTras.Split(CChar(ParamC))
-            If wp.Length = 5 Then
+            If wp.Length >= 5 Then
                 acabo = True
             End If
             elem = elem + 1

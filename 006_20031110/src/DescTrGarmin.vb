@@ -68,7 +68,7 @@ Public Class DescTrGarmin
 
             Dim arrF() As String = strbF.Split(CChar(c1))
 
-            If arrF.Length = 5 Then
+            If arrF.Length >= 5 Then
                 fin = True
             End If
             contaF += 1

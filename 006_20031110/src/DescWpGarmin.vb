@@ -70,7 +70,7 @@ Public Class DescWpGarmin
             ' QUITA LO PARÁSITO, sólo se lee lo útil
             tramas = (salida).Split(waypoint)
 
-            If UBound(tramas) = 4 Then 'Si llega PVT5 continuamos
+            If UBound(tramas) >= 4 Then 'Si llega PVT5 continuamos
                 FinOk = True
             End If
             i = i + 1

@@ -58,7 +58,7 @@ Public Class EnviaRtGarmin
             Application.DoEvents()
             System.Threading.Thread.Sleep(70)
             Dim aa() As String = Tit.Split(str)
-            If aa.Length = 5 Then sdff = True
+            If aa.Length >= 5 Then sdff = True
             t += 1
             If t > 10 Then MsgBox("Existen problemas entre la comunicación del GPS y su PC, compruebe que el receptor GPS está encendido y sus parámetros de conexión", MsgBoxStyle.Information, Application.ProductName) : fr.AxMSComm3.PortOpen = False : Exit Sub
         End While

@@ -84,7 +84,7 @@ Public Class EnviaTrGarmin
             Application.DoEvents()
             Threading.Thread.Sleep(70)
             inp = letra.Split(Me.str)
-            If inp.Length = 5 Then
+            If inp.Length >= 5 Then
                 reci = True
             End If
 

@@ -57,7 +57,7 @@ Public Class EnviaWpGarmin
             System.Windows.Forms.Application.DoEvents()
             Threading.Thread.Sleep(70)
             datos = nmea.Split(str)
-            If datos.Length = 5 Then
+            If datos.Length >= 5 Then
                 fin = True
             End If
             faux = faux + 1
