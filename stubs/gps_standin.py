@@ -67,10 +67,10 @@ class Garmin:
         while self.buf:
             b = self.buf
             if b[0] == DLE and len(b) > 1 and b[1] in self.PAQUETES:
-                # DLE id size data(stuffed) cs DLE ETX; the size byte is sent as it is
+                # DLE id size data cs DLE ETX; a 0x10 in size, data or cs is sent doubled
                 if len(b) < 3:
                     return
-                data, i = bytearray(), 3
+                data, i = bytearray(), 2
                 while True:
                     if i >= len(b):
                         return
@@ -84,7 +84,7 @@ class Garmin:
                     i += 1
                 pid = b[1]
                 del self.buf[:i + 2]
-                yield ("paquete", pid, bytes(data[:-1]))
+                yield ("paquete", pid, bytes(data[1:-1]))
             else:
                 j = b.find(bytes([DLE, ETX]))
                 if j < 0:

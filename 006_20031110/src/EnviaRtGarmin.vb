@@ -149,13 +149,14 @@ Public Class EnviaRtGarmin
             NumPtosR.Add(16)
             NumPtosR.Add(3)
             Dim Cdna As String = ""
+            ' A 0x10 is sent doubled from the size byte (index 2) to the checksum.
             For t1 = 0 To NumPtosR.Count - 1
                 Dim valor As Integer = NumPtosR.Item(t1)
                 If valor = 0 Then
                     Cdna = Cdna & ChrW(0)
                 Else
                     Try
-                        If valor = 16 And t1 > 2 And t1 < NumPtosR.Count - 2 Then Cdna = Cdna & Chr(valor)
+                        If valor = 16 And t1 > 1 And t1 < NumPtosR.Count - 2 Then Cdna = Cdna & Chr(valor)
                         Cdna = Cdna & Chr(valor)
                     Catch ex As Exception
                     End Try

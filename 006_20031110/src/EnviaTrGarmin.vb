@@ -239,6 +239,7 @@ Public Class EnviaTrGarmin
             Dim Cada As Integer
             recibido = ""
 
+            ' A 0x10 is sent doubled from the size byte (index 2) to the checksum.
             For b = 0 To comando.Count - 1
                 Cada = CType(comando(b), Integer)
                 If Cada = 0 Then
@@ -246,7 +247,7 @@ Public Class EnviaTrGarmin
                 Else
                     Try
 
-                        If Cada = 16 And (b > 2) And (b < (comando.Count - 2)) Then
+                        If Cada = 16 And (b > 1) And (b < (comando.Count - 2)) Then
                             recibido += Chr(Cada)
                         End If
                         recibido += Chr(Cada)

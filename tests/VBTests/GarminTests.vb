@@ -71,9 +71,13 @@ Public Class GarminTests
         Dim e As New EnviaRtGarmin(fr)
         e.Rutas.Add(New ArrayList From {Punto("SORIA", 41.764, -2.468, 1063), Punto("ALMAZAN", 41.486, -2.531, 945)})
         e.NombrsPaRutas.Add("DUERO")
+        ' Fourteen letters make the header's size byte 0x10, sent doubled.
+        e.Rutas.Add(New ArrayList From {Punto("CORIA", 39.985, -6.536, 263), Punto("PLASENCIA", 40.03, -6.09, 355)})
+        e.NombrsPaRutas.Add("SIERRA DE GATA")
         e.EnviaRtas()
-        Espera(Function() Recibido().Contains("ALMAZAN"))
+        Espera(Function() Recibido().Contains("PLASENCIA"))
         Assert.Contains("""nombre"": ""DUERO""", Recibido())
+        Assert.Contains("""nombre"": ""SIERRA DE GATA", Recibido())
         Assert.Contains("""nombre"": ""SORIA""", Recibido())
         Assert.Empty(mensajes)
     End Sub
@@ -97,7 +101,7 @@ Public Class GarminTests
                                         If TypeOf f Is VNombreTrack Then
                                             nombre.Stop()
                                             f.Invoke(New MethodInvoker(Sub()
-                                                                           f.Controls.OfType(Of TextBox)().First().Text = "RIBERA"
+                                                                           f.Controls.OfType(Of TextBox)().First().Text = "SIERRA DE GATA"
                                                                            CType(f.AcceptButton, Button).PerformClick()
                                                                        End Sub))
                                         End If
@@ -107,7 +111,8 @@ Public Class GarminTests
         e.EnviaTrk()
         Espera(Function() Recibido().Contains("""alt"": 301.0"))
         nombre.Stop()
-        Assert.Contains("""nombre"": ""RIBERA""", Recibido())
+        ' Fourteen letters make the header's size byte 0x10, sent doubled.
+        Assert.Contains("""nombre"": ""SIERRA DE GATA""", Recibido())
         Assert.Contains("""lat"": 42.11", Recibido())
         Assert.Empty(mensajes)
     End Sub
