@@ -306,7 +306,13 @@ Public Class DescRtGarmin
                         RTras = ""
                     Catch ex As IndexOutOfRangeException
 
-                        trataRt(wp(1))
+                        Try
+                            trataRt(wp(1))
+                        Catch corto As IndexOutOfRangeException
+                            ' A packet still arriving waits for its end; one that has ended
+                            ' short is skipped.
+                            If Not RTras.EndsWith(Chr(16) & Chr(3)) Then Continue While
+                        End Try
                         fr.AxMSComm3.Output = "" & Chr(&HDA) & Chr(16) & Chr(3)
                         RTras = ""
 
