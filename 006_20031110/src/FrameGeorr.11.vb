@@ -706,9 +706,10 @@ Partial Public Class FrameGeorr
             cordenada_y_dos /= det
         End If
 
-        ' A zero determinant or a zero pixel difference makes a division give Infinity. Stopping
-        ' here keeps such a transform out of the file.
-        If Double.IsInfinity(dar_en_n) Or Double.IsInfinity(dar_en_m) Or Double.IsInfinity(dar_en_b) Or Double.IsInfinity(cordenada_x_dos) Or Double.IsInfinity(cordenada_x_tres) Or Double.IsInfinity(cordenada_y_dos) Then
+        ' A zero determinant or a zero pixel difference makes a division give Infinity, or NaN
+        ' where the coordinates are equal too. Stopping here keeps such a transform out of the file.
+        If Double.IsInfinity(dar_en_n) Or Double.IsInfinity(dar_en_m) Or Double.IsInfinity(dar_en_b) Or Double.IsInfinity(cordenada_x_dos) Or Double.IsInfinity(cordenada_x_tres) Or Double.IsInfinity(cordenada_y_dos) _
+            Or Double.IsNaN(dar_en_n) Or Double.IsNaN(dar_en_m) Or Double.IsNaN(dar_en_b) Or Double.IsNaN(cordenada_x_dos) Or Double.IsNaN(cordenada_x_tres) Or Double.IsNaN(cordenada_y_dos) Then
             MsgBox("Existen puntos en el mismo eje. Escoja nuevos puntos de calibración ", MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, "Error de calibración")
             Exit Sub
         End If

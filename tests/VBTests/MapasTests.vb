@@ -348,6 +348,25 @@ Public Class MapasTests
             Assert.False(File.Exists(Path.Combine(dir, "sinzona.gps")))
             fg.Dispose()
         Next
+        ' Two points on one row at one latitude (0/0 for the latitude's scale): the axis message.
+        Dim eje As New FrameGeorr(Path.Combine(dir, "utm.png"))
+        eje.Show()
+        Ctl(eje, "RadioButton2").Checked = True
+        Ctl(eje, "RBLatLon").Checked = True
+        Ctl(eje, "RBMeteLatLon").Checked = True
+        For i As Integer = 1 To 2
+            Ctl(eje, "TBX" & i).Text = i * 100
+            Ctl(eje, "TBY" & i).Text = 100
+            For Each caja As String In {"TBLatGr", "TBLatMin", "TBLonGr", "TBLonMin"}
+                Ctl(eje, caja & i).Text = If(caja = "TBLonGr", 10 + i, 10)
+            Next
+        Next
+        Using c As New Contestador(Path.Combine(dir, "eje.gps"))
+            Llama(eje, "BtGuardar_Click", Nothing, EventArgs.Empty)
+            Assert.Equal({"Existen puntos en el mismo eje. Escoja nuevos puntos de calibración "}, c.Mensajes)
+        End Using
+        Assert.False(File.Exists(Path.Combine(dir, "eje.gps")))
+        eje.Dispose()
     End Sub
 
     <Fact>
