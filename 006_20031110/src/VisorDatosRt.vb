@@ -140,13 +140,14 @@ Public Class VisorDatosRt
                     dattab.Rows.Add(drr)
                 Next j
                 ' Table names are unique within a DataSet, so a second route with the same name in
-                ' one folder throws DuplicateNameException. That route then gets no table and no
-                ' tree node; only its source LasRutas object has "(1)" appended to its name.
+                ' one folder throws DuplicateNameException. That route then has "(1)" appended to its
+                ' name, and i is stepped back so its table and node are built under the new name.
                 Try
                     ds.Tables.Add(dattab)
                     tn_car.Nodes.Add(CType(t_car.lasRt.Item(i), LasRutas).Nombre)
                 Catch exc As DuplicateNameException
                     CType(t_car.lasRt.Item(i), LasRutas).Nombre = CType(t_car.lasRt.Item(i), LasRutas).Nombre + "(1)"
+                    i = i - 1
                 End Try
             Next i
             ' The folder name lives in DataSet.Namespace, and every lookup of a folder by tree
@@ -370,6 +371,14 @@ Public Class VisorDatosRt
                     MsgBox("Sólo se pueden copiar carpetas con puntos de track ", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, Application.ProductName)
                     Return
                     'En tnaux.parent está la carpeta
+                ElseIf Not ndtrag.Equals(tnaux.Parent) Then
+                    ' A route of the same name in the target folder is refused before anything moves.
+                    For Each hermana As TreeNode In ndtrag.Nodes
+                        If String.Compare(hermana.Text, tnaux.Text, True) = 0 Then
+                            MsgBox("No se pueden duplicar nombres", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, Application.ProductName)
+                            Return
+                        End If
+                    Next
                 End If
             Catch ex As Exception
                 MsgBox("Debe escoger una carpeta de sistema ", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, Application.ProductName)
@@ -379,6 +388,7 @@ Public Class VisorDatosRt
             If Not (ndtrag.Equals(tnaux)) Then
                 ' The node is moved by adding a clone and removing the original. The route's table
                 ' is then moved between DataSets to match, keeping its name and color.
+                Dim carpetaOrigen As String = tnaux.Parent.Text
                 ndtrag.Nodes.Add(tnaux.Clone)
                 tnaux.Remove()
                 TreeView1.ExpandAll()
@@ -394,9 +404,9 @@ Public Class VisorDatosRt
                     ds = CType(tablas.Item(i), DataSet)
                     For j = 0 To ds.Tables.Count - 1
 
-                        ' The source table is found by name in any folder. Its rows are copied to
-                        ' dtmoviendo before RemoveAt, because the table is gone afterwards.
-                        If ds.Tables(j).TableName.Equals(tnaux.Text) Then
+                        ' The source table is found by name in the route's own folder. Its rows are
+                        ' copied to dtmoviendo before RemoveAt, because the table is gone afterwards.
+                        If ds.Namespace.Equals(carpetaOrigen) AndAlso ds.Tables(j).TableName.Equals(tnaux.Text) Then
                             ' The route color travels in the table Namespace, so it is carried
                             ' over to the new table.
                             dtmoviendo.Namespace = ds.Tables(j).Namespace
