@@ -595,7 +595,7 @@ Public Class VisorDatosTr
                         'Miramos si es el nombre del track que
                         'buscamos en el que se suelta
 
-                        If tabla.Tables(j).TableName.Equals(NodoDestino.Text) Then
+                        If tabla.Tables(j).TableName.Equals(NodoDestino.Text) AndAlso NodoArrastrado.Text.Equals(tablaseleccinda2.TableName) AndAlso tabla.Tables(j) IsNot tablaseleccinda2 Then
                             'Tenemos el table Track de destino
                             tablaseleccinda2.Namespace = tabla.Tables(j).Namespace
                             'Recorremos los puntos de la fila
@@ -605,8 +605,9 @@ Public Class VisorDatosTr
                                 fila = tabla.Tables(j).NewRow()
 
                                 ' tablaseleccinda2 is the table captured by the last left click in
-                                ' TreeView1_MouseDown, not something taken from the drag data. The
-                                ' drag must have started from that same click.
+                                ' TreeView1_MouseDown, not something taken from the drag data. It is
+                                ' merged only when it is the dragged node's track (a dragged folder
+                                ' keeps a track clicked before) and not the destination itself.
                                 fila.Item(0) = tablaseleccinda2.Rows(k).Item(0)
                                 fila.Item(1) = tablaseleccinda2.Rows(k).Item(1)
                                 fila.Item(2) = tablaseleccinda2.Rows(k).Item(2)
