@@ -557,7 +557,8 @@ Public Class VisorDatosWp
             If NodeCount = 0 Then
                 Me.TreeView1.Nodes.Add(xtree)
             Else
-                If destinationNode2.Equals(xtree) = False Then
+                ' Rows dropped where there is no node stay where they were.
+                If destinationNode2 IsNot Nothing AndAlso destinationNode2.Equals(xtree) = False Then
 
                     ' The target folder is found by matching its table name to the node text. Rows
                     ' are taken from dtmoviendo, filled when the drag started in this grid.
