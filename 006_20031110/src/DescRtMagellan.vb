@@ -125,9 +125,10 @@ Public Class DescRtMagellan
             Thread.Sleep(70)
 
             ' A sentence that stops short of a field or of "*" raises
-            ' IndexOutOfRangeException, which ends this pass. Unless it was cleared, the
-            ' buffer is kept and scanned again once more input arrives. Only lines already ended
-            ' by their LF are read, so a line still arriving is not handled twice.
+            ' IndexOutOfRangeException, and a bad number InvalidCastException; either ends this
+            ' pass. Unless it was cleared, the buffer is kept and scanned again once more input
+            ' arrives. Only lines already ended by their LF are read, so a line still arriving is
+            ' not handled twice.
             Try
                 For Each themes In strInput.Substring(0, strInput.LastIndexOf(vbLf) + 1).Split(vbLf)
 
@@ -192,7 +193,6 @@ Public Class DescRtMagellan
                                     ' que no tienen retorno de carro hay que descartarlos hasta que nos dejen de llegar
 
                                 Else
-                                    contadorDeIntentos = 0
                                     waypointmagellan = New Waypoint()
                                     waypointmagellan.HyperVinculo = ""
                                     '' hay que convertir la altura en numerico ya que viene de una
@@ -232,6 +232,8 @@ Public Class DescRtMagellan
                                     msaskpositi = msaskpositi & "*" & GetChecksum(msaskpositi)
                                     strInput = ""
                                     fr.AxMSComm3.Output = msaskpositi & Chr(13) & Chr(10)
+                                    ' Only an acknowledged waypoint restarts the silence count.
+                                    contadorDeIntentos = 0
                                 End If
                             ElseIf themes.Substring(1, 7).Equals("PMGNRTE") Then
                                 ' codigo que descarga las rutas sin hacerles ni caso a los puntos de referencia
@@ -343,6 +345,8 @@ Public Class DescRtMagellan
                     End If
                 Next
             Catch ex As IndexOutOfRangeException
+            Catch ex As InvalidCastException
+                ' An empty or non-numeric number field counts toward the timeout too.
             End Try
 
             ' The counter is reset whenever a sentence is handled. At 70 ms per pass, about
