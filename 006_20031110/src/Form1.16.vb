@@ -546,8 +546,8 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Despite their names, width and height are the x and y of the opposite corner, not sizes. The
-    ''' four corners are built from the two points in the order (pos1x,pos1y), (width,height),
-    ''' (pos1x,height), (width,pos1y).
+    ''' four corners are built from the two points in the order (pos1x,pos1y), (width,pos1y),
+    ''' (width,height), (pos1x,height), going round the rectangle.
     ''' </summary>
     Public Sub Calcula_Area(ByVal pos1x As Integer, ByVal pos1y As Integer, ByVal width As Integer, ByVal height As Integer)
 
@@ -573,11 +573,11 @@ Partial Public Class Form1
         x11 = pos1x
         y12 = pos1y
         x12 = width
-        y11 = height
-        x22 = pos1x
+        y11 = pos1y
+        x22 = width
         y21 = height
-        x21 = width
-        y22 = pos1y
+        x21 = pos1x
+        y22 = height
 
 
         'el 1 por eso
@@ -730,21 +730,17 @@ Partial Public Class Form1
         Dim anterior, actual As PtoArea
 
 
-        ' Adds half the product of the x and y steps between each pair of consecutive corners.
-        ' There is no step from the last corner back to the first. The running total is made
-        ' positive after every step.
+        ' Sums the trapezoids between consecutive corners, with the last corner joined back to the
+        ' first, as Calcula_Area() does; the total is made positive at the end.
         For i = 0 To lospuntos.Count - 1
             actual = lospuntos.Item(i)
-            If i <> 0 Then
-                anterior = lospuntos.Item(i - 1)
+            anterior = lospuntos.Item((i + lospuntos.Count - 1) Mod lospuntos.Count)
 
-                area = area + (((actual.UTMx - anterior.UTMx) * (actual.UTMy - anterior.UTMy)) / 2)
-
-                If area < 0 Then
-                    area = area * -1
-                End If
-            End If
+            area = area + (((actual.UTMx - anterior.UTMx) * (actual.UTMy + anterior.UTMy)) / 2)
         Next
+        If area < 0 Then
+            area = area * -1
+        End If
         MsgBox("la area " & area)
 
     End Sub
