@@ -335,12 +335,9 @@ Public Class DataGridButtonColumn
             _pressedRow = -1
             cellBounds = New Rectangle(0, 0, 0, 0)
             If buttonPushed Then
-                ' Determine if the button area, which is on the right hand side of the
-                ' cell was pushed.
+                ' The button is drawn stretched over the whole cell, so the whole cell is its area.
                 cellBounds = dataGrid.GetCellBounds(hti.Row, hti.Column)
-                ' The button area is the rightmost _buttonFace.Width pixels of the cell, so clicks
-                ' left of it are ignored.
-                buttonPushed = e.X > cellBounds.Right - _buttonFace.Width
+                buttonPushed = cellBounds.Contains(e.X, e.Y)
             End If
 
             If buttonPushed Then
@@ -375,10 +372,9 @@ Public Class DataGridButtonColumn
             buttonPushed = (hti.Column = _columnNum And hti.Row > -1)
             cellBounds = New Rectangle(0, 0, 0, 0)
             If buttonPushed Then
-                ' Determine if the button area, which is on the right hand side of the
-                ' cell was pushed.
+                ' The button is drawn stretched over the whole cell, so the whole cell is its area.
                 cellBounds = dataGrid.GetCellBounds(hti.Row, hti.Column)
-                buttonPushed = e.X > cellBounds.Right - _buttonFace.Width
+                buttonPushed = cellBounds.Contains(e.X, e.Y)
             End If
 
             If buttonPushed Then
