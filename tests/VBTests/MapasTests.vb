@@ -319,54 +319,36 @@ Public Class MapasTests
         Assert.Equal(40, u.lat3_ozi, 1)
         Assert.Equal(0.5, u.lon3_ozi, 1)
         ' Two points typed in UTM with the zone prompt cancelled, then two in degrees and minutes
-        ' with the first one's degrees left empty: the number message, nothing saved.
-        For Each enUTM As Boolean In {True, False}
+        ' with the first one's degrees left empty: the number message. Two points on one row at
+        ' one latitude (0/0 for the latitude's scale): the axis message. Nothing saved.
+        For Each caso As String In {"utm", "vacio", "eje"}
             Dim fg As New FrameGeorr(Path.Combine(dir, "utm.png"))
             fg.Show()
             Ctl(fg, "RadioButton2").Checked = True
             Ctl(fg, "RBLatLon").Checked = True
             Using c As New Contestador()
                 c.Otra = Sub(o) o.DialogResult = DialogResult.Cancel
-                Ctl(fg, If(enUTM, "RBMeteUTM", "RBMeteLatLon")).Checked = True
+                Ctl(fg, If(caso = "utm", "RBMeteUTM", "RBMeteLatLon")).Checked = True
             End Using
             For i As Integer = 1 To 2
                 Ctl(fg, "TBX" & i).Text = i * 100
-                Ctl(fg, "TBY" & i).Text = i * 100
-                If enUTM Then
+                Ctl(fg, "TBY" & i).Text = If(caso = "eje", 100, i * 100)
+                If caso = "utm" Then
                     Ctl(fg, "TBUTMX" & i).Text = 240000 + i * 1000
                     Ctl(fg, "TBUTMY" & i).Text = 4500000
                 Else
                     For Each caja As String In {"TBLatGr", "TBLatMin", "TBLonGr", "TBLonMin"}
-                        Ctl(fg, caja & i).Text = If(caja = "TBLatGr" And i = 1, "", "10")
+                        Ctl(fg, caja & i).Text = If(caso = "vacio" And caja = "TBLatGr" And i = 1, "", If(caja = "TBLonGr" And i = 2, "11", "10"))
                     Next
                 End If
             Next
             Using c As New Contestador(Path.Combine(dir, "sinzona.gps"))
                 Llama(fg, "BtGuardar_Click", Nothing, EventArgs.Empty)
-                Assert.Equal({"Error en la escritura de algún número, por favor compruebe todos los puntos "}, c.Mensajes)
+                Assert.Equal({If(caso = "eje", "Existen puntos en el mismo eje. Escoja nuevos puntos de calibración ", "Error en la escritura de algún número, por favor compruebe todos los puntos ")}, c.Mensajes)
             End Using
             Assert.False(File.Exists(Path.Combine(dir, "sinzona.gps")))
             fg.Dispose()
         Next
-        ' Two points on one row at one latitude (0/0 for the latitude's scale): the axis message.
-        Dim eje As New FrameGeorr(Path.Combine(dir, "utm.png"))
-        eje.Show()
-        Ctl(eje, "RadioButton2").Checked = True
-        Ctl(eje, "RBLatLon").Checked = True
-        Ctl(eje, "RBMeteLatLon").Checked = True
-        For i As Integer = 1 To 2
-            Ctl(eje, "TBX" & i).Text = i * 100
-            Ctl(eje, "TBY" & i).Text = 100
-            For Each caja As String In {"TBLatGr", "TBLatMin", "TBLonGr", "TBLonMin"}
-                Ctl(eje, caja & i).Text = If(caja = "TBLonGr", 10 + i, 10)
-            Next
-        Next
-        Using c As New Contestador(Path.Combine(dir, "eje.gps"))
-            Llama(eje, "BtGuardar_Click", Nothing, EventArgs.Empty)
-            Assert.Equal({"Existen puntos en el mismo eje. Escoja nuevos puntos de calibración "}, c.Mensajes)
-        End Using
-        Assert.False(File.Exists(Path.Combine(dir, "eje.gps")))
-        eje.Dispose()
     End Sub
 
     <Fact>
