@@ -46,12 +46,18 @@ Public Class ftp
 
         resp = s.ReadLine()
 
-        Do While Not (resp Like "230 *" Or resp Like "530 *")
+        ' Lines left of the greeting (220) and of the USER reply (331) are skipped. The PASS reply
+        ' is the first other line that ends a reply (a code and a space), unless the connection
+        ' ends first.
+        Do While resp IsNot Nothing AndAlso (Not resp Like "[2-5]## *" Or resp Like "220 *" Or resp Like "331 *")
             resp = s.ReadLine()
         Loop
 
         If (resp Like "530 *") Then
             Throw (New Exception("Falló la conexión: Usuario/Contraseña no autenticados"))
+        End If
+        If Not (resp Like "230 *") Then
+            Throw (New Exception("Falló la conexión: " + resp))
         End If
 
         ' Files go as their bytes (type I): in the default ASCII type a server rewrites line ends.
@@ -173,6 +179,10 @@ Public Class ftp
 
 
         tcpd.Close()
+        ' Only a stored file (226 or 250) is reported as sent.
+        If Not (resp Like "2*") Then
+            Throw (New Exception("El servidor no ha aceptado el archivo: " + resp))
+        End If
         MsgBox("Archivo subido satisfactoriamente ")
     End Sub
 
