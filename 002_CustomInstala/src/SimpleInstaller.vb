@@ -47,9 +47,10 @@ Public Overrides Sub Install(ByVal stateSaver As System.Collections.IDictionary)
         End If
         MsgBox("fin")
     Catch ex As Exception
-        ' The exception is not rethrown, so the install still completes after this message.
+        ' After the message the exception goes on, so the install fails instead of completing.
         MsgBox("Error realizando tareas de instalador-" & ex.StackTrace, MsgBoxStyle.Exclamation, "Ejemplo")
         Console.WriteLine(ex.StackTrace)
+        Throw
     Finally
     End Try
 

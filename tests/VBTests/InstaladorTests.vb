@@ -33,8 +33,11 @@ Public Class InstaladorTests
                                     Next
                                 End Sub
         cierra.Start()
-        instalador.Install(New Hashtable())
-        cierra.Dispose()
+        Try
+            instalador.Install(New Hashtable())
+        Finally
+            cierra.Dispose()
+        End Try
     End Sub
 
     Private Shared Function Embebido(nombre As String) As Byte()
@@ -63,5 +66,12 @@ Public Class InstaladorTests
         Assert.Equal("<raiz><Carpeta name=""mia"" /></raiz>", File.ReadAllText(rutas))
         Assert.Equal(Embebido("CustomInstala.Tracks.trk"), File.ReadAllBytes(Path.Combine(carpeta, "recursos", "Tracks.trk")))
         Directory.Delete(carpeta, True)
+    End Sub
+
+    ' A folder the files cannot be written to: after its message the install fails.
+    <Fact>
+    Public Sub FailsWhenTheFilesCannotBeWritten()
+        Dim carpeta As String = Path.Combine(Path.GetTempPath(), "sinrecursos" & Guid.NewGuid().ToString("N"))
+        Assert.Throws(Of DirectoryNotFoundException)(Sub() Instala(carpeta))
     End Sub
 End Class
