@@ -146,32 +146,32 @@ Partial Public Class FGeorrDelOzi
             Dim zona11 As Integer = Integer.Parse(TBZona1.Text)
             Dim zona22 As Integer = Integer.Parse(TBZona2.Text)
             If numptos > 2 Then
-                zona3 = Integer.Parse(TBZona3.Text)
                 If Me.TBZona3.Text = "" Then
                     MsgBox("Debe elegir zona en los puntos utm ", MsgBoxStyle.Information, Application.ProductName)
                     Exit Function
                 End If
+                zona3 = Integer.Parse(TBZona3.Text)
             End If
             If numptos > 3 Then
-                zona4 = Integer.Parse(TBZona4.Text)
                 If Me.TBZona4.Text = "" Then
                     MsgBox("Debe elegir zona en los puntos utm ", MsgBoxStyle.Information, Application.ProductName)
                     Exit Function
                 End If
+                zona4 = Integer.Parse(TBZona4.Text)
             End If
             If numptos > 4 Then
-                zona5 = Integer.Parse(TBZona5.Text)
                 If Me.TBZona5.Text = "" Then
                     MsgBox("Debe elegir zona en los puntos utm ", MsgBoxStyle.Information, Application.ProductName)
                     Exit Function
                 End If
+                zona5 = Integer.Parse(TBZona5.Text)
             End If
             If numptos > 5 Then
-                zona6 = Integer.Parse(TBZona6.Text)
                 If Me.TBZona6.Text = "" Then
                     MsgBox("Debe elegir zona en los puntos utm ", MsgBoxStyle.Information, Application.ProductName)
                     Exit Function
                 End If
+                zona6 = Integer.Parse(TBZona6.Text)
             End If
             '           ***************************************************************************
 
@@ -549,7 +549,8 @@ Partial Public Class FGeorrDelOzi
         End If
 
         'mensajes de error si la calibracion no es posible
-        If Double.IsInfinity(a) = True Or Double.IsInfinity(b) = True Or Double.IsInfinity(d) = True Or Double.IsInfinity(f) = True Or Double.IsInfinity(g) = True Or Double.IsInfinity(h) = True Then
+        If Double.IsInfinity(a) = True Or Double.IsInfinity(b) = True Or Double.IsInfinity(d) = True Or Double.IsInfinity(f) = True Or Double.IsInfinity(g) = True Or Double.IsInfinity(h) = True _
+            Or Double.IsNaN(a) Or Double.IsNaN(b) Or Double.IsNaN(d) Or Double.IsNaN(f) Or Double.IsNaN(g) Or Double.IsNaN(h) Then
             MsgBox("Existen puntos en el mismo eje. Escoja nuevos puntos de calibración ", MsgBoxStyle.Information, "Error de calibración")
             Exit Function
         End If

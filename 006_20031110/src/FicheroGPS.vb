@@ -850,6 +850,8 @@ Public Class FicheroGPS
                         ' The FicheroGPS that guardatodo returns replaces the coefficients, points,
                         ' projection and zone on this instance.
                         FIDuca = Jguar.guardatodo
+                        ' guardatodo has said why there is no calibration: the import stops.
+                        If FIDuca Is Nothing Then Return Nothing
 
                         Me.A = FIDuca.A
                         Me.B = FIDuca.B

@@ -217,6 +217,17 @@ Public Class MapasTests
         End Using
         Assert.Equal(img, ruta)
         Assert.Equal("European 1950(Portugal, Spain)", g.datum)
+        ' Calibration points on one row of the image give no calibration: the message, and the
+        ' import stops.
+        File.WriteAllText(map.Replace(".map", "fila.map"), t.ToString().Replace(",400,300", ",400,0").Replace(",0,300", ",0,0"))
+        Using c As New Contestador()
+            c.Otra = Sub(v As Form)
+                         Ctl(v, "ComboDatum").SelectedIndex = 75
+                         Ctl(v, "BtAceptar").PerformClick()
+                     End Sub
+            Assert.Null(New FicheroGPS().abreOzi(map.Replace(".map", "fila.map")))
+            Assert.Equal({"Existen puntos en el mismo eje. Escoja nuevos puntos de calibración "}, c.Mensajes)
+        End Using
         ' Points 3 and 4 lie east and west of Greenwich: each keeps its own hemisphere.
         EnPixel(g, 400, 300, 40, 0.5)
         EnPixel(g, 0, 300, 40, -0.5)
