@@ -67,7 +67,13 @@ Public Class VControlF3
         spec.Options = New FindOptions
         spec.Options.ThresholdScore = 0 ' Aumenta el umbral para encontrar resultados mas concretos o restablece los niveles predeterminados
         Dim results As Object = New MPNet.FindResults
-        results = (Me.findService.Find(spec))
+        Try
+            results = (Me.findService.Find(spec))
+        Catch ex As Exception
+            ' The service failed or the network is down.
+            MsgBox("Existen problemas con la conexión de Internet, por favor inténtelo más tarde ", MsgBoxStyle.Information, Application.ProductName)
+            Return
+        End Try
         ' No match only shows a message; the chooser window opens only when there is at least one
         ' result.
         If results.Results.Length > 0 Then
@@ -134,6 +140,8 @@ Public Class VControlF3
                         MsgBox("No existe ningun resultado para esa busqueda ", vbInformation, "Zallalia Fleet Control ")
                     End If
                 Catch ex As SoapException
+                    Me.Cursor = Cursors.Default
+                Catch ex As WebException
                     Me.Cursor = Cursors.Default
                 End Try
             Next
@@ -313,6 +321,8 @@ Public Class VControlF3
         Try
             Me.foundAddressResults = Me.findService.FindAddress(fas_spec)
         Catch ex As SoapException
+            Me.foundAddressResults = Nothing
+        Catch ex As WebException
             Me.foundAddressResults = Nothing
         End Try
         If Not (Me.foundAddressResults Is Nothing) Then

@@ -121,6 +121,26 @@ Public Class MapasInternetTests
         f.Dispose()
     End Sub
 
+    ' J42 with the network down (nothing listens where the requests go): the place search says so,
+    ' the address search finds nothing, and the search of places of interest ends.
+    <Fact>
+    Public Sub ElLocalizadorSinRedNoFalla()
+        ArranqueTests.DetrasDelSplash()
+        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:9")
+        Dim f As New Form1
+        Dim v As New VControlF3(f)
+        v.Controls.Find("tbLugar", True)(0).Text = "Madrid"
+        CType(v.Controls.Find("CheckedListBox1", True)(0), CheckedListBox).SetItemChecked(0, True)
+        Using c As New MapasTests.Contestador()
+            v.btBuscaLug()
+            For Each boton As String In {"BtBusca_Click", "BtPOIS_Click"}
+                GetType(VControlF3).GetMethod(boton, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(v, {Nothing, EventArgs.Empty})
+            Next
+            Assert.Equal({"Existen problemas con la conexión de Internet, por favor inténtelo más tarde ", "No existen resultados con esa busqueda"}, c.Mensajes)
+        End Using
+        f.Dispose()
+    End Sub
+
     <Fact>
     Public Sub ElLocalizadorEncuentraUnLugarYGuardaSuMapaCalibrado()
         ArranqueTests.DetrasDelSplash()
