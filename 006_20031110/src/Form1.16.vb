@@ -213,8 +213,13 @@ Partial Public Class Form1
 
 
                 i = 0
-                ' Panels 1 and 2 turn red, and panels 3 and up turn green. A count of 0 changes
-                ' nothing. Counts above 12 match no case.
+                ' Panels above the count go back to their first colour, so a count that drops
+                ' lights fewer panels. Panels 1 and 2 turn red, and panels 3 and up turn green.
+                ' Counts above 12 match no case.
+                Dim paneles() As Panel = {PanelEstado1, PanelEstado2, PanelEstado3, PanelEstado4, PanelEstado5, PanelEstado6, PanelEstado7, PanelEstado8, PanelEstado9, PanelEstado10, PanelEstado11, PanelEstado12}
+                For i = numSat To 11
+                    paneles(i).BackColor = SystemColors.InactiveBorder
+                Next
                 Select Case numSat
                     Case 0
                     Case 1

@@ -151,6 +151,18 @@ Public Class MagellanNmeaTests
         End Try
     End Sub
 
+    ' J37: a satellite count that drops lights fewer panels.
+    <Fact>
+    Public Sub MenosSatelitesEnciendenMenosCuadros()
+        Dim trata As Reflection.MethodInfo = GetType(Form1).GetMethod("tratar_linea", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each n As String In {"08", "04"}
+            trata.Invoke(fr, {"$GPGGA,120000,4024.600,N,00341.000,W,1," & n & ",1.0,650,M,,,,*00"})
+        Next
+        Assert.Equal(Drawing.Color.Green, fr.Controls.Find("PanelEstado4", True)(0).BackColor)
+        Assert.Equal(Drawing.SystemColors.InactiveBorder, fr.Controls.Find("PanelEstado5", True)(0).BackColor)
+        Assert.Equal(Drawing.SystemColors.InactiveBorder, fr.Controls.Find("PanelEstado8", True)(0).BackColor)
+    End Sub
+
     ' No receiver on the port: the panel says so and stops.
     <Fact>
     Public Sub NavegacionSinReceptor()
