@@ -277,6 +277,8 @@ Public Class VisorDatosTr
 
         Dim nodeseleccionado As TreeNode = TreeView1.SelectedNode
 
+        ' With no node selected (a click on empty space) there is nothing to delete.
+        If TreeView1.SelectedNode Is Nothing Then Return
         ' The top node is refused, and the system folder is refused below.
         If TreeView1.SelectedNode Is TreeView1.TopNode Then
             'No se puede eliminar la carpeta desde donde selecciono
@@ -946,6 +948,8 @@ Public Class VisorDatosTr
             MsgBox("No se pueden enviar Tracks en protocolo NMEA ")
             Return
         End If
+        ' With no node selected (a click on empty space) there is nothing to send.
+        If TreeView1.SelectedNode Is Nothing Then Return
 
 
         'Vamos recorriendo los datos para enviarlos
