@@ -390,8 +390,9 @@ Public Class VisorDatosWp
 
     Private Sub EliminaCarpeta()
 
-        ' The top node and the "Zallalia" system folder cannot be deleted.
-        If Me.TreeView1.SelectedNode Is Me.TreeView1.TopNode Then
+        ' No node (a right click on empty space), the top node and the "Zallalia" system folder
+        ' cannot be deleted.
+        If Me.TreeView1.SelectedNode Is Nothing Or Me.TreeView1.SelectedNode Is Me.TreeView1.TopNode Then
             Exit Sub
         End If
 
@@ -636,7 +637,7 @@ Public Class VisorDatosWp
                     wp.Longitud = ds.Tables(latabla).DefaultView(i).Row.Item(2)
                     wp.Altura = ds.Tables(latabla).DefaultView(i).Row.Item(3)
                     wp.Descripcion = ds.Tables(latabla).DefaultView(i).Row.Item(4)
-                    wp.HyperVinculo = ds.Tables(latabla).DefaultView(i).Row.Item(6)
+                    wp.HyperVinculo = ds.Tables(latabla).DefaultView(i).Row.Item(6).ToString()
                     Dim ro As Integer = 0
                     Dim o As Integer
                     For o = 0 To d.Lista.Length - 1
@@ -669,7 +670,7 @@ Public Class VisorDatosWp
                     wp.Longitud = ds.Tables(latabla).DefaultView(i).Row.Item(2)
                     wp.Altura = ds.Tables(latabla).DefaultView(i).Row.Item(3)
                     wp.Descripcion = ds.Tables(latabla).DefaultView(i).Row.Item(4)
-                    wp.HyperVinculo = ds.Tables(latabla).DefaultView(i).Row.Item(6)
+                    wp.HyperVinculo = ds.Tables(latabla).DefaultView(i).Row.Item(6).ToString()
                     Dim ro As Integer = 0
                     Dim o As Integer
                     For o = 0 To d.Lista.Length - 1
@@ -738,13 +739,13 @@ Public Class VisorDatosWp
                 'para ella:
 
                 For t = 0 To ds.Tables.Count - 1
-                    Form1.TodasCarpetas.Add(New CarpetasWp(ds.Tables(t).TableName))
 
                     .WriteStartElement("Carpeta", "")
                     .WriteAttributeString("name", "", ds.Tables(t).TableName)
 
-                    ' Every cell in columns 0 to 6 must hold a value here. A DBNull cell raises
-                    ' InvalidCastException partway through writing the file.
+                    ' Every cell in columns 0 to 5 must hold a value here. A DBNull cell raises
+                    ' InvalidCastException partway through writing the file. An empty link is
+                    ' written as an empty element.
                     For j As Integer = 0 To ds.Tables(t).Rows.Count - 1
 
                         .WriteStartElement("Waypoint", "")
@@ -770,7 +771,7 @@ Public Class VisorDatosWp
                         .WriteEndElement()
 
                         .WriteStartElement("enlace", "")
-                        .WriteString(ds.Tables(t).Rows(j).Item(6))
+                        .WriteString(ds.Tables(t).Rows(j).Item(6).ToString())
                         .WriteEndElement()
 
                         .WriteEndElement()
@@ -812,6 +813,8 @@ Public Class VisorDatosWp
             MsgBox("No se pueden enviar Waypoints en protocolo NMEA ")
             Exit Sub
         End If
+        ' With no node selected (a right click on empty space) there is no folder to send.
+        If Me.TreeView1.SelectedNode Is Nothing Then Exit Sub
 
         If conftotal.TipoProtocolo = 1 Then
             Dim t As Integer
@@ -836,7 +839,7 @@ Public Class VisorDatosWp
                     wp.Longitud = ds.Tables(t).Rows(j).Item(2)
                     wp.Altura = ds.Tables(t).Rows(j).Item(3)
                     wp.Descripcion = ds.Tables(t).Rows(j).Item(4)
-                    wp.HyperVinculo = ds.Tables(t).Rows(j).Item(6)
+                    wp.HyperVinculo = ds.Tables(t).Rows(j).Item(6).ToString()
                     Dim ro As Integer = 0
                     For i = 0 To d.Lista.Length - 1
                         Dim da As vitacora.datum = d.Lista(i)
@@ -882,7 +885,7 @@ Public Class VisorDatosWp
                         wp.Longitud = ds.Tables(j).Rows(t).Item(2)
                         wp.Altura = ds.Tables(j).Rows(t).Item(3)
                         wp.Descripcion = ds.Tables(j).Rows(t).Item(4)
-                        wp.HyperVinculo = ds.Tables(j).Rows(t).Item(6)
+                        wp.HyperVinculo = ds.Tables(j).Rows(t).Item(6).ToString()
                         wp.Datum = d.Lista(ro)
 
                         x.LosWp.Add(wp)
@@ -917,7 +920,7 @@ Public Class VisorDatosWp
                     wp.Longitud = ds.Tables(t).Rows(j).Item(2)
                     wp.Altura = ds.Tables(t).Rows(j).Item(3)
                     wp.Descripcion = ds.Tables(t).Rows(j).Item(4)
-                    wp.HyperVinculo = ds.Tables(t).Rows(j).Item(6)
+                    wp.HyperVinculo = ds.Tables(t).Rows(j).Item(6).ToString()
                     Dim ro As Integer = 0
                     For i = 0 To d.Lista.Length - 1
                         Dim da As vitacora.datum = d.Lista(i)
@@ -959,7 +962,7 @@ Public Class VisorDatosWp
                         wp.Longitud = ds.Tables(j).Rows(t).Item(2)
                         wp.Altura = ds.Tables(j).Rows(t).Item(3)
                         wp.Descripcion = ds.Tables(j).Rows(t).Item(4)
-                        wp.HyperVinculo = ds.Tables(j).Rows(t).Item(6)
+                        wp.HyperVinculo = ds.Tables(j).Rows(t).Item(6).ToString()
 
                         wp.Datum = d.Lista(ro)
 
@@ -1149,7 +1152,6 @@ Public Class VisorDatosWp
                 'para ella:
 
                 For t = 0 To ds.Tables.Count - 1
-                    Form1.TodasCarpetas.Add(New CarpetasWp(ds.Tables(t).TableName))
 
                     .WriteStartElement("Carpeta", "")
                     .WriteAttributeString("name", "", ds.Tables(t).TableName)
@@ -1177,7 +1179,7 @@ Public Class VisorDatosWp
                         .WriteEndElement()
 
                         .WriteStartElement("enlace", "")
-                        .WriteString(ds.Tables(t).Rows(j).Item(6))
+                        .WriteString(ds.Tables(t).Rows(j).Item(6).ToString())
                         .WriteEndElement()
 
                         .WriteEndElement()

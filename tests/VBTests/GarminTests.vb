@@ -82,6 +82,27 @@ Public Class GarminTests
         Assert.Empty(mensajes)
     End Sub
 
+    ' J28 from the waypoint table ("Enviar Waypoints" on a folder): a waypoint with no link (as a
+    ' file without <enlace> loads it) is sent.
+    <Fact>
+    Public Sub EnviaWaypointsDeLaTablaSinEnlace()
+        ArrancaStandin("garmin")
+        Dim carpeta As New CarpetasWp("GarminWpSinEnlace")
+        carpeta.loswp.Add(Punto("SORIA", 41.764, -2.468, 1063))
+        CType(carpeta.loswp(0), Waypoint).HyperVinculo = Nothing
+        Form1.TodasCarpetas.Add(carpeta)
+        Dim v As New VisorDatosWp(fr)
+        v.Show()
+        Dim tv As TreeView = CType(v.Controls.Find("TreeView1", True)(0), TreeView)
+        tv.SelectedNode = tv.Nodes(0).Nodes(tv.Nodes(0).Nodes.Count - 1)
+        GetType(VisorDatosWp).GetMethod("ButtonItem5_Activate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(v, Nothing)
+        Espera(Function() Recibido().Contains("SORIA"))
+        Form1.TodasCarpetas.RemoveAt(Form1.TodasCarpetas.Count - 1)
+        v.Dispose()
+        Assert.Contains("""nombre"": ""SORIA""", Recibido())
+        Assert.Empty(mensajes)
+    End Sub
+
     <Fact>
     Public Sub EnviaTracks()
         ArrancaStandin("garmin")
