@@ -601,7 +601,7 @@ Public Class VisorDatosRt
                         xmlw.WriteString(CType(ds.Tables(j).Rows(k)(5), String))
                         xmlw.WriteEndElement()
                         xmlw.WriteStartElement("enlace", "")
-                        xmlw.WriteString(CType(ds.Tables(j).Rows(k)(6), String))
+                        xmlw.WriteString(ds.Tables(j).Rows(k)(6).ToString())
                         xmlw.WriteEndElement()
                         xmlw.WriteEndElement()
                     Next k
@@ -631,6 +631,8 @@ Public Class VisorDatosRt
             rt.NombrsPaRutas = New ArrayList
             Dim listor As New ArrayList
             Dim tn As TreeNode = TreeView1.SelectedNode
+            ' With no node selected (a right click on empty space) there is nothing to send.
+            If tn Is Nothing Then Return
             If tn.Text.Equals("Rutas") Then
                 'datatable es rt
                 Dim ds As System.Data.DataSet
@@ -640,10 +642,8 @@ Public Class VisorDatosRt
 
                     For j = 0 To ds.Tables.Count - 1
                         lrt = New ArrayList
-                        ' The name is added before the points are read, but routes with no points
-                        ' are left out of listor. The two lists match one to one only when no
-                        ' route is empty.
-                        rt.NombrsPaRutas.Add(ds.Tables(j).TableName)
+                        ' Routes with no points are left out of listor, and their names with them,
+                        ' so the two lists match one to one.
                         For k = 0 To ds.Tables(j).Rows.Count - 1
                             Dim w As New Waypoint
                             Dim ind_datum As Integer = 0
@@ -668,6 +668,7 @@ Public Class VisorDatosRt
                         Next k
                         If lrt.Count > 0 Then
                             listor.Add(lrt)
+                            rt.NombrsPaRutas.Add(ds.Tables(j).TableName)
                         End If
                     Next j
                 Next i
@@ -679,7 +680,6 @@ Public Class VisorDatosRt
                     If ds.Namespace.Equals(tn.Text) Then
                         For j As Integer = 0 To ds.Tables.Count - 1
                             lrt = New ArrayList
-                            rt.NombrsPaRutas.Add(ds.Tables(j).TableName)
                             For k = 0 To ds.Tables(j).Rows.Count - 1
 
                                 Dim w As New Waypoint
@@ -701,6 +701,7 @@ Public Class VisorDatosRt
                             Next k
                             If lrt.Count > 0 Then
                                 listor.Add(lrt)
+                                rt.NombrsPaRutas.Add(ds.Tables(j).TableName)
                             End If
 
                         Next j
@@ -756,6 +757,8 @@ Public Class VisorDatosRt
             Dim rt As New EnviaRtMagellan(fr)
             Dim listor As New ArrayList
             Dim tn As TreeNode = TreeView1.SelectedNode
+            ' With no node selected (a right click on empty space) there is nothing to send.
+            If tn Is Nothing Then Return
             If tn.Text.Equals("Rutas") Then
                 'datatable es rt
                 Dim ds As System.Data.DataSet
@@ -929,9 +932,10 @@ Public Class VisorDatosRt
     Private Sub eliminaCarpeta()
         Dim tn As TreeNode
         tn = TreeView1.SelectedNode
+        ' With no node selected (a right click on empty space) there is nothing to remove.
+        If tn Is Nothing Then Return
         ' The root and the reserved system folder cannot be removed. A folder is removed with all
-        ' its routes once confirmed. A route is removed from the first folder holding a table of
-        ' that name.
+        ' its routes once confirmed. A route is removed from its own folder.
         If tn.Text.Equals("Rutas") Then
             MsgBox("Carpeta del  sistema y no se puede eliminar ", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, Application.ProductName)
             Return
@@ -960,7 +964,7 @@ Public Class VisorDatosRt
                     Dim ds As System.Data.DataSet = CType(tablas(i), DataSet)
                     For j = 0 To ds.Tables.Count - 1
                         Dim dt As System.Data.DataTable = ds.Tables(j)
-                        If dt.TableName.Equals(tn.Text) Then
+                        If ds.Namespace.Equals(tn.Parent.Text) And dt.TableName.Equals(tn.Text) Then
                             Dim q As MsgBoxResult = MsgBox("¿Desea eliminar la carpeta seleccionada? ", MsgBoxStyle.YesNo, Application.ProductName)
                             If q = MsgBoxResult.No Then Return
                             tn.Remove()
@@ -975,6 +979,8 @@ Public Class VisorDatosRt
     End Sub
     Private Sub EliminaPtoRuta()
         Dim indices As New ArrayList
+        ' With no node selected (a right click on empty space) there is no route.
+        If TreeView1.SelectedNode Is Nothing Then Return
         Dim q As MsgBoxResult = MsgBox("¿Desea eliminar de la ruta " + TreeView1.SelectedNode.Text + " todos los wapoints seleccionado? ", MsgBoxStyle.OKCancel, "Yauset ")
         If q = MsgBoxResult.Cancel Then Return
         ' Keeps the unselected points by rebuilding the route in place. Cells are read from the
@@ -1022,7 +1028,12 @@ Public Class VisorDatosRt
                         dr2(6) = dt2.Rows(k)(6)
                         dt.Rows.Add(dr2)
                     Next k
-
+                    ' Bound again, the grid drops the rows it held before the clearing, which
+                    ' Mono's kept and failed on when the grid lost the focus.
+                    DataGrid1.DataSource = dt
+                    ' Only the route the grid shows, the first of that name as AfterSelect binds
+                    ' it, is rebuilt: a route of that name in another folder keeps its points.
+                    Return
                 End If
             Next j
         Next i
@@ -1462,7 +1473,7 @@ Public Class VisorDatosRt
                         i_writer.WriteString(CType(dataset.Tables(k).Rows(j)(5), String))
                         i_writer.WriteEndElement()
                         i_writer.WriteStartElement("enlace", "")
-                        i_writer.WriteString(CType(dataset.Tables(k).Rows(j)(6), String))
+                        i_writer.WriteString(dataset.Tables(k).Rows(j)(6).ToString())
                         i_writer.WriteEndElement()
                         i_writer.WriteEndElement()
                     Next j

@@ -103,6 +103,29 @@ Public Class GarminTests
         Assert.Empty(mensajes)
     End Sub
 
+    ' J29 from the route table ("Envia Rutas Seleccionadas" on the root): a route with no points is
+    ' left out, and the route after it goes under its own name.
+    <Fact>
+    Public Sub EnviaRutasDeLaTablaConUnaRutaVacia()
+        ArrancaStandin("garmin")
+        Dim carpeta As New CarpetasRt("GarminRtVacia")
+        carpeta.lasRt.Add(New LasRutas("VACIA"))
+        carpeta.lasRt.Add(New LasRutas("LLENA"))
+        CType(carpeta.lasRt(1), LasRutas).ListaRutas.Add(Punto("TERUEL", 40.345, -1.106, 915))
+        Form1.TodasCarpRt.Add(carpeta)
+        Dim v As New VisorDatosRt(fr)
+        v.Show()
+        Dim tv As TreeView = CType(v.Controls.Find("TreeView1", True)(0), TreeView)
+        tv.SelectedNode = tv.Nodes(0)
+        GetType(VisorDatosRt).GetMethod("BItemEnviaRt_Activate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(v, Nothing)
+        Espera(Function() Recibido().Contains("TERUEL"))
+        Form1.TodasCarpRt.Remove(carpeta)
+        v.Dispose()
+        Assert.Contains("""nombre"": ""LLENA""", Recibido())
+        Assert.DoesNotContain("VACIA", Recibido())
+        Assert.Empty(mensajes)
+    End Sub
+
     <Fact>
     Public Sub EnviaTracks()
         ArrancaStandin("garmin")
